@@ -1,0 +1,39 @@
+Public Class NG_DLG_NeuerDatensatz_1
+    Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
+        ' The first four characters must be the start year or CInt throws; step two relies on
+        ' hauptdaten being set here.
+        mw.hauptdaten = New MData(Lehrer.Text, CInt(Mid(schuljahr.Text, 1, 4)))
+        mw.SLLehrer.Text = Lehrer.Text
+        mw.SLschuljahr.Text = schuljahr.Text
+        '/* alle schüler müssen eingelsen werden */
+        mw.ischanged = True
+        ' Looked for in the current working directory.
+        If My.Computer.FileSystem.FileExists(My.Computer.FileSystem.CombinePath(My.Computer.FileSystem.CurrentDirectory, "schueler.prn")) Then
+            mw.SchuelerEinlesen(My.Computer.FileSystem.CombinePath(My.Computer.FileSystem.CurrentDirectory, "schueler.prn"), True)
+        Else
+            '/* nochmal auf eine andere Datei prüfen -> eventuell den schülereinlesen Dialog starten
+            Dim dRes As MsgBoxResult = mw.SchuelerEinlesenDlg.ShowDialog()
+            If mw.SchuelerEinlesenDlg.FileName <> "" And dRes = MsgBoxResult.Ok Then
+                mw.SchuelerEinlesen(mw.SchuelerEinlesenDlg.FileName, True)
+            End If
+        End If
+        DialogResult = DialogResult.OK
+        Close()
+        ' Step two opens only after this dialog closes.
+        NG_DLG_NeuerDatensatz_2.ShowDialog()
+    End Sub
+    Function GetUserName() As String
+        Dim _login = New System.Security.Principal.WindowsPrincipal(System.Security.Principal.WindowsIdentity.GetCurrent())
+        ' Without a backslash IndexOf gives -1, so the whole name is kept.
+        Dim _length = _login.Identity.Name.IndexOf("\")
+        Return _login.Identity.Name.Substring(_length + 1)
+    End Function
+
+    Private Sub NG_DLG_NeuerDatensatz_1_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Lehrer.Text = GetUserName()
+        schuljahr.Items.Clear()
+        schuljahr.Items.Add(Year(Now) - 1 & "/" & Year(Now))
+        schuljahr.Items.Add(Year(Now) & "/" & Year(Now) + 1)
+        schuljahr.SelectedIndex = 1
+    End Sub
+End Class

@@ -1,0 +1,56 @@
+Partial Class mw
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents HelpMenu As ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolTip As ToolTip
+    Friend WithEvents StatusStrip As StatusStrip
+    Friend WithEvents ExitToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents SaveAsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NewToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FileMenu As ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents SaveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MenuStrip As MenuStrip
+    Friend WithEvents ViewMenu As ToolStripMenuItem
+    Friend WithEvents ToolBarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents StatusBarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SLLehrer As ToolStripStatusLabel
+    Friend WithEvents SLschuljahr As ToolStripStatusLabel
+    Friend WithEvents OpenFileDialog1 As OpenFileDialog
+    Friend WithEvents SaveFileDialog1 As SaveFileDialog
+    Friend WithEvents changed As ToolStripStatusLabel
+    Friend WithEvents datname As ToolStripStatusLabel
+    Friend WithEvents ToolStripProgressBar1 As ToolStripProgressBar
+    Friend WithEvents PrintDialog1 As PrintDialog
+    Friend WithEvents MWprint As Printing.PrintDocument
+    Friend WithEvents PrintPreviewDialog2 As PrintPreviewDialog
+    Friend WithEvents PageSetupDialog1 As PageSetupDialog
+    Friend WithEvents ImportierenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents I_Schueler As ToolStripStatusLabel
+    Friend WithEvents I_Spalte As ToolStripStatusLabel
+    Friend WithEvents I_Eintrag As ToolStripStatusLabel
+    Friend WithEvents I_Datum As ToolStripStatusLabel
+    Friend WithEvents VerschlüsselnToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NavigatorToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TCM As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem3 As ToolStripMenuItem
+    Friend WithEvents LehrernamenÄndernToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents DatenÜberprüfenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents FachItem3 As ToolStripMenuItem
+    Friend WithEvents ListeItem1 As ToolStripMenuItem
+    Friend WithEvents ListeItem2 As ToolStripMenuItem
+    Friend WithEvents ListeItem3 As ToolStripMenuItem
+    Friend WithEvents ListeItem4 As ToolStripMenuItem
+    Friend WithEvents ListeItem5 As ToolStripMenuItem
+    Friend WithEvents NotenbuchToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents FachItem4 As ToolStripMenuItem
+    Friend WithEvents SaveFileDialog2 As SaveFileDialog
+    Friend WithEvents KopfToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ListeItem7 As ToolStripMenuItem
+    Friend WithEvents ListeItem8 As ToolStripMenuItem
+    Friend WithEvents FastPrint As Printing.PrintDocument
+End Class
