@@ -198,7 +198,7 @@ Public Class TAB_Pruefen
                 Dim counter, counter2, counter3 As Integer
                 For counter = 0 To kl(lb.SelectedIndices.Item(count)).Schuelerzahl - 1
                     Dim buffer As NG_Hauptliste = fn(lb.SelectedIndices.Item(count)).HauptlisteSenden
-                    Dim schulernr As Integer = kl(lb.SelectedIndices.Item(count)).get_SchuelerSID(counter)
+                    Dim schulernr As Integer = kl(lb.SelectedIndices.Item(count)).SchuelerSID(counter)
                     ' A negative ID means the student has no entry in the main list.
                     If Not schulernr < 0 Then
                         'Check Sab
@@ -208,7 +208,7 @@ Public Class TAB_Pruefen
                             ' of each block are checked. Half-year 0 reads slots 0 and 1,
                             ' half-year 1 reads slots 3 and 4. A value of 0 or more counts as
                             ' entered.
-                            If buffer.get_sabyid(schulernr, counter2 + haja * 3, False) >= 0 Then
+                            If buffer.sabyid(schulernr, counter2 + haja * 3, False) >= 0 Then
                                 counter3 += 1
                             End If
                         Next
@@ -222,7 +222,7 @@ Public Class TAB_Pruefen
                         For counter2 = 0 To 6
                             ' Other grades use seven slots per half-year: 0 to 6 for the first, 7
                             ' to 13 for the second.
-                            If buffer.get_mnbyid(schulernr, counter2 + haja * 7, False) >= 0 Then
+                            If buffer.mnbyid(schulernr, counter2 + haja * 7, False) >= 0 Then
                                 counter3 += 1
                             End If
                         Next
@@ -236,9 +236,9 @@ Public Class TAB_Pruefen
                     If cb(2).Checked Then
                         ' Fractional part of the half-year average. With width 0.2 the window is
                         ' 0.4 to 0.6, both ends excluded, so 2.48 is reported and 2.6 is not.
-                        inra = buffer.get_SchnittHalbjahr(schulernr, haja) - Math.Floor(buffer.get_SchnittHalbjahr(schulernr, haja))
+                        inra = buffer.SchnittHalbjahr(schulernr, haja) - Math.Floor(buffer.SchnittHalbjahr(schulernr, haja))
                         If inra > (0.5 - separate / 2) And inra < (0.5 + separate / 2) Then
-                            tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " steht im Ergebnis des " & haja + 1 & ". Halbjahres auf " & buffer.get_SchnittHalbjahr(schulernr, haja) & vbLf)
+                            tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " steht im Ergebnis des " & haja + 1 & ". Halbjahres auf " & buffer.SchnittHalbjahr(schulernr, haja) & vbLf)
                         End If
                     End If
                 Next

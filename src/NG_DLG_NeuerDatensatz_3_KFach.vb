@@ -169,7 +169,7 @@ Public Class NG_DLG_NeuerDatensatz_3_KFach
             ' The subject is looked up by its full name right after neuesFach, so it must exist
             ' before HauptlisteAnlegen runs. Changing the order of these two calls, or renaming
             ' between them, breaks the lookup.
-            Klasse.get_FachbyName(iFach(ListBox1.SelectedIndices(i))).HauptlisteAnlegen("Hauptliste")
+            Klasse.FachbyName(iFach(ListBox1.SelectedIndices(i))).HauptlisteAnlegen("Hauptliste")
         Next
         ' Setting DialogResult already closes a modal dialog. The caller reads OK as "subjects
         ' created".

@@ -17,7 +17,7 @@ Public Class NG_DLG_SchuelerUebersicht
             SchuelerInfo.Visible = True
             ' The list index is used as the group's index, which holds only because DRefresh fills
             ' the list in group order.
-            asd = Gruppe.get_schuelerdata(SList_Gruppe.SelectedIndex)
+            asd = Gruppe.schuelerdata(SList_Gruppe.SelectedIndex)
             SchuelerDatenAnzeigen()
 
             If Gruppe.IstKlasse Then
@@ -38,7 +38,7 @@ Public Class NG_DLG_SchuelerUebersicht
             SchuelerInfo.Visible = True
             ' The list index is used as the index into all students, matching the order DRefresh
             ' adds them in.
-            asd = mw.hauptdaten.get_Schueler(SList_All.SelectedIndex)
+            asd = mw.hauptdaten.Schueler(SList_All.SelectedIndex)
             SchuelerDatenAnzeigen()
 
             Button2.Visible = True
@@ -68,7 +68,7 @@ Public Class NG_DLG_SchuelerUebersicht
         Klassen.Items.Clear()
         Klassen.Items.Add(asd.Klasse)
         For i = 0 To mw.hauptdaten.KlassenInSchuelerDaten - 1
-            Klassen.Items.Add(mw.hauptdaten.get_DKlasse(i))
+            Klassen.Items.Add(mw.hauptdaten.DKlasse(i))
         Next
         ' Index 0 is the student's own class, so the box starts with it selected; Button1 reads
         ' SelectedItem, not the typed text.
@@ -115,7 +115,7 @@ Public Class NG_DLG_SchuelerUebersicht
         End If
         SList_All.Items.Clear()
         For i = 0 To mw.hauptdaten.Schuelerzahl - 1
-            SList_All.Items.Add(CStr(mw.hauptdaten.get_Schueler(i).ID) + ":" + mw.hauptdaten.get_Schueler(i).GetName)
+            SList_All.Items.Add(CStr(mw.hauptdaten.Schueler(i).ID) + ":" + mw.hauptdaten.Schueler(i).GetName)
         Next
         SList_All.SelectedItem = -1
 

@@ -105,7 +105,7 @@ Public Class NG_Hauptliste
             pl_ssa(n) = Liste.pl_ssa(n)
         Next
         For n = 0 To 90
-            L_Schueler(n) = Liste.get_SchuelerId(n)
+            L_Schueler(n) = Liste.SchuelerId(n)
             For l = 0 To 1
                 Hj_gueltigx(n, l) = Liste.Hj_gueltigx(n, l)
             Next
@@ -387,7 +387,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public Sub SchuelerSync()
         For index = 0 To top.top.Schuelerzahl - 1
-            If Not Item(top.top.get_SchuelerSID(index)) Then SchuelerHinzufügen(top.top.get_SchuelerSID(index))
+            If Not Item(top.top.SchuelerSID(index)) Then SchuelerHinzufügen(top.top.SchuelerSID(index))
         Next
     End Sub
 
@@ -412,7 +412,7 @@ Public Class NG_Hauptliste
 
     Public Overridable ReadOnly Property legastID(ByVal ID As Integer) As Boolean
         Get
-            Dim index As Integer = get_SchuelerIndex(ID)
+            Dim index As Integer = SchuelerIndex(ID)
             legastID = legastx(index)
         End Get
     End Property
@@ -485,11 +485,11 @@ Public Class NG_Hauptliste
 
     Public Property Hj_gueltigID(ByVal Id As Integer, ByVal halbjahr As Integer) As Boolean
         Get
-            Dim index As Integer = get_SchuelerIndex(Id)
+            Dim index As Integer = SchuelerIndex(Id)
             Return Hj_gueltigx(index, halbjahr)
         End Get
         Set(value As Boolean)
-            Dim index As Integer = get_SchuelerIndex(Id)
+            Dim index As Integer = SchuelerIndex(Id)
             Hj_gueltigx(index, halbjahr) = value
         End Set
     End Property
@@ -522,9 +522,9 @@ Public Class NG_Hauptliste
 
 
                 For n = 0 To 6
-                    If pl_mn(get_SchuelerIndex(id), n + 7 * halbjahr) >= 0 Then
-                        ges += pl_mn(get_SchuelerIndex(id), n + 7 * halbjahr) * pl_meg(get_SchuelerIndex(id), n + 7 * halbjahr)
-                        znr += pl_meg(get_SchuelerIndex(id), n + 7 * halbjahr)
+                    If pl_mn(SchuelerIndex(id), n + 7 * halbjahr) >= 0 Then
+                        ges += pl_mn(SchuelerIndex(id), n + 7 * halbjahr) * pl_meg(SchuelerIndex(id), n + 7 * halbjahr)
+                        znr += pl_meg(SchuelerIndex(id), n + 7 * halbjahr)
                     End If
                 Next
                 If znr > 0 Then SchnittSonst = ges / znr Else SchnittSonst = -1
@@ -546,9 +546,9 @@ Public Class NG_Hauptliste
                 Dim ges As Integer = 0
 
                 For n = 0 To top.Schulaufgabenzahl / 2 - 1
-                    If pl_sa(get_SchuelerIndex(id), n + 3 * halbjahr) >= 0 Then
+                    If pl_sa(SchuelerIndex(id), n + 3 * halbjahr) >= 0 Then
                         ' Kein Restschnitt
-                        ges += pl_sa(get_SchuelerIndex(id), n + 3 * halbjahr)
+                        ges += pl_sa(SchuelerIndex(id), n + 3 * halbjahr)
                         ngz += 1
                     End If
                 Next
@@ -584,8 +584,8 @@ Public Class NG_Hauptliste
                     End If
                 ElseIf top.Schulaufgabenzahl > 0 Then
                     For n = 0 To top.Schulaufgabenzahl / 2 - 1
-                        If pl_sa(get_SchuelerIndex(id), n + 3 * halbjahr) >= 0 Then
-                            znr += pl_sa(get_SchuelerIndex(id), n + 3 * halbjahr)
+                        If pl_sa(SchuelerIndex(id), n + 3 * halbjahr) >= 0 Then
+                            znr += pl_sa(SchuelerIndex(id), n + 3 * halbjahr)
                             ngz += 1
                         End If
                     Next
@@ -851,10 +851,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property sabyid(ByVal id As Integer, ByVal nummer As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then sabyid = sax(get_SchuelerIndex(id), nummer, warn) Else sabyid = -1
+            If Me.Item(id) Then sabyid = sax(SchuelerIndex(id), nummer, warn) Else sabyid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then sax(get_SchuelerIndex(id), nummer, warn) = value
+            If Me.Item(id) Then sax(SchuelerIndex(id), nummer, warn) = value
         End Set
     End Property
 
@@ -909,10 +909,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property mnbyid(ByVal id As Integer, ByVal nummer As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then mnbyid = mn(get_SchuelerIndex(id), nummer, warn) Else mnbyid = -1
+            If Me.Item(id) Then mnbyid = mn(SchuelerIndex(id), nummer, warn) Else mnbyid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then mn(get_SchuelerIndex(id), nummer, warn) = value
+            If Me.Item(id) Then mn(SchuelerIndex(id), nummer, warn) = value
         End Set
     End Property
 
@@ -937,10 +937,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property sadbyid(ByVal id As Integer, ByVal nummer As Integer) As String
         Get
-            If Me.Item(id) Then sadbyid = sad(get_SchuelerIndex(id), nummer) Else sadbyid = -1
+            If Me.Item(id) Then sadbyid = sad(SchuelerIndex(id), nummer) Else sadbyid = -1
         End Get
         Set(ByVal value As String)
-            If Me.Item(id) Then sad(get_SchuelerIndex(id), nummer) = value
+            If Me.Item(id) Then sad(SchuelerIndex(id), nummer) = value
         End Set
     End Property
 
@@ -966,10 +966,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property mndbyid(ByVal id As Integer, ByVal nummer As Integer) As String
         Get
-            If Me.Item(id) Then mndbyid = mnd(get_SchuelerIndex(id), nummer) Else mndbyid = -1
+            If Me.Item(id) Then mndbyid = mnd(SchuelerIndex(id), nummer) Else mndbyid = -1
         End Get
         Set(ByVal value As String)
-            If Me.Item(id) Then mnd(get_SchuelerIndex(id), nummer) = value
+            If Me.Item(id) Then mnd(SchuelerIndex(id), nummer) = value
         End Set
     End Property
 
@@ -995,10 +995,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property mnebyid(ByVal id As Integer, ByVal nummer As Integer) As String
         Get
-            If Me.Item(id) Then mnebyid = mne(get_SchuelerIndex(id), nummer) Else mnebyid = -1
+            If Me.Item(id) Then mnebyid = mne(SchuelerIndex(id), nummer) Else mnebyid = -1
         End Get
         Set(ByVal value As String)
-            If Me.Item(id) Then mne(get_SchuelerIndex(id), nummer) = value
+            If Me.Item(id) Then mne(SchuelerIndex(id), nummer) = value
         End Set
     End Property
 
@@ -1033,10 +1033,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property megbyid(ByVal id As Integer, ByVal nummer As Integer, Optional ByVal warn As Boolean = False) As Double
         Get
-            If Me.Item(id) Then megbyid = meg(get_SchuelerIndex(id), nummer) Else megbyid = -1
+            If Me.Item(id) Then megbyid = meg(SchuelerIndex(id), nummer) Else megbyid = -1
         End Get
         Set(ByVal value As Double)
-            If Me.Item(id) Then meg(get_SchuelerIndex(id), nummer, warn) = value
+            If Me.Item(id) Then meg(SchuelerIndex(id), nummer, warn) = value
         End Set
     End Property
 
@@ -1155,9 +1155,9 @@ Public Class NG_Hauptliste
             If punkte >= 0 And punkte < 16 Then
                 For n = 0 To top.top.Schuelerzahl - 1
                     If halbjahr < 2 Then
-                        If HalbjahresErgebnis(top.top.get_SchuelerSID(n), halbjahr) = punkte Then AnzahlPunkte += 1
+                        If HalbjahresErgebnis(top.top.SchuelerSID(n), halbjahr) = punkte Then AnzahlPunkte += 1
                     Else
-                        If JahresErgebnis(top.top.get_SchuelerSID(n)) = punkte Then AnzahlPunkte += 1
+                        If JahresErgebnis(top.top.SchuelerSID(n)) = punkte Then AnzahlPunkte += 1
                     End If
                 Next
             End If
@@ -1254,7 +1254,7 @@ Public Class NG_Hauptliste
             Dim index, ergr As Integer
 
             ergr = -1
-            If Me.Item(id) Then index = get_SchuelerIndex(id)
+            If Me.Item(id) Then index = SchuelerIndex(id)
             If index >= 0 And index < 91 Then
                 If pl_aps(index) >= 0 Then
                     If pl_apm(index) <> -1 Then
@@ -1369,7 +1369,7 @@ Public Class NG_Hauptliste
 
             ergr = -1
 
-            If Me.Item(id) Then index = get_SchuelerIndex(id)
+            If Me.Item(id) Then index = SchuelerIndex(id)
 
             aep = 0
             aen = 0
@@ -1509,7 +1509,7 @@ Public Class NG_Hauptliste
             Dim index, ergr As Integer
 
             ergr = -1
-            If Me.Item(id) Then index = get_SchuelerIndex(id)
+            If Me.Item(id) Then index = SchuelerIndex(id)
             If index >= 0 And index < 91 Then
                 If pl_aps(index) >= 0 Then
                     If pl_apm(index) >= 0 Then
@@ -1548,7 +1548,7 @@ Public Class NG_Hauptliste
 
             ergr = -1
 
-            If Me.Item(id) Then index = get_SchuelerIndex(id)
+            If Me.Item(id) Then index = SchuelerIndex(id)
 
             aep = 0
             aen = 0
@@ -1613,7 +1613,7 @@ Public Class NG_Hauptliste
     Public Property EinbringenHj(ByVal id As Integer, ByVal hj As Integer) As Boolean
         Get
             Dim index As Integer
-            If Me.Item(id) Then index = get_SchuelerIndex(id)
+            If Me.Item(id) Then index = SchuelerIndex(id)
             If index >= 0 And index < 90 Then
                 EinbringenHj = pl_ahjg(index, hj)
             Else
@@ -1622,7 +1622,7 @@ Public Class NG_Hauptliste
         End Get
         Set(ByVal value As Boolean)
             Dim index As Integer
-            If Me.Item(id) Then index = get_SchuelerIndex(id)
+            If Me.Item(id) Then index = SchuelerIndex(id)
             If index >= 0 And index < 90 Then
                 If pl_ahjg(index, hj) <> value Then
                     pl_ahjg(index, hj) = value
@@ -1684,10 +1684,10 @@ Public Class NG_Hauptliste
 
     Public Property Leistung11byid(ByVal id As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then Leistung11byid = Leistung11x(get_SchuelerIndex(id), warn) Else Leistung11byid = -1
+            If Me.Item(id) Then Leistung11byid = Leistung11x(SchuelerIndex(id), warn) Else Leistung11byid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then Leistung11x(get_SchuelerIndex(id), warn) = value
+            If Me.Item(id) Then Leistung11x(SchuelerIndex(id), warn) = value
         End Set
     End Property
 
@@ -1792,10 +1792,10 @@ Public Class NG_Hauptliste
 
     Public Property SPruefbyid(ByVal id As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then SPruefbyid = SPruefx(get_SchuelerIndex(id), warn) Else SPruefbyid = -1
+            If Me.Item(id) Then SPruefbyid = SPruefx(SchuelerIndex(id), warn) Else SPruefbyid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then SPruefx(get_SchuelerIndex(id), warn) = value
+            If Me.Item(id) Then SPruefx(SchuelerIndex(id), warn) = value
         End Set
     End Property
 
@@ -1929,10 +1929,10 @@ Public Class NG_Hauptliste
 
     Public Property MPruefbyid(ByVal id As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then MPruefbyid = MPruefx(get_SchuelerIndex(id), warn) Else MPruefbyid = -1
+            If Me.Item(id) Then MPruefbyid = MPruefx(SchuelerIndex(id), warn) Else MPruefbyid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then MPruefx(get_SchuelerIndex(id), warn) = value
+            If Me.Item(id) Then MPruefx(SchuelerIndex(id), warn) = value
         End Set
     End Property
 
@@ -2005,12 +2005,12 @@ Public Class NG_Hauptliste
             ges = 0
             znr = 0
             If index >= 0 Then
-                If Hj_gueltigID(get_SchuelerId(index), 0) And pl_ahjg(index, 1) And HalbjahresErgebnis(get_SchuelerId(index), 0) >= 0 Then
-                    ges += HalbjahresErgebnis(get_SchuelerId(index), 0)
+                If Hj_gueltigID(SchuelerId(index), 0) And pl_ahjg(index, 1) And HalbjahresErgebnis(SchuelerId(index), 0) >= 0 Then
+                    ges += HalbjahresErgebnis(SchuelerId(index), 0)
                     znr += 1
                 End If
-                If Hj_gueltigID(get_SchuelerId(index), 1) And pl_ahjg(index, 2) And HalbjahresErgebnis(get_SchuelerId(index), 1) >= 0 Then
-                    ges += HalbjahresErgebnis(get_SchuelerId(index), 1)
+                If Hj_gueltigID(SchuelerId(index), 1) And pl_ahjg(index, 2) And HalbjahresErgebnis(SchuelerId(index), 1) >= 0 Then
+                    ges += HalbjahresErgebnis(SchuelerId(index), 1)
                     znr += 1
                 End If
                 If pl_ahjg(index, 0) And pl_ahj11(index) >= 0 Then
@@ -2030,7 +2030,7 @@ Public Class NG_Hauptliste
     Public ReadOnly Property SchnittAllerHalbjahrebyID(ByVal id As Integer) As Integer
         Get
             If Me.Item(id) Then
-                SchnittAllerHalbjahrebyID = SchnittAllerHalbjahre(get_SchuelerIndex(id))
+                SchnittAllerHalbjahrebyID = SchnittAllerHalbjahre(SchuelerIndex(id))
             Else
                 SchnittAllerHalbjahrebyID = -1
             End If
@@ -2049,7 +2049,7 @@ Public Class NG_Hauptliste
                 If punkte >= 0 And punkte < 16 Then
                     Dim id As Integer
                     For n = 0 To top.top.Schuelerzahl - 1
-                        id = top.top.get_SchuelerSID(n)
+                        id = top.top.SchuelerSID(n)
                         If SchnittAllerHalbjahrebyID(id) = punkte Then AnzahlPunktePr += 1
                     Next
                 End If
@@ -2057,14 +2057,14 @@ Public Class NG_Hauptliste
             If zeile = 1 Then
                 If punkte >= 0 And punkte < 16 Then
                     For n = 0 To AnzSchueler - 1
-                        If Pruefungsergebnis(get_SchuelerId(n)) = punkte Then AnzahlPunktePr += 1
+                        If Pruefungsergebnis(SchuelerId(n)) = punkte Then AnzahlPunktePr += 1
                     Next
                 End If
             End If
             If zeile = 2 Then
                 If punkte >= 0 And punkte < 16 Then
                     For n = 0 To AnzSchueler - 1
-                        If Abschlussergebnis(get_SchuelerId(n)) = punkte Then AnzahlPunktePr += 1
+                        If Abschlussergebnis(SchuelerId(n)) = punkte Then AnzahlPunktePr += 1
                     Next
                 End If
             End If

@@ -295,13 +295,13 @@ Public Class NG_Punkteliste
                 dyntextfeld(62, ll).Height = 24
                 ' Two stored values are not shown as numbers. -0.25 shows as an empty cell and
                 ' -0.75 as "-". Every other value is shown as the number.
-                Select Case li.get_mpunkt(ll, False)
+                Select Case li.mpunkt(ll, False)
                     Case -0.25
                         dyntextfeld(62, ll).Text = ""
                     Case -0.75
                         dyntextfeld(62, ll).Text = "-"
                     Case Else
-                        dyntextfeld(62, ll).Text = li.get_mpunkt(ll, False)
+                        dyntextfeld(62, ll).Text = li.mpunkt(ll, False)
                 End Select
                 dyntextfeld(62, ll).Font = FONT_A11B
                 dyntextfeld(62, ll).TextAlign = HorizontalAlignment.Center
@@ -457,7 +457,7 @@ Public Class NG_Punkteliste
                 dyntext(ll, 1) = DirectCast(ControlObject, Label)
                 dyntext(ll, 1).Width = 170
                 dyntext(ll, 1).Height = 24
-                dyntext(ll, 1).Text = li.get_names(ll)
+                dyntext(ll, 1).Text = li.names(ll)
                 dyntext(ll, 1).Font = FONT_A11B
                 dyntext(ll, 1).BorderStyle = BorderStyle.FixedSingle
                 dyntext(ll, 1).BackColor = AFarben(mw.farbTheme, 2 + mm)
@@ -499,13 +499,13 @@ Public Class NG_Punkteliste
                     dyntextfeld(ll, qq) = DirectCast(ControlObject, TextBox)
                     dyntextfeld(ll, qq).Width = 50
                     dyntextfeld(ll, qq).Height = 24
-                    Select Case li.get_eintrag(ll, qq, False, False)
+                    Select Case li.eintrag(ll, qq, False, False)
                         Case -0.25
                             dyntextfeld(ll, qq).Text = ""
                         Case -0.75
                             dyntextfeld(ll, qq).Text = "-"
                         Case Else
-                            dyntextfeld(ll, qq).Text = li.get_eintrag(ll, qq, False, False)
+                            dyntextfeld(ll, qq).Text = li.eintrag(ll, qq, False, False)
                     End Select
                     dyntextfeld(ll, qq).Font = FONT_A11B
                     dyntextfeld(ll, qq).TextAlign = HorizontalAlignment.Center
@@ -605,7 +605,7 @@ Public Class NG_Punkteliste
                 dyntextfeld(63, qq) = DirectCast(ControlObject, TextBox)
                 dyntextfeld(63, qq).Width = 50
                 dyntextfeld(63, qq).Height = 24
-                dyntextfeld(63, qq).Text = li.get_eintragProzentStr(qq)
+                dyntextfeld(63, qq).Text = li.eintragProzentStr(qq)
                 dyntextfeld(63, qq).Font = FONT_A11B
                 dyntextfeld(63, qq).TextAlign = HorizontalAlignment.Center
                 dyntextfeld(63, qq).BackColor = AFarben(mw.farbTheme, 6)
@@ -943,15 +943,15 @@ Public Class NG_Punkteliste
             'Aufsammeln der Aufgabengewichte
             For ll = 0 To li.aufgaben - 1
                 dyntextfeld(61, ll).Text = li.etitel(ll)
-                dyntextfeld(62, ll).Text = li.get_mpunktStr(ll, False)
+                dyntextfeld(62, ll).Text = li.mpunktStr(ll, False)
             Next ll
             ' The total maximum appears twice: after the task columns, and in column 50 for the
             ' sums beside the names.
-            dyntext(62, 2).Text = li.get_SummeStr(-1)
-            dyntext(62, 50).Text = li.get_SummeStr(-1)
+            dyntext(62, 2).Text = li.SummeStr(-1)
+            dyntext(62, 50).Text = li.SummeStr(-1)
             If (li.zws > 0) Then
                 For aa3 = 0 To li.zws - 1
-                    dyntext(62, aa3 + 10).Text = li.get_ZWSummeStr(-1, aa3)
+                    dyntext(62, aa3 + 10).Text = li.ZWSummeStr(-1, aa3)
                 Next aa3
             End If
         End If
@@ -962,11 +962,11 @@ Public Class NG_Punkteliste
             ' For each point value from 0 to 15, shows the range of raw points that leads to it. A
             ' single value is shown when both ends are equal, and "-" when the maximum is below
             ' the minimum.
-            If (li.get_maxi(ll) >= li.get_mini(ll)) Then
-                If (li.get_maxi(ll) = li.get_mini(ll)) Then
-                    dynblock(ll, 1).Text = li.get_ministr(ll)
+            If (li.maxi(ll) >= li.mini(ll)) Then
+                If (li.maxi(ll) = li.mini(ll)) Then
+                    dynblock(ll, 1).Text = li.ministr(ll)
                 Else
-                    dynblock(ll, 1).Text = li.get_maxistr(ll) + " - " + li.get_ministr(ll)
+                    dynblock(ll, 1).Text = li.maxistr(ll) + " - " + li.ministr(ll)
                 End If
             Else
                 dynblock(ll, 1).Text = "-"
@@ -979,17 +979,17 @@ Public Class NG_Punkteliste
         Dim j, aa3 As Integer
         If fdone Then
             For j = 0 To li.aufgaben - 1
-                dyntextfeld(ll, j).Text = li.get_eintragstr(ll, j, False, False)
+                dyntextfeld(ll, j).Text = li.eintragstr(ll, j, False, False)
             Next j
             ' Sum and result are written twice: after the task columns (columns 2 and 3) and
             ' beside the name (columns 50 and 51).
-            dyntext(ll, 2).Text = li.get_SummeStr(ll)
-            dyntext(ll, 50).Text = li.get_SummeStr(ll)
-            dyntext(ll, 3).Text = li.get_ergebnisStr(ll)
-            dyntext(ll, 51).Text = li.get_ergebnisStr(ll)
+            dyntext(ll, 2).Text = li.SummeStr(ll)
+            dyntext(ll, 50).Text = li.SummeStr(ll)
+            dyntext(ll, 3).Text = li.ergebnisStr(ll)
+            dyntext(ll, 51).Text = li.ergebnisStr(ll)
             If (li.zws > 0) Then
                 For aa3 = 0 To li.zws - 1
-                    dyntext(ll, aa3 + 10).Text = li.get_ZWSummeStr(ll, aa3)
+                    dyntext(ll, aa3 + 10).Text = li.ZWSummeStr(ll, aa3)
                 Next aa3
             End If
         End If
@@ -998,7 +998,7 @@ Public Class NG_Punkteliste
         Dim ll, mm As Integer
         Dim Notenliste(15) As Integer
         For ll = 0 To li.aufgaben - 1
-            dyntextfeld(63, ll).Text = li.get_eintragProzentStr(ll)
+            dyntextfeld(63, ll).Text = li.eintragProzentStr(ll)
         Next ll
         For ll = 0 To li.zws - 1
             dyntext(63, ll + 10).Text = li(ll)
@@ -1012,9 +1012,9 @@ Public Class NG_Punkteliste
         For ll = 0 To li.AnzSchueler - 1
             ' Negative results count as missing and are left out. Any other result indexes
             ' Notenliste directly, so it must lie between 0 and 15.
-            If Not (li.get_ergebnis(ll) < 0) Then
+            If Not (li.ergebnis(ll) < 0) Then
                 anzahl = anzahl + 1
-                Notenliste(li.get_ergebnis(ll)) += 1
+                Notenliste(li.ergebnis(ll)) += 1
             End If
         Next ll
         ' With no results the statistics are blanked, which also avoids dividing by anzahl = 0.
@@ -1052,8 +1052,8 @@ Public Class NG_Punkteliste
         ' The list parses and stores the text, with warnUb deciding whether overwriting is warned
         ' about. The box is then rewritten from the stored value, so it shows what was actually
         ' kept.
-        li.set_mpunktStr(coll, warnUb, dyntextfeld(62, coll).Text)
-        dyntextfeld(62, coll).Text = li.get_mpunktStr(coll, False)
+        li.mpunktStr(coll, warnUb) = dyntextfeld(62, coll).Text
+        dyntextfeld(62, coll).Text = li.mpunktStr(coll, False)
     End Sub
     Private Sub check_top(ByVal coll As Integer)
         ' Columns from 140 up are subtotal titles at zstitel(coll - 140). Only a changed, trimmed
@@ -1074,8 +1074,8 @@ Public Class NG_Punkteliste
     End Sub
     Private Sub check_wert(ByVal zeile As Integer, ByVal spalte As Integer)
         ' Same pattern for a pupil's entry, with warnUp added for the over-points warning.
-        li.set_eintragstr(zeile, spalte, warnUb, warnUp, dyntextfeld(zeile, spalte).Text)
-        dyntextfeld(zeile, spalte).Text = li.get_eintragstr(zeile, spalte, False, False)
+        li.eintragstr(zeile, spalte, warnUb, warnUp) = dyntextfeld(zeile, spalte).Text
+        dyntextfeld(zeile, spalte).Text = li.eintragstr(zeile, spalte, False, False)
     End Sub
     Private Sub DynCtrl_Event(ByVal sender As Object, ByVal e As EventArgs)
         Dim TextBox1 As TextBox = DirectCast(sender, TextBox)
@@ -1141,7 +1141,7 @@ Public Class NG_Punkteliste
     Private Sub MausaufName(ByVal sender As Object, ByVal e As EventArgs)
         Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
         Dim zahl3 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
-        ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl1), li.get_names(zahl1))
+        ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl1), li.names(zahl1))
         If ALP_ZeileEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If ALP_ZeileEinstellenDLG.RadioButton1.Checked Then
                 li.vabstand(zahl1) = -1
@@ -1564,7 +1564,7 @@ tab_aus:
         zahl = cm_zeile
         sp = cm_spalte
 
-        ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl), li.get_names(zahl))
+        ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl), li.names(zahl))
         If ALP_ZeileEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If ALP_ZeileEinstellenDLG.RadioButton1.Checked Then
                 li.vabstand(zahl) = -1

@@ -105,7 +105,7 @@ Partial Public Class NG_TAB_EL
 
             dyntext(lab, 1).Width = 165          ' Spalte Name
             dyntext(lab, 1).Height = 24
-            dyntext(lab, 1).Text = pl.get_names(lab)
+            dyntext(lab, 1).Text = pl.names(lab)
             dyntext(lab, 1).Font = FONT_A11B
             dyntext(lab, 1).BackColor = NG_Farben.AFarben(mw.farbTheme, bg)
             dyntext(lab, 1).BorderStyle = BorderStyle.FixedSingle
@@ -123,10 +123,10 @@ Partial Public Class NG_TAB_EL
             dyntextfeld(lab, 0).Width = 65          'Spalte Punkte
             dyntextfeld(lab, 0).Height = 24
             ' A negative score means no score yet and is shown as an empty field.
-            If pl.get_punktzahl(lab) < 0 Then
+            If pl.punktzahl(lab) < 0 Then
                 dyntextfeld(lab, 0).Text = ""
             Else
-                dyntextfeld(lab, 0).Text = pl.get_punktzahl(lab)
+                dyntextfeld(lab, 0).Text = pl.punktzahl(lab)
             End If
             dyntextfeld(lab, 0).Font = FONT_A11B
             dyntextfeld(lab, 0).TextAlign = HorizontalAlignment.Center
@@ -436,10 +436,10 @@ Partial Public Class NG_TAB_EL
         If Not form_done Then Exit Sub
         ' Reloads all fields from pl, which replaces anything typed but not yet stored.
         For i = 0 To numlines  ' Textfelder mit Inhalt füllen
-            If pl.get_punktzahl(i) < 0 Then
+            If pl.punktzahl(i) < 0 Then
                 dyntextfeld(i, 0).Text = ""
             Else
-                dyntextfeld(i, 0).Text = pl.get_punktzahl(i)
+                dyntextfeld(i, 0).Text = pl.punktzahl(i)
             End If
         Next
         statistik()
@@ -495,29 +495,29 @@ Partial Public Class NG_TAB_EL
         ' After checkwert the text is either an integer from 0 to 15 or empty; empty is stored as
         ' -1.
         If IsNumeric(fen.Text) Then pnum = fen.Text Else pnum = -1
-        If pl.get_punktzahl(line) <> pnum Then
+        If pl.punktzahl(line) <> pnum Then
             ' The question is asked only when a score is already stored and warnings are on.
             ' Entering a first score, or any change with warnings off, is written without asking.
-            If pl.get_punktzahl(line) <> -1 And warn Then
+            If pl.punktzahl(line) <> -1 And warn Then
                 If pnum <> -1 Then '=> wert einsetzten
-                    If MsgBox("Soll die Punktzahl " & pl.get_punktzahl(line) & " durch " & pnum & " ersetzt werden?",
+                    If MsgBox("Soll die Punktzahl " & pl.punktzahl(line) & " durch " & pnum & " ersetzt werden?",
                               MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
-                        pl.set_punktzahl(line, pnum)
+                        pl.punktzahl(line) = pnum
                     Else
                         ' On No the field shows the stored score again and pl stays unchanged.
-                        dyntextfeld(line, 0).Text = pl.get_punktzahl(line)
+                        dyntextfeld(line, 0).Text = pl.punktzahl(line)
                     End If
                 Else 'Leer
-                    If MsgBox("Soll die Punktzahl " & pl.get_punktzahl(line) & " gelöscht werden?",
+                    If MsgBox("Soll die Punktzahl " & pl.punktzahl(line) & " gelöscht werden?",
                               MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
-                        pl.set_punktzahl(line, pnum)
+                        pl.punktzahl(line) = pnum
                     Else
-                        dyntextfeld(line, 0).Text = pl.get_punktzahl(line)
+                        dyntextfeld(line, 0).Text = pl.punktzahl(line)
                     End If
 
                 End If
             Else
-                pl.set_punktzahl(line, pnum)
+                pl.punktzahl(line) = pnum
             End If
         End If
         ' Rewrites every field from pl, so any text not stored in pl is replaced here.

@@ -123,27 +123,27 @@ Public Partial Class NG_TAB_Hauptliste
             Dim x As Integer = CInt(sender.name)
             ' Read before the dialog opens, so the typed text is what gets stored.
             Dim neuerText As String = kopftextfeld(x).Text
-            If pl.get_ma(x) <> kopftextfeld(x).Text Then
+            If pl.ma(x) <> kopftextfeld(x).Text Then
                 ' inhalt carries the old name; choice 2 compares against it.
-                DLG_Aendern1.inhalt = pl.get_ma(x)
+                DLG_Aendern1.inhalt = pl.ma(x)
                 If DLG_Aendern1.ShowDialog = DialogResult.OK Then
-                    pl.set_ma(x, False, neuerText)
+                    pl.ma(x, False) = neuerText
                     Select Case DLG_Aendern1.wahl
                         Case 1
                             For f As Integer = 0 To zeilen - 1
-                                pl.set_mnd(pl.get_SchuelerIndex(dyntext(f, 2).Text), x, pl.get_ma(x))
+                                pl.mnd(pl.SchuelerIndex(dyntext(f, 2).Text), x) = pl.ma(x)
                             Next
                         Case 2
                             For f As Integer = 0 To zeilen - 1
-                                If pl.get_mnd(pl.get_SchuelerIndex(dyntext(f, 2).Text), x) = DLG_Aendern1.inhalt Then
-                                    pl.set_mnd(pl.get_SchuelerIndex(dyntext(f, 2).Text), x, pl.get_ma(x))
+                                If pl.mnd(pl.SchuelerIndex(dyntext(f, 2).Text), x) = DLG_Aendern1.inhalt Then
+                                    pl.mnd(pl.SchuelerIndex(dyntext(f, 2).Text), x) = pl.ma(x)
                                 End If
                             Next
 
                         Case 3
                             For f As Integer = 0 To zeilen - 1
-                                If pl.get_mn(pl.get_SchuelerIndex(dyntext(f, 2).Text), x) = -1 Then
-                                    pl.set_mnd(pl.get_SchuelerIndex(dyntext(f, 2).Text), x, pl.get_ma(x))
+                                If pl.mn(pl.SchuelerIndex(dyntext(f, 2).Text), x) = -1 Then
+                                    pl.mnd(pl.SchuelerIndex(dyntext(f, 2).Text), x) = pl.ma(x)
                                 End If
                             Next
                     End Select
@@ -169,34 +169,34 @@ Public Partial Class NG_TAB_Hauptliste
                 neueGewichtung = CDbl(CDbl(kopftextfeld(x + 14).Text))
 
             Else
-                kopftextfeld(x + 14).Text = pl.get_mg(x)
-                neueGewichtung = pl.get_mg(x)
+                kopftextfeld(x + 14).Text = pl.mg(x)
+                neueGewichtung = pl.mg(x)
             End If
-            If neueGewichtung <> pl.get_mg(x) Then
-                DLG_Aendern1.inhalt = pl.get_mg(x)
+            If neueGewichtung <> pl.mg(x) Then
+                DLG_Aendern1.inhalt = pl.mg(x)
                 If neueGewichtung >= 0 And neueGewichtung <= 10 Then
                     If DLG_Aendern1.ShowDialog = DialogResult.OK Then
-                        pl.set_mg(x, wbag, False, neueGewichtung)
+                        pl.mg(x, wbag, False) = neueGewichtung
                         ' Rows are updated only when the stored header weight differs from the old
                         ' one after set_mg.
-                        If pl.get_mg(x) <> CDbl(DLG_Aendern1.inhalt) Then
+                        If pl.mg(x) <> CDbl(DLG_Aendern1.inhalt) Then
 
                             Select Case DLG_Aendern1.wahl
                                 Case 1
                                     For f As Integer = 0 To zeilen - 1
-                                        pl.set_meg(pl.get_SchuelerIndex(dyntext(f, 2).Text), x, False, pl.get_mg(x))
+                                        pl.meg(pl.SchuelerIndex(dyntext(f, 2).Text), x, False) = pl.mg(x)
                                     Next
                                 Case 2
                                     For f As Integer = 0 To zeilen - 1
-                                        If pl.get_meg(pl.get_SchuelerIndex(dyntext(f, 2).Text), x) = DLG_Aendern1.inhalt Then
-                                            pl.set_meg(pl.get_SchuelerIndex(dyntext(f, 2).Text), x, False, pl.get_mg(x))
+                                        If pl.meg(pl.SchuelerIndex(dyntext(f, 2).Text), x) = DLG_Aendern1.inhalt Then
+                                            pl.meg(pl.SchuelerIndex(dyntext(f, 2).Text), x, False) = pl.mg(x)
                                         End If
                                     Next
 
                                 Case 3 ' noch nicht geprüft
                                     For f As Integer = 0 To zeilen - 1
-                                        If pl.get_mn(pl.get_SchuelerIndex(dyntext(f, 2).Text), x) = -1 Then
-                                            pl.set_meg(pl.get_SchuelerIndex(dyntext(f, 2).Text), x, False, pl.get_mg(x))
+                                        If pl.mn(pl.SchuelerIndex(dyntext(f, 2).Text), x) = -1 Then
+                                            pl.meg(pl.SchuelerIndex(dyntext(f, 2).Text), x, False) = pl.mg(x)
                                         End If
                                     Next
                             End Select
@@ -297,7 +297,7 @@ Public Partial Class NG_TAB_Hauptliste
 
             ' f is the exam index from the box name (0, 1, 3 or 4), the same index fuellen reads
             ' back into this box.
-            pl.set_SaStr(pl.get_SchuelerIndex(sl), f, wbub, SchulaufgabenTextbox.Text)
+            pl.SaStr(pl.SchuelerIndex(sl), f, wbub) = SchulaufgabenTextbox.Text
 
             fuellen(x)
 
@@ -320,7 +320,7 @@ Public Partial Class NG_TAB_Hauptliste
             Dim sl As Integer = CInt(dyntext(x, 2).Text)
 
             ' Takes the pupil id directly, as get_Hj_gueltigID does in fuellen.
-            pl.set_Hj_gueltigID(sl, f, Gueltigkeitsfeld.Checked)
+            pl.Hj_gueltigID(sl, f) = Gueltigkeitsfeld.Checked
             fuellen(x)
             dialog = False
         End If
@@ -477,7 +477,7 @@ Public Partial Class NG_TAB_Hauptliste
             Dim f As Integer = CInt(splitstring(1))
             Dim sl As Integer 'Schuelerindex
             sl = CInt(dyntext(x, 2).Text)
-            pl.set_MnStr(pl.get_SchuelerIndex(sl), f, wbub, SchulaufgabenTextbox.Text)
+            pl.MnStr(pl.SchuelerIndex(sl), f, wbub) = SchulaufgabenTextbox.Text
             fuellen(x)
             dialog = False
 
@@ -593,7 +593,7 @@ Public Partial Class NG_TAB_Hauptliste
             Dim f As Integer = CInt(splitstring(1))
             Dim sl As Integer
             sl = CInt(dyntext(x, 2).Text)
-            pl.set_mnd(pl.get_SchuelerIndex(sl), f, MundAufgabenTextbox.Text)
+            pl.mnd(pl.SchuelerIndex(sl), f) = MundAufgabenTextbox.Text
             fuellen(x)
             dialog = False
 
@@ -673,7 +673,7 @@ Public Partial Class NG_TAB_Hauptliste
 
             ' Non-numeric text is not stored; fuellen(x) then shows the stored weight again.
             If IsNumeric(ModulgewichtungsTextbox.Text) Then
-                pl.set_meg(pl.get_SchuelerIndex(sl), f, wbag, ModulgewichtungsTextbox.Text)
+                pl.meg(pl.SchuelerIndex(sl), f, wbag) = ModulgewichtungsTextbox.Text
             End If
             fuellen(x)
             dialog = False
@@ -744,7 +744,7 @@ Public Partial Class NG_TAB_Hauptliste
         ac = DirectCast(sender, Label)
         SUB_Menu = New ContextMenuStrip
         SUB_Menu.Items.Add("Gewichtung auf 1:1", Nothing, AddressOf Legast)
-        DirectCast(SUB_Menu.Items(0), ToolStripMenuItem).Checked = pl.get_legastID(MenId)
+        DirectCast(SUB_Menu.Items(0), ToolStripMenuItem).Checked = pl.legastID(MenId)
 
         Dim loc As Control
         Dim xx As Integer
@@ -769,7 +769,7 @@ Public Partial Class NG_TAB_Hauptliste
     ''' without asking.
     ''' </summary>
     Private Sub Legast()
-        If Not pl.get_legastID(MenId) And pl.top.Schulaufgabenzahl < 3 Then
+        If Not pl.legastID(MenId) And pl.top.Schulaufgabenzahl < 3 Then
             Dim x As MsgBoxResult
             If pl.top.Schulaufgabenzahl = 0 Then
                 x = MsgBox("Soll bei dem Schüler " & mw.hauptdaten.SchuelerName(MenId) _
@@ -782,12 +782,12 @@ Public Partial Class NG_TAB_Hauptliste
             End If
 
             If x = MsgBoxResult.Yes Then
-                pl.set_legastID(MenId, True)
+                pl.legastID(MenId) = True
                 fuellen()
             End If
 
         Else
-            pl.set_legastID(MenId, Not pl.get_legastID(MenId))
+            pl.legastID(MenId) = Not pl.legastID(MenId)
             fuellen()
         End If
 
@@ -806,21 +806,21 @@ Public Partial Class NG_TAB_Hauptliste
             ' SA is the pupil id from column 2, passed straight to the getters.
             SA = CInt(dyntext(zeile, 2).Text)
 
-            dyntext(zeile, 3).Text = pl.get_SchnittSonstStr(SA, 0)
-            dyntext(zeile, 6).Text = pl.get_SchnittSonstStr(SA, 1)
+            dyntext(zeile, 3).Text = pl.SchnittSonstStr(SA, 0)
+            dyntext(zeile, 6).Text = pl.SchnittSonstStr(SA, 1)
 
-            dyntext(zeile, 4).Text = pl.get_SchnittHalbjahrStr(SA, 0)
-            dyntext(zeile, 7).Text = pl.get_SchnittHalbjahrStr(SA, 1)
-            dyntext(zeile, 5).Text = pl.get_HalbjahresErgebnisStr(SA, 0)
-            dyntext(zeile, 8).Text = pl.get_HalbjahresErgebnisStr(SA, 1)
-            dyntext(zeile, 9).Text = pl.get_JahresErgebnisStr(SA)
+            dyntext(zeile, 4).Text = pl.SchnittHalbjahrStr(SA, 0)
+            dyntext(zeile, 7).Text = pl.SchnittHalbjahrStr(SA, 1)
+            dyntext(zeile, 5).Text = pl.HalbjahresErgebnisStr(SA, 0)
+            dyntext(zeile, 8).Text = pl.HalbjahresErgebnisStr(SA, 1)
+            dyntext(zeile, 9).Text = pl.JahresErgebnisStr(SA)
 
-            If pl.get_SchnittHalbjahr(SA, 0) >= 0 Then
-                If pl.get_SchnittHalbjahr(SA, 0) >= 3.5 Then
+            If pl.SchnittHalbjahr(SA, 0) >= 0 Then
+                If pl.SchnittHalbjahr(SA, 0) >= 3.5 Then
 
                     dyntext(zeile, 4).ForeColor = Color.Black
                     dyntext(zeile, 5).ForeColor = Color.Black
-                ElseIf pl.get_SchnittHalbjahr(SA, 0) >= 1 Then
+                ElseIf pl.SchnittHalbjahr(SA, 0) >= 1 Then
 
                     dyntext(zeile, 4).ForeColor = Color.OrangeRed
                     dyntext(zeile, 5).ForeColor = Color.OrangeRed
@@ -830,11 +830,11 @@ Public Partial Class NG_TAB_Hauptliste
                     dyntext(zeile, 5).ForeColor = Color.Red
                 End If
             End If
-            If pl.get_SchnittHalbjahr(SA, 1) >= 0 Then
-                If pl.get_SchnittHalbjahr(SA, 1) >= 3.5 Then
+            If pl.SchnittHalbjahr(SA, 1) >= 0 Then
+                If pl.SchnittHalbjahr(SA, 1) >= 3.5 Then
                     dyntext(zeile, 7).ForeColor = Color.Black
                     dyntext(zeile, 8).ForeColor = Color.Black
-                ElseIf pl.get_SchnittHalbjahr(SA, 1) >= 1 Then
+                ElseIf pl.SchnittHalbjahr(SA, 1) >= 1 Then
                     dyntext(zeile, 7).ForeColor = Color.OrangeRed
                     dyntext(zeile, 8).ForeColor = Color.OrangeRed
                 Else
@@ -844,10 +844,10 @@ Public Partial Class NG_TAB_Hauptliste
             End If
 
 
-            If pl.get_JahresErgebnis(SA) >= 0 Then
-                If pl.get_JahresErgebnis(SA) >= 3.5 Then
+            If pl.JahresErgebnis(SA) >= 0 Then
+                If pl.JahresErgebnis(SA) >= 3.5 Then
                     dyntext(zeile, 9).ForeColor = Color.Black
-                ElseIf pl.get_JahresErgebnis(SA) >= 1 Then
+                ElseIf pl.JahresErgebnis(SA) >= 1 Then
                     dyntext(zeile, 9).ForeColor = Color.OrangeRed
                 Else
                     dyntext(zeile, 9).ForeColor = Color.Red
@@ -860,7 +860,7 @@ Public Partial Class NG_TAB_Hauptliste
 
     ''' <summary>
     ''' Reloads one row from pl. y is the pupil id: the per-index getters receive
-    ''' get_SchuelerIndex(y), while get_Hj_gueltigID and get_legastID receive y itself.
+    ''' SchuelerIndex(y), while Hj_gueltigID and legastID receive y itself.
     ''' </summary>
     Private Sub fuellen(ByVal zeile As Integer)
         Dim x As Integer
@@ -869,26 +869,26 @@ Public Partial Class NG_TAB_Hauptliste
         ' Exam boxes are written only for exams that exist: boxes 0 and 2 from one exam on, boxes
         ' 1 and 3 from three.
         If pl.top.Schulaufgabenzahl > 0 Then
-            dyntextfeld(zeile, 0).Text = pl.get_SaStr(pl.get_SchuelerIndex(y), 0)
-            dyntextfeld(zeile, 2).Text = pl.get_SaStr(pl.get_SchuelerIndex(y), 3)
+            dyntextfeld(zeile, 0).Text = pl.SaStr(pl.SchuelerIndex(y), 0)
+            dyntextfeld(zeile, 2).Text = pl.SaStr(pl.SchuelerIndex(y), 3)
         End If
 
         If pl.top.Schulaufgabenzahl > 2 Then
-            dyntextfeld(zeile, 1).Text = pl.get_SaStr(pl.get_SchuelerIndex(y), 1)
-            dyntextfeld(zeile, 3).Text = pl.get_SaStr(pl.get_SchuelerIndex(y), 4)
+            dyntextfeld(zeile, 1).Text = pl.SaStr(pl.SchuelerIndex(y), 1)
+            dyntextfeld(zeile, 3).Text = pl.SaStr(pl.SchuelerIndex(y), 4)
         End If
 
-        gueltigFeld(zeile, 0).Checked = pl.get_Hj_gueltigID(y, 0)
-        gueltigFeld(zeile, 1).Checked = pl.get_Hj_gueltigID(y, 1)
+        gueltigFeld(zeile, 0).Checked = pl.Hj_gueltigID(y, 0)
+        gueltigFeld(zeile, 1).Checked = pl.Hj_gueltigID(y, 1)
 
         For x = 0 To 13
-            dyntextfeld(zeile, 32 + x).Text = pl.get_MnStr(pl.get_SchuelerIndex(y), x)
-            dyntextfeld(zeile, 18 + x).Text = CStr(pl.get_meg(pl.get_SchuelerIndex(y), x))
-            dyntextfeld(zeile, 4 + x).Text = pl.get_mnd(pl.get_SchuelerIndex(y), x)
+            dyntextfeld(zeile, 32 + x).Text = pl.MnStr(pl.SchuelerIndex(y), x)
+            dyntextfeld(zeile, 18 + x).Text = CStr(pl.meg(pl.SchuelerIndex(y), x))
+            dyntextfeld(zeile, 4 + x).Text = pl.mnd(pl.SchuelerIndex(y), x)
         Next
         ' PeachPuff marks pupils with forced 1:1 weighting. Otherwise the result labels take back
         ' column 0's background.
-        If pl.get_legastID(y) = True Then
+        If pl.legastID(y) = True Then
             dyntext(zeile, 4).BackColor = Color.PeachPuff
             dyntext(zeile, 5).BackColor = Color.PeachPuff
 
@@ -1033,7 +1033,7 @@ Public Partial Class NG_TAB_Hauptliste
         pl.SchuelerSync()
 
         For i = 0 To pl.AnzSchueler - 1
-            schuelerSort(i) = pl.get_SchuelerId(i)
+            schuelerSort(i) = pl.SchuelerId(i)
         Next
 
 
@@ -1176,9 +1176,9 @@ Public Partial Class NG_TAB_Hauptliste
         Dim m As Integer
         For l = 0 To 2
             For m = 0 To 15
-                statext(l + 1, m + 1).Text = pl.get_AnzahlPunkteStr(m, l)
+                statext(l + 1, m + 1).Text = pl.AnzahlPunkteStr(m, l)
             Next
-            statext(l + 1, 17).Text = "Schnitt:" & pl.get_NotenSchnittStr(l) & " (" & pl.get_PunkteSchnittStr(l) & " Punkte)"
+            statext(l + 1, 17).Text = "Schnitt:" & pl.NotenSchnittStr(l) & " (" & pl.PunkteSchnittStr(l) & " Punkte)"
         Next
 
     End Sub

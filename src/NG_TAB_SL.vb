@@ -127,7 +127,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 Me.dyntextfeld(61, az) = CType(Me.ControlObject, TextBox)
                 Me.dyntextfeld(61, az).Width = 40
                 Me.dyntextfeld(61, az).Height = 19
-                Me.dyntextfeld(61, az).Text = li.get_tgewicht(az, True)
+                Me.dyntextfeld(61, az).Text = li.tgewicht(az, True)
                 Me.dyntextfeld(61, az).Font = Fonts_global.FONT_A08N
                 Me.dyntextfeld(61, az).TextAlign = HorizontalAlignment.Center
                 Me.dyntextfeld(61, az).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
@@ -144,7 +144,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 Me.dyntextfeld(62, az) = CType(Me.ControlObject, TextBox)
                 Me.dyntextfeld(62, az).Width = 40
                 Me.dyntextfeld(62, az).Height = 19
-                Me.dyntextfeld(62, az).Text = li.get_teiltitel(az)
+                Me.dyntextfeld(62, az).Text = li.teiltitel(az)
                 Me.dyntextfeld(62, az).Font = Fonts_global.FONT_A08N
                 Me.dyntextfeld(62, az).TextAlign = HorizontalAlignment.Center
                 Me.dyntextfeld(62, az).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
@@ -198,7 +198,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 Me.dyntext(sp, 1) = CType(Me.ControlObject, Label)
                 Me.dyntext(sp, 1).Width = 181
                 Me.dyntext(sp, 1).Height = 20
-                Me.dyntext(sp, 1).Text = li.get_names(sp)
+                Me.dyntext(sp, 1).Text = li.names(sp)
                 Me.dyntext(sp, 1).Font = Fonts_global.FONT_A08N
                 Me.dyntext(sp, 1).BorderStyle = BorderStyle.FixedSingle
                 Me.dyntext(sp, 1).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
@@ -212,7 +212,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     Me.dyntextfeld(sp, az) = CType(Me.ControlObject, TextBox)
                     Me.dyntextfeld(sp, az).Width = 40
                     Me.dyntextfeld(sp, az).Height = 19
-                    Me.dyntextfeld(sp, az).Text = li.get_eintragstr(sp, az, True)
+                    Me.dyntextfeld(sp, az).Text = li.eintragstr(sp, az, True)
                     Me.dyntextfeld(sp, az).Font = Fonts_global.FONT_A08N
                     Me.dyntextfeld(sp, az).TextAlign = HorizontalAlignment.Center
                     Me.dyntextfeld(sp, az).BackColor = NG_Farben.AFarben(mw.farbTheme, ik)
@@ -232,7 +232,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 Me.dyntext(sp, 2) = CType(Me.ControlObject, Label)
                 Me.dyntext(sp, 2).Width = 41
                 Me.dyntext(sp, 2).Height = 20
-                Me.dyntext(sp, 2).Text = li.get_ergebnisStr(sp)
+                Me.dyntext(sp, 2).Text = li.ergebnisStr(sp)
                 Me.dyntext(sp, 2).Font = Fonts_global.FONT_A08N
                 Me.dyntext(sp, 2).TextAlign = ContentAlignment.TopCenter
                 Me.dyntext(sp, 2).BorderStyle = BorderStyle.FixedSingle
@@ -245,7 +245,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 Me.dyntext(sp, 3) = CType(Me.ControlObject, Label)
                 Me.dyntext(sp, 3).Width = 41
                 Me.dyntext(sp, 3).Height = 20
-                Me.dyntext(sp, 3).Text = Me.li.get_DergebnisStr(sp)
+                Me.dyntext(sp, 3).Text = Me.li.DergebnisStr(sp)
                 Me.dyntext(sp, 3).Font = Fonts_global.FONT_A08N
                 Me.dyntext(sp, 3).TextAlign = ContentAlignment.TopCenter
                 Me.dyntext(sp, 3).BorderStyle = BorderStyle.FixedSingle
@@ -323,7 +323,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             ' centred on x = 123 + 40 * sp.
             For sp = 0 To 15
                 e.Graphics.DrawString(CStr(15 - sp), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(123.0!) - e.Graphics.MeasureString(CStr(15 - sp), Fonts_global.FONT_A08N).Width / 2.0!) + (40 * sp)), 3.0!)
-                e.Graphics.DrawString(Me.li.get_anzpunktstr(15 - sp), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(123.0!) - e.Graphics.MeasureString(Me.li.get_anzpunktstr(15 - sp), Fonts_global.FONT_A08N).Width / 2.0!) + (40 * sp)), 21.0!)
+                e.Graphics.DrawString(Me.li.anzpunktstr(15 - sp), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(123.0!) - e.Graphics.MeasureString(Me.li.anzpunktstr(15 - sp), Fonts_global.FONT_A08N).Width / 2.0!) + (40 * sp)), 21.0!)
             Next
             e.Graphics.DrawString(Me.li.prozent56str, Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(663.0!) - e.Graphics.MeasureString(Me.li.prozent56str, Fonts_global.FONT_A08N).Width / 2.0!)), 41.0!)
             e.Graphics.DrawLine(New Pen(Color.Black), 230, 45, 230, 140)
@@ -332,8 +332,8 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             ' are scaled so that a count of ma is 90 pixels above the baseline at y 140.
             Dim ma As Integer = 0
             For sp = 1 To 6
-                If Me.li.get_anznote(sp) > ma Then
-                    ma = Me.li.get_anznote(sp)
+                If Me.li.anznote(sp) > ma Then
+                    ma = Me.li.anznote(sp)
                 End If
             Next
             ' With no entries ma stays 0, and the chart is skipped, which also avoids dividing by
@@ -343,37 +343,37 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 ' 1 from 13, 14, 15; grade 2 from 10 to 12; grade 3 from 7 to 9; grade 4 from 4 to
                 ' 6; grade 5 from 1 to 3; grade 6 from 0 alone. For example, ma = 6 and two
                 ' entries with 13 points give a 30 pixel red block with its top at y 110.
-                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 235, CInt(140 - (Me.li.get_anzpunkt(13) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(13) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 235, CInt(140 - (Me.li.anzpunkt(13) * 90) / ma), 20, CInt(((Me.li.anzpunkt(13) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 235, CInt(140 - ((Me.li.get_anzpunkt(14) + Me.li.get_anzpunkt(13)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(14) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 235, CInt(140 - ((Me.li.anzpunkt(14) + Me.li.anzpunkt(13)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(14) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 235, CInt(140 - ((Me.li.get_anzpunkt(15) + Me.li.get_anzpunkt(14) + Me.li.get_anzpunkt(13)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(15) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 235, CInt(140 - ((Me.li.anzpunkt(15) + Me.li.anzpunkt(14) + Me.li.anzpunkt(13)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(15) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 265, CInt(140 - (Me.li.get_anzpunkt(10) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(10) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 265, CInt(140 - (Me.li.anzpunkt(10) * 90) / ma), 20, CInt(((Me.li.anzpunkt(10) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 265, CInt(140 - ((Me.li.get_anzpunkt(10) + Me.li.get_anzpunkt(11)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(11) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 265, CInt(140 - ((Me.li.anzpunkt(10) + Me.li.anzpunkt(11)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(11) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 265, CInt(140 - ((Me.li.get_anzpunkt(10) + Me.li.get_anzpunkt(11) + Me.li.get_anzpunkt(12)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(12) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 265, CInt(140 - ((Me.li.anzpunkt(10) + Me.li.anzpunkt(11) + Me.li.anzpunkt(12)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(12) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 295, CInt(140 - (Me.li.get_anzpunkt(7) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(7) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 295, CInt(140 - (Me.li.anzpunkt(7) * 90) / ma), 20, CInt(((Me.li.anzpunkt(7) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 295, CInt(140 - ((Me.li.get_anzpunkt(7) + Me.li.get_anzpunkt(8)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(8) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 295, CInt(140 - ((Me.li.anzpunkt(7) + Me.li.anzpunkt(8)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(8) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 295, CInt(140 - ((Me.li.get_anzpunkt(7) + Me.li.get_anzpunkt(8) + Me.li.get_anzpunkt(9)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(9) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 295, CInt(140 - ((Me.li.anzpunkt(7) + Me.li.anzpunkt(8) + Me.li.anzpunkt(9)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(9) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 325, CInt(140 - (Me.li.get_anzpunkt(4) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(4) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 325, CInt(140 - (Me.li.anzpunkt(4) * 90) / ma), 20, CInt(((Me.li.anzpunkt(4) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 325, CInt(140 - ((Me.li.get_anzpunkt(4) + Me.li.get_anzpunkt(5)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(5) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 325, CInt(140 - ((Me.li.anzpunkt(4) + Me.li.anzpunkt(5)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(5) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 325, CInt(140 - ((Me.li.get_anzpunkt(4) + Me.li.get_anzpunkt(5) + Me.li.get_anzpunkt(6)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(6) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 325, CInt(140 - ((Me.li.anzpunkt(4) + Me.li.anzpunkt(5) + Me.li.anzpunkt(6)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(6) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 355, CInt(140 - (Me.li.get_anzpunkt(1) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(1) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 355, CInt(140 - (Me.li.anzpunkt(1) * 90) / ma), 20, CInt(((Me.li.anzpunkt(1) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 355, CInt(140 - ((Me.li.get_anzpunkt(1) + Me.li.get_anzpunkt(2)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(2) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Orange), 355, CInt(140 - ((Me.li.anzpunkt(1) + Me.li.anzpunkt(2)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(2) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 355, CInt(140 - ((Me.li.get_anzpunkt(1) + Me.li.get_anzpunkt(2) + Me.li.get_anzpunkt(3)) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(3) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Yellow), 355, CInt(140 - ((Me.li.anzpunkt(1) + Me.li.anzpunkt(2) + Me.li.anzpunkt(3)) * 90) / ma), 20, CInt(((Me.li.anzpunkt(3) * 90) / ma)))
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 385, CInt(140 - (Me.li.get_anzpunkt(0) * 90) / ma), 20, CInt(((Me.li.get_anzpunkt(0) * 90) / ma)))
+                e.Graphics.FillRectangle(New SolidBrush(Color.Red), 385, CInt(140 - (Me.li.anzpunkt(0) * 90) / ma), 20, CInt(((Me.li.anzpunkt(0) * 90) / ma)))
                 e.Graphics.DrawString("1", Fonts_global.FONT_A08N, Brushes.Black, 240.0!, 142.0!)
                 e.Graphics.DrawString("2", Fonts_global.FONT_A08N, Brushes.Black, 270.0!, 142.0!)
                 e.Graphics.DrawString("3", Fonts_global.FONT_A08N, Brushes.Black, 300.0!, 142.0!)
@@ -437,8 +437,8 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     Private Sub aktualisieren()
         If Me.ev = False Then
             For sp As Integer = 0 To li.steile - 1
-                Me.dyntextfeld(61, sp).Text = Me.li.get_tgewicht(sp, True)
-                Me.dyntextfeld(62, sp).Text = Me.li.get_teiltitel(sp)
+                Me.dyntextfeld(61, sp).Text = Me.li.tgewicht(sp, True)
+                Me.dyntextfeld(62, sp).Text = Me.li.teiltitel(sp)
             Next
             For z As Integer = 0 To li.AnzSchueler - 1
                 Me.calcLine(z)
@@ -452,10 +452,10 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     ''' </summary>
     Private Sub calcLine(z As Integer)
         For sp As Integer = 0 To li.steile - 1
-            Me.dyntextfeld(z, sp).Text = Me.li.get_eintragstr(z, sp, True)
+            Me.dyntextfeld(z, sp).Text = Me.li.eintragstr(z, sp, True)
         Next
-        Me.dyntext(z, 2).Text = Me.li.get_ergebnisStr(z)
-        Me.dyntext(z, 3).Text = Me.li.get_DergebnisStr(z)
+        Me.dyntext(z, 2).Text = Me.li.ergebnisStr(z)
+        Me.dyntext(z, 3).Text = Me.li.DergebnisStr(z)
     End Sub
     ''' <summary>
     ''' Runs on Leave. ev blocks re-entry and stops aktualisieren (also triggered from ActivateTab
@@ -473,9 +473,9 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     ' A non-numeric weight is ignored, and the box falls back to the stored
                     ' weight. warnGe is passed through to the list.
                     If IsNumeric(dyntextfeld(doit, lope).Text) = True Then
-                        Me.li.set_tgewicht(lope, warnGe, CDbl(Me.dyntextfeld(doit, lope).Text))
+                        Me.li.tgewicht(lope, warnGe) = CDbl(Me.dyntextfeld(doit, lope).Text)
                     End If
-                    dyntextfeld(doit, lope).Text = li.get_tgewicht(lope, True)
+                    dyntextfeld(doit, lope).Text = li.tgewicht(lope, True)
                     ' ev must be cleared before aktualisieren, which does nothing while ev is
                     ' True; otherwise the other rows would not show the new averages.
                     ev = False
@@ -484,15 +484,15 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     ' The title is written, and the change flag set, only when the text differs
                     ' from the stored title, so merely leaving the box does not mark the file as
                     ' changed.
-                    If dyntextfeld(doit, lope).Text <> Me.li.get_teiltitel(lope) Then
-                        Me.li.set_teiltitel(lope, dyntextfeld(doit, lope).Text)
+                    If dyntextfeld(doit, lope).Text <> Me.li.teiltitel(lope) Then
+                        Me.li.teiltitel(lope) = dyntextfeld(doit, lope).Text
                         mw.ischanged = True
                     End If
-                    dyntextfeld(doit, lope).Text = Me.li.get_teiltitel(lope)
+                    dyntextfeld(doit, lope).Text = Me.li.teiltitel(lope)
                 Case 0 To 60
                     ' The typed text goes to the list unchecked, together with warnUb. calcLine
                     ' then shows whatever the list accepted.
-                    Me.li.set_eintragstr(doit, lope, warnUb, dyntextfeld(doit, lope).Text)
+                    Me.li.eintragstr(doit, lope, warnUb) = dyntextfeld(doit, lope).Text
                     calcLine(doit)
                     stat.Refresh()
             End Select

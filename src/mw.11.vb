@@ -169,7 +169,7 @@ Partial Public Class mw
                     ' means they are already on this page. If they do not fit, p_lz is cleared and
                     ' the page ends, so the next page starts with them.
                     If (za > 0) And (p_lz = 0) Then
-                        xa = prn.get_zs_spalten(za - 1, za - 1)
+                        xa = prn.zs_spalten(za - 1, za - 1)
 
                         If h < xr + xa * 40 * prn.printmult Then
 
@@ -181,7 +181,7 @@ Partial Public Class mw
                         For i = 0 To prn.zws - 1
                             If prn.zspos(i) = za - 1 Then
                                 printblock(e, xr, al, 40 * prn.printmult, 15 * prn.printmult, prn.zstitel(i), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
-                                printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_ZWSummeStr(-1, i), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                                printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.ZWSummeStr(-1, i), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                                 xr = xr + 40 * prn.printmult
                             End If
                         Next i
@@ -202,14 +202,14 @@ Partial Public Class mw
                         ' wide.
                         If za = (p_la + 1) Then
                             printblock(e, xr, al, 40 * prn.printmult, 15 * prn.printmult, prn.etitel(za), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
-                            printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_mpunktStr(za, False), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                            printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.mpunktStr(za, False), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                             xr = xr + 40 * prn.printmult
                             p_lz = 0
                         Else
                             If (h < xr + 40 * prn.printmult + prn.habstand(za)) Then Exit Do
                             xr = xr + prn.habstand(za)
                             printblock(e, xr, al, 40 * prn.printmult, 15 * prn.printmult, prn.etitel(za), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
-                            printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_mpunktStr(za, False), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                            printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.mpunktStr(za, False), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                             xr = xr + 40 * prn.printmult
                             p_lz = 0
                         End If
@@ -219,7 +219,7 @@ Partial Public Class mw
                             Exit Do
                         Else
                             printblock(e, xr, al, 40 * prn.printmult, 15 * prn.printmult, prn.etitel(za), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
-                            printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_mpunktStr(za, False), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                            printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.mpunktStr(za, False), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                             xr = xr + 40 * prn.printmult
                             p_lz = 0
                         End If
@@ -231,7 +231,7 @@ Partial Public Class mw
                 ' more width. They appear only on the page where the task columns end.
                 If (za >= prn.aufgaben) AndAlso (h > xr + y * prn.printmult) Then
                     printblock(e, xr, al, 50 * prn.printmult, 15 * prn.printmult, "Summe", NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
-                    printblock(e, xr, al + 15 * prn.printmult, 50 * prn.printmult, 15 * prn.printmult, prn.get_SummeStr(-1), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                    printblock(e, xr, al + 15 * prn.printmult, 50 * prn.printmult, 15 * prn.printmult, prn.SummeStr(-1), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                     xr = xr + 50 * prn.printmult
                     printblock(e, xr, al, 40 * prn.printmult, 15 * prn.printmult, "Punkte", NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                     printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, "", NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 0, prfont, NG_Farben.FuellFarben(farbTheme, 5))
@@ -273,12 +273,12 @@ Partial Public Class mw
                         xr = 0
                         printblock(e, xr, al + 15 * prn.printmult, 20 * prn.printmult, 15 * prn.printmult, p_lu + 1, fb2, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                         xr = xr + 20 * prn.printmult
-                        printblock(e, xr, al + 15 * prn.printmult, 160 * prn.printmult, 15 * prn.printmult, prn.get_names(p_lu), fb2, NG_Farben.AFarben(farbTheme, 5), 0, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                        printblock(e, xr, al + 15 * prn.printmult, 160 * prn.printmult, 15 * prn.printmult, prn.names(p_lu), fb2, NG_Farben.AFarben(farbTheme, 5), 0, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                         xr = xr + 160 * prn.printmult
                         p_lz = akteller
                         Do While za <= prn.aufgaben
                             If (za > 0) And (p_lz = 0) Then
-                                xa = prn.get_zs_spalten(za - 1, za - 1)
+                                xa = prn.zs_spalten(za - 1, za - 1)
 
                                 If h < xr + xa * 40 * prn.printmult Then
                                     p_lz = 0
@@ -287,7 +287,7 @@ Partial Public Class mw
                                 For i = 0 To prn.zws - 1
                                     If prn.zspos(i) = za - 1 Then
 
-                                        printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_ZWSummeStr(p_lu, i), fb2, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                                        printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.ZWSummeStr(p_lu, i), fb2, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                                         xr = xr + 40 * prn.printmult
                                     End If
                                 Next i
@@ -299,13 +299,13 @@ Partial Public Class mw
                             End If
                             If prn.habstand(za) >= 0 Then
                                 If za = (p_la + 1) Then
-                                    printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_eintragstr(p_lu, za, False, False), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                                    printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.eintragstr(p_lu, za, False, False), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                                     xr = xr + 40 * prn.printmult
                                     p_lz = 0
                                 Else
                                     If (h < xr + 40 * prn.printmult + prn.habstand(za)) Then Exit Do
                                     xr = xr + prn.habstand(za)
-                                    printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_eintragstr(p_lu, za, False, False), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                                    printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.eintragstr(p_lu, za, False, False), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                                     xr = xr + 40 * prn.printmult
                                     p_lz = 0
                                 End If
@@ -314,7 +314,7 @@ Partial Public Class mw
                                 If za <> (p_la + 1) Then
                                     Exit Do
                                 Else
-                                    printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_eintragstr(p_lu, za, False, False), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                                    printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.eintragstr(p_lu, za, False, False), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                                     xr = xr + 40 * prn.printmult
                                     p_lz = 0
                                 End If
@@ -328,9 +328,9 @@ Partial Public Class mw
                         ' students or with the next columns for the same students.
                         If (za >= prn.aufgaben) AndAlso (h > xr + y * prn.printmult) Then
                             ganzelinie = True
-                            printblock(e, xr, al + 15 * prn.printmult, 50 * prn.printmult, 15 * prn.printmult, prn.get_SummeStr(p_lu), fb2, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                            printblock(e, xr, al + 15 * prn.printmult, 50 * prn.printmult, 15 * prn.printmult, prn.SummeStr(p_lu), fb2, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                             xr = xr + 50 * prn.printmult
-                            printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.get_ergebnisStr(p_lu), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
+                            printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.ergebnisStr(p_lu), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                             xr = xr + 40 * prn.printmult
                         End If
                         al = al + 15 * prn.printmult
@@ -369,22 +369,22 @@ Partial Public Class mw
                     e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left + 60 + i * 35, top + al + 15, 35, 15)
                     e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left + 60 + i * 35, top + al + 30, 35, 15)
                     e.Graphics.DrawString(15 - i, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 77 + i * 35 - e.Graphics.MeasureString(15 - i, FONT_A08B).Width / 2, top + al + 1)
-                    If prn.get_mini(15 - i) < prn.get_maxi(15 - i) Then
-                        xmstr = prn.get_maxistr(15 - i) & " - " & prn.get_ministr(15 - i)
+                    If prn.mini(15 - i) < prn.maxi(15 - i) Then
+                        xmstr = prn.maxistr(15 - i) & " - " & prn.ministr(15 - i)
                     Else
-                        xmstr = prn.get_maxistr(15 - i)
+                        xmstr = prn.maxistr(15 - i)
                     End If
                     ' With half BEs and no rounding up, only the lower bound is shown, in the
                     ' larger font. Otherwise a "max - min" range may appear, so the small font is
                     ' used to fit the 35-unit box.
                     If (Not prn.aufr) And (prn.halbeBE) Then
-                        xmstr = prn.get_ministr(15 - i)
+                        xmstr = prn.ministr(15 - i)
                         e.Graphics.DrawString(xmstr, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 77 + i * 35 - e.Graphics.MeasureString(xmstr, FONT_A08B).Width / 2, top + al + 19)
                     Else
                         e.Graphics.DrawString(xmstr, FONT_A06B, NG_Farben.FuellFarben(farbTheme, 5), left + 77 + i * 35 - e.Graphics.MeasureString(xmstr, FONT_A06B).Width / 2, top + al + 16)
                     End If
-                    e.Graphics.DrawString(prn.get_anzpunktstr(15 - i), FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 77 + i * 35 - e.Graphics.MeasureString(prn.get_anzpunktstr(15 - i), FONT_A08B).Width / 2, top + al + 31)
-                    Punkte(15 - i) = prn.get_anzpunkt(15 - i)
+                    e.Graphics.DrawString(prn.anzpunktstr(15 - i), FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 77 + i * 35 - e.Graphics.MeasureString(prn.anzpunktstr(15 - i), FONT_A08B).Width / 2, top + al + 31)
+                    Punkte(15 - i) = prn.anzpunkt(15 - i)
 
                 Next i
                 e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left, top + al + 45, 80, 90)

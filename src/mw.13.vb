@@ -262,12 +262,12 @@ Partial Public Class mw
         ' Each grade band sums the counts of its three point values, so grade 1 is 15, 14 and 13
         ' points down to grade 5 at 3, 2 and 1. Index 0 of the array is never used, and grade 6
         ' holds only the count for 0 points.
-        punktgrenzen(1) = ngul.get_anzpunkt(15) + ngul.get_anzpunkt(14) + ngul.get_anzpunkt(13)
-        punktgrenzen(2) = ngul.get_anzpunkt(12) + ngul.get_anzpunkt(11) + ngul.get_anzpunkt(10)
-        punktgrenzen(3) = ngul.get_anzpunkt(9) + ngul.get_anzpunkt(8) + ngul.get_anzpunkt(7)
-        punktgrenzen(4) = ngul.get_anzpunkt(6) + ngul.get_anzpunkt(5) + ngul.get_anzpunkt(4)
-        punktgrenzen(5) = ngul.get_anzpunkt(3) + ngul.get_anzpunkt(2) + ngul.get_anzpunkt(1)
-        punktgrenzen(6) = ngul.get_anzpunkt(0)
+        punktgrenzen(1) = ngul.anzpunkt(15) + ngul.anzpunkt(14) + ngul.anzpunkt(13)
+        punktgrenzen(2) = ngul.anzpunkt(12) + ngul.anzpunkt(11) + ngul.anzpunkt(10)
+        punktgrenzen(3) = ngul.anzpunkt(9) + ngul.anzpunkt(8) + ngul.anzpunkt(7)
+        punktgrenzen(4) = ngul.anzpunkt(6) + ngul.anzpunkt(5) + ngul.anzpunkt(4)
+        punktgrenzen(5) = ngul.anzpunkt(3) + ngul.anzpunkt(2) + ngul.anzpunkt(1)
+        punktgrenzen(6) = ngul.anzpunkt(0)
         ' Students without a mark in any point value count as missing. For example, 28 students
         ' with 25 marks give 3. A negative result is printed unchanged.
         Dim fehlend As Integer = nggr.Schuelerzahl - (punktgrenzen(1) + punktgrenzen(2) + punktgrenzen(3) + punktgrenzen(4) + punktgrenzen(5) + punktgrenzen(6))
@@ -308,7 +308,7 @@ Partial Public Class mw
             w = e.Graphics.MeasureString(s, FONT_A08B).Width
             e.Graphics.DrawString(s, FONT_A08B, Brushes.Black, x_start + 155 - (w / 2), y_start + 373 + (i * 20))
 
-            s = ngul.get_anzpunktstr(15 - i)
+            s = ngul.anzpunktstr(15 - i)
             w = e.Graphics.MeasureString(s, FONT_A08B).Width
             ' Centred at 268, in the right half (245 to 290) of the count column.
             e.Graphics.DrawString(s, FONT_A08B, Brushes.Black, x_start + 268 - (w / 2), y_start + 373 + (i * 20))

@@ -77,9 +77,9 @@ Partial Class mw
             e.Graphics.DrawString("Teil", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 197 - e.Graphics.MeasureString("Teil", Fonts_global.FONT_A08B).Width, k + 67)
             For i = 0 To ngsl.steile - 1
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 200 + i * 40, k + 45, 40, 20)
-                e.Graphics.DrawString(ngsl.get_tgewicht(i, True), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + i * 40 - e.Graphics.MeasureString(ngsl.get_tgewicht(i, True), Fonts_global.FONT_A08B).Width / 2, k + 47)
+                e.Graphics.DrawString(ngsl.tgewicht(i, True), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + i * 40 - e.Graphics.MeasureString(ngsl.tgewicht(i, True), Fonts_global.FONT_A08B).Width / 2, k + 47)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 200 + i * 40, k + 65, 40, 20)
-                e.Graphics.DrawString(ngsl.get_teiltitel(i), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + i * 40 - e.Graphics.MeasureString(ngsl.get_teiltitel(i), Fonts_global.FONT_A08B).Width / 2, k + 67)
+                e.Graphics.DrawString(ngsl.teiltitel(i), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + i * 40 - e.Graphics.MeasureString(ngsl.teiltitel(i), Fonts_global.FONT_A08B).Width / 2, k + 67)
             Next
             'Drucke Ergebnisse
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 200 + ngsl.steile * 40, k + 65, 40, 20)
@@ -105,24 +105,24 @@ Partial Class mw
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand, k + 85 + j * 20, 20, 20)
                 e.Graphics.DrawString(CStr(j + 1), Fonts_global.FONT_A08B, Brushes.Black, rand + 10 - e.Graphics.MeasureString(CStr(j + 1), Fonts_global.FONT_A08B).Width / 2, k + 88 + j * 20)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 20, k + 85 + j * 20, 180, 20)
-                e.Graphics.DrawString(.get_names(j), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 21, k + 88 + j * 20)
+                e.Graphics.DrawString(.names(j), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 21, k + 88 + j * 20)
                 ' Drucke Eintragstabelle
                 For i = 0 To .steile - 1
                     e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 200 + i * 40, k + 85 + j * 20, 40, 20)
-                    e.Graphics.DrawString(.get_eintragstr(j, i, True), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + i * 40 - e.Graphics.MeasureString(.get_eintragstr(j, i, True), Fonts_global.FONT_A08N).Width / 2, k + 88 + j * 20)
+                    e.Graphics.DrawString(.eintragstr(j, i, True), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + i * 40 - e.Graphics.MeasureString(.eintragstr(j, i, True), Fonts_global.FONT_A08N).Width / 2, k + 88 + j * 20)
                 Next
                 ' Drucke Ergebnisfeld für das Ergebnis (Teil 100)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 200 + .steile * 40, k + 85 + j * 20, 40, 20)
-                e.Graphics.DrawString(.get_DergebnisStr(j), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + .steile * 40 - e.Graphics.MeasureString(.get_DergebnisStr(j), Fonts_global.FONT_A08N).Width / 2, k + 88 + j * 20)
+                e.Graphics.DrawString(.DergebnisStr(j), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + .steile * 40 - e.Graphics.MeasureString(.DergebnisStr(j), Fonts_global.FONT_A08N).Width / 2, k + 88 + j * 20)
                 ' Drucke Ergebnisfeld für das Ergebnis (Teil Zwischensumme)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 240 + .steile * 40, k + 85 + j * 20, 40, 20)
                 ' After the inner loop i equals .steile (also when .steile is 0), so rand + 260 +
                 ' i * 40 is the centre of the Erg. column. Results from 0 to 3 inclusive use brush
                 ' 7, all others brush 5.
                 If .ergebnis(j) >= 0 And .ergebnis(j) < 4 Then
-                    e.Graphics.DrawString(.get_ergebnisStr(j), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 7), rand + 260 + i * 40 - e.Graphics.MeasureString(.get_ergebnisStr(j), Fonts_global.FONT_A08B).Width / 2, k + 88 + j * 20)
+                    e.Graphics.DrawString(.ergebnisStr(j), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 7), rand + 260 + i * 40 - e.Graphics.MeasureString(.ergebnisStr(j), Fonts_global.FONT_A08B).Width / 2, k + 88 + j * 20)
                 Else
-                    e.Graphics.DrawString(.get_ergebnisStr(j), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 260 + i * 40 - e.Graphics.MeasureString(.get_ergebnisStr(j), Fonts_global.FONT_A08B).Width / 2, k + 88 + j * 20)
+                    e.Graphics.DrawString(.ergebnisStr(j), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 260 + i * 40 - e.Graphics.MeasureString(.ergebnisStr(j), Fonts_global.FONT_A08B).Width / 2, k + 88 + j * 20)
                 End If
 
                 ' Toggles the stripe brush for the next row.
@@ -153,7 +153,7 @@ Partial Class mw
                 'Drucken von 15-i als Punktzahl
 
                 e.Graphics.DrawString(CStr(15 - i), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 80 + 40 * i - e.Graphics.MeasureString(CStr(15 - i), Fonts_global.FONT_A08B).Width / 2, k + 92 + .AnzSchueler * 20)
-                e.Graphics.DrawString(.get_anzpunktstr(15 - i), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 80 + 40 * i - e.Graphics.MeasureString(.get_anzpunktstr(15 - i), Fonts_global.FONT_A08B).Width / 2, k + 112 + .AnzSchueler * 20)
+                e.Graphics.DrawString(.anzpunktstr(15 - i), Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 80 + 40 * i - e.Graphics.MeasureString(.anzpunktstr(15 - i), Fonts_global.FONT_A08B).Width / 2, k + 112 + .AnzSchueler * 20)
             Next
             'Drucke Bereich für Ergebnis  statistik
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand, k + 130 + 20 * .AnzSchueler, 100, 40)
@@ -174,11 +174,11 @@ Partial Class mw
 
             'Drucke grafische Darstellung des Notenspiegels!
             For i = 1 To 6
-                beg_punkte(i) = .get_anznote(i)
+                beg_punkte(i) = .anznote(i)
             Next
 
             For i = 0 To 15
-                drpkt(i) = .get_anzpunkt(i)
+                drpkt(i) = .anzpunkt(i)
             Next
             'höchste Anzahl bestimmen
             t = 0

@@ -39,7 +39,7 @@ Partial Public Class mw
 
         ' This note shares color 7 with the failing grades. It sits in the lower left of the name
         ' box, left of the right-aligned SID.
-        If nghl.get_legastID(SID) Then
+        If nghl.legastID(SID) Then
             e.Graphics.DrawString("Gewichtung 1:1 erzwungen!", FONT_A08N, NG_Farben.FuellFarben(farbTheme, 7), recmarginx + 10, y + 32)
         End If
 
@@ -62,10 +62,10 @@ Partial Public Class mw
 
                 ' The test and mark getters take the index from get_SchuelerIndex, while the
                 ' average and result getters further down take SID itself.
-                e.Graphics.DrawString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 0, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 215) - e.Graphics.MeasureString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 0, False), FONT_A08N).Width / 2, y + 6)
-                e.Graphics.DrawString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 1, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 215) - e.Graphics.MeasureString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 1, False), FONT_A08N).Width / 2, y + 30)
-                e.Graphics.DrawString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 3, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 460) - e.Graphics.MeasureString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 3, False), FONT_A08N).Width / 2, y + 6)
-                e.Graphics.DrawString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 4, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 460) - e.Graphics.MeasureString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 4, False), FONT_A08N).Width / 2, y + 30)
+                e.Graphics.DrawString(nghl.SaStr(nghl.SchuelerIndex(SID), 0, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 215) - e.Graphics.MeasureString(nghl.SaStr(nghl.SchuelerIndex(SID), 0, False), FONT_A08N).Width / 2, y + 6)
+                e.Graphics.DrawString(nghl.SaStr(nghl.SchuelerIndex(SID), 1, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 215) - e.Graphics.MeasureString(nghl.SaStr(nghl.SchuelerIndex(SID), 1, False), FONT_A08N).Width / 2, y + 30)
+                e.Graphics.DrawString(nghl.SaStr(nghl.SchuelerIndex(SID), 3, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 460) - e.Graphics.MeasureString(nghl.SaStr(nghl.SchuelerIndex(SID), 3, False), FONT_A08N).Width / 2, y + 6)
+                e.Graphics.DrawString(nghl.SaStr(nghl.SchuelerIndex(SID), 4, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 460) - e.Graphics.MeasureString(nghl.SaStr(nghl.SchuelerIndex(SID), 4, False), FONT_A08N).Width / 2, y + 30)
 
             Else
 
@@ -74,8 +74,8 @@ Partial Public Class mw
 
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 205, y + 15, 20, 20)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 450, y + 15, 20, 20)
-                e.Graphics.DrawString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 0, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 215) - e.Graphics.MeasureString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 0, False), FONT_A08N).Width / 2, y + 19)
-                e.Graphics.DrawString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 3, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 460) - e.Graphics.MeasureString(nghl.get_SaStr(nghl.get_SchuelerIndex(SID), 3, False), FONT_A08N).Width / 2, y + 19)
+                e.Graphics.DrawString(nghl.SaStr(nghl.SchuelerIndex(SID), 0, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 215) - e.Graphics.MeasureString(nghl.SaStr(nghl.SchuelerIndex(SID), 0, False), FONT_A08N).Width / 2, y + 19)
+                e.Graphics.DrawString(nghl.SaStr(nghl.SchuelerIndex(SID), 3, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 460) - e.Graphics.MeasureString(nghl.SaStr(nghl.SchuelerIndex(SID), 3, False), FONT_A08N).Width / 2, y + 19)
             End If
         End If
 
@@ -92,20 +92,20 @@ Partial Public Class mw
 
             ' Text is centred by subtracting half its measured width from the column middle. For
             ' example, column 0 spans 230 to 250, so its centre is recmarginx + 240.
-            e.Graphics.DrawString(nghl.get_mnd(nghl.get_SchuelerIndex(SID), CInt(cnt)), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.get_mnd(nghl.get_SchuelerIndex(SID), CInt(cnt)), FONT_A06N).Width / 2, y + 2)
-            e.Graphics.DrawString(nghl.get_meg(nghl.get_SchuelerIndex(SID), CInt(cnt), False), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.get_meg(nghl.get_SchuelerIndex(SID), CInt(cnt), False), FONT_A06N).Width / 2, y + 17)
+            e.Graphics.DrawString(nghl.mnd(nghl.SchuelerIndex(SID), CInt(cnt)), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.mnd(nghl.SchuelerIndex(SID), CInt(cnt)), FONT_A06N).Width / 2, y + 2)
+            e.Graphics.DrawString(nghl.meg(nghl.SchuelerIndex(SID), CInt(cnt), False), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.meg(nghl.SchuelerIndex(SID), CInt(cnt), False), FONT_A06N).Width / 2, y + 17)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 230 + 20 * cnt, y + 30, 20, 20)
-            e.Graphics.DrawString(nghl.get_MnStr(nghl.get_SchuelerIndex(SID), cnt, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.get_MnStr(nghl.get_SchuelerIndex(SID), cnt, False), FONT_A08N).Width / 2, y + 33)
+            e.Graphics.DrawString(nghl.MnStr(nghl.SchuelerIndex(SID), cnt, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.MnStr(nghl.SchuelerIndex(SID), cnt, False), FONT_A08N).Width / 2, y + 33)
 
             ' The second half-year is the first one moved 245 to the right: 230 becomes 475, 370
             ' becomes 615 and 400 becomes 645.
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 475 + 20 * cnt, y, 20, 15) 'kasten zu den versch. notenquartalen in überschrift
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 475 + 20 * cnt, y + 15, 20, 15)
-            e.Graphics.DrawString(nghl.get_mnd(nghl.get_SchuelerIndex(SID), CInt(cnt + 7)), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.get_mnd(nghl.get_SchuelerIndex(SID), CInt(cnt + 7)), FONT_A06N).Width / 2, y + 2)
-            e.Graphics.DrawString(nghl.get_meg(nghl.get_SchuelerIndex(SID), CInt(cnt + 7), False), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.get_meg(nghl.get_SchuelerIndex(SID), CInt(cnt + 7), False), FONT_A06N).Width / 2, y + 17)
+            e.Graphics.DrawString(nghl.mnd(nghl.SchuelerIndex(SID), CInt(cnt + 7)), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.mnd(nghl.SchuelerIndex(SID), CInt(cnt + 7)), FONT_A06N).Width / 2, y + 2)
+            e.Graphics.DrawString(nghl.meg(nghl.SchuelerIndex(SID), CInt(cnt + 7), False), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.meg(nghl.SchuelerIndex(SID), CInt(cnt + 7), False), FONT_A06N).Width / 2, y + 17)
 
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 475 + 20 * cnt, y + 30, 20, 20)
-            e.Graphics.DrawString(nghl.get_MnStr(nghl.get_SchuelerIndex(SID), cnt + 7, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.get_MnStr(nghl.get_SchuelerIndex(SID), cnt + 7, False), FONT_A08N).Width / 2, y + 33)
+            e.Graphics.DrawString(nghl.MnStr(nghl.SchuelerIndex(SID), cnt + 7, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.MnStr(nghl.SchuelerIndex(SID), cnt + 7, False), FONT_A08N).Width / 2, y + 33)
         Next
 
         ' With printkomma set, each half-year shows an average column and a tall box with the
@@ -114,29 +114,29 @@ Partial Public Class mw
         If nghl.printkomma Then
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 370, y + 30, 30, 20)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 370, y + 30, 30, 20)
-            e.Graphics.DrawString(nghl.get_SchnittSonstStr(SID, 0), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 385) - e.Graphics.MeasureString(nghl.get_SchnittSonstStr(SID, 0), FONT_A06N).Width / 2, y + 34)
+            e.Graphics.DrawString(nghl.SchnittSonstStr(SID, 0), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 385) - e.Graphics.MeasureString(nghl.SchnittSonstStr(SID, 0), FONT_A06N).Width / 2, y + 34)
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 615, y + 30, 30, 20)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 615, y + 30, 30, 20)
-            e.Graphics.DrawString(nghl.get_SchnittSonstStr(SID, 1), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 630) - e.Graphics.MeasureString(nghl.get_SchnittSonstStr(SID, 1), FONT_A06N).Width / 2, y + 34)
+            e.Graphics.DrawString(nghl.SchnittSonstStr(SID, 1), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 630) - e.Graphics.MeasureString(nghl.SchnittSonstStr(SID, 1), FONT_A06N).Width / 2, y + 34)
 
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 400, y, 30, 50)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 400, y, 30, 50)
-            e.Graphics.DrawString(nghl.get_SchnittHalbjahrStr(SID, 0), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.get_SchnittHalbjahrStr(SID, 0), FONT_A06N).Width / 2, y + 4)
+            e.Graphics.DrawString(nghl.SchnittHalbjahrStr(SID, 0), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.SchnittHalbjahrStr(SID, 0), FONT_A06N).Width / 2, y + 4)
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 645, y, 30, 50)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 645, y, 30, 50)
-            e.Graphics.DrawString(nghl.get_SchnittHalbjahrStr(SID, 1), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.get_SchnittHalbjahrStr(SID, 1), FONT_A06N).Width / 2, y + 4)
+            e.Graphics.DrawString(nghl.SchnittHalbjahrStr(SID, 1), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.SchnittHalbjahrStr(SID, 1), FONT_A06N).Width / 2, y + 4)
 
             ' Results from 0 to 3 are drawn in color 7 as failing, and negative results get the
             ' normal color. And evaluates both sides, so get_HalbjahresErgebnis is called twice.
-            If nghl.get_HalbjahresErgebnis(SID, 0) >= 0 And nghl.get_HalbjahresErgebnis(SID, 0) < 4 Then
-                e.Graphics.DrawString(nghl.get_HalbjahresErgebnisStr(SID, 0, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.get_HalbjahresErgebnisStr(SID, 0, False), FONT_A10B).Width / 2, y + 27)
+            If nghl.HalbjahresErgebnis(SID, 0) >= 0 And nghl.HalbjahresErgebnis(SID, 0) < 4 Then
+                e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 0, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 0, False), FONT_A10B).Width / 2, y + 27)
             Else
-                e.Graphics.DrawString(nghl.get_HalbjahresErgebnisStr(SID, 0, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.get_HalbjahresErgebnisStr(SID, 0, False), FONT_A10B).Width / 2, y + 27)
+                e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 0, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 0, False), FONT_A10B).Width / 2, y + 27)
             End If
-            If nghl.get_HalbjahresErgebnis(SID, 1) >= 0 And nghl.get_HalbjahresErgebnis(SID, 1) < 4 Then
-                e.Graphics.DrawString(nghl.get_HalbjahresErgebnisStr(SID, 1, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.get_HalbjahresErgebnisStr(SID, 1, False), FONT_A10B).Width / 2, y + 27)
+            If nghl.HalbjahresErgebnis(SID, 1) >= 0 And nghl.HalbjahresErgebnis(SID, 1) < 4 Then
+                e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 1, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 1, False), FONT_A10B).Width / 2, y + 27)
             Else
-                e.Graphics.DrawString(nghl.get_HalbjahresErgebnisStr(SID, 1, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.get_HalbjahresErgebnisStr(SID, 1, False), FONT_A10B).Width / 2, y + 27)
+                e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 1, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 1, False), FONT_A10B).Width / 2, y + 27)
             End If
 
         Else
@@ -144,17 +144,17 @@ Partial Public Class mw
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 645, y + 10, 30, 30)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 400, y + 10, 30, 30)
 
-            If nghl.get_HalbjahresErgebnis(SID, 0) >= 0 And nghl.get_HalbjahresErgebnis(SID, 0) < 4 Then
-                e.Graphics.DrawString(nghl.get_HalbjahresErgebnisStr(SID, 0, True), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.get_HalbjahresErgebnisStr(SID, 0, True), FONT_A10B).Width / 2, y + 17)
+            If nghl.HalbjahresErgebnis(SID, 0) >= 0 And nghl.HalbjahresErgebnis(SID, 0) < 4 Then
+                e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 0, True), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 0, True), FONT_A10B).Width / 2, y + 17)
             Else
-                e.Graphics.DrawString(nghl.get_HalbjahresErgebnisStr(SID, 0, True), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.get_HalbjahresErgebnisStr(SID, 0, True), FONT_A10B).Width / 2, y + 17)
+                e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 0, True), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 0, True), FONT_A10B).Width / 2, y + 17)
             End If
 
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 645, y + 10, 30, 30)
-            If nghl.get_HalbjahresErgebnis(SID, 1) >= 0 And nghl.get_HalbjahresErgebnis(SID, 1) < 4 Then
-                e.Graphics.DrawString(nghl.get_HalbjahresErgebnisStr(SID, 1, True), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.get_HalbjahresErgebnisStr(SID, 1, True), FONT_A10B).Width / 2, y + 17)
+            If nghl.HalbjahresErgebnis(SID, 1) >= 0 And nghl.HalbjahresErgebnis(SID, 1) < 4 Then
+                e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 1, True), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 1, True), FONT_A10B).Width / 2, y + 17)
             Else
-                e.Graphics.DrawString(nghl.get_HalbjahresErgebnisStr(SID, 1, True), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.get_HalbjahresErgebnisStr(SID, 1, True), FONT_A10B).Width / 2, y + 17)
+                e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 1, True), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 1, True), FONT_A10B).Width / 2, y + 17)
             End If
 
         End If
@@ -165,10 +165,10 @@ Partial Public Class mw
         e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginmidx - 20, y + 10, 20, 30)
         e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginmidx - 20, y + 10, 20, 30)
         ' The final year grade uses the same 0 to 3 failing rule as the half-year results.
-        If nghl.get_JahresErgebnis(SID) >= 0 And nghl.get_JahresErgebnis(SID) < 4 Then
-            e.Graphics.DrawString(nghl.get_JahresErgebnisStr(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginmidx - 10) - e.Graphics.MeasureString(nghl.get_JahresErgebnisStr(SID), FONT_A10B).Width / 2, y + 17)
+        If nghl.JahresErgebnis(SID) >= 0 And nghl.JahresErgebnis(SID) < 4 Then
+            e.Graphics.DrawString(nghl.JahresErgebnisStr(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginmidx - 10) - e.Graphics.MeasureString(nghl.JahresErgebnisStr(SID), FONT_A10B).Width / 2, y + 17)
         Else
-            e.Graphics.DrawString(nghl.get_JahresErgebnisStr(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginmidx - 10) - e.Graphics.MeasureString(nghl.get_JahresErgebnisStr(SID), FONT_A10B).Width / 2, y + 17)
+            e.Graphics.DrawString(nghl.JahresErgebnisStr(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginmidx - 10) - e.Graphics.MeasureString(nghl.JahresErgebnisStr(SID), FONT_A10B).Width / 2, y + 17)
         End If
     End Sub
 

@@ -1,0 +1,34 @@
+''' <summary>
+''' A panel that does not scroll by itself but follows another panel: sox and soy set its
+''' horizontal and vertical scroll offset (DisplayRectangle.X and .Y of the panel it follows).
+''' </summary>
+Public Class scpanel
+    Inherits Panel
+
+    Private versatz As Point = Point.Empty
+
+    Public Sub sox(ByVal x As Integer)
+        verschieben(New Point(x, versatz.Y))
+    End Sub
+
+    Public Sub soy(ByVal y As Integer)
+        verschieben(New Point(versatz.X, y))
+    End Sub
+
+    Private Sub verschieben(ByVal neu As Point)
+        If AutoScroll Then
+            AutoScrollPosition = New Point(-neu.X, -neu.Y)
+            versatz = DisplayRectangle.Location
+            Exit Sub
+        End If
+        Dim dx As Integer = neu.X - versatz.X
+        Dim dy As Integer = neu.Y - versatz.Y
+        If dx = 0 And dy = 0 Then Exit Sub
+        SuspendLayout()
+        For Each c As Control In Controls
+            c.Location = New Point(c.Left + dx, c.Top + dy)
+        Next
+        ResumeLayout()
+        versatz = neu
+    End Sub
+End Class
