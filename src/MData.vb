@@ -545,7 +545,7 @@ Public Class MData
                 If Me.Gruppe(i).Klasse = gname Then 'Namen schon belegt
                     If Me.Gruppe(i).IstKlasse = istkl Then  'Gruppentype allgleich
                         If Not istkl Then
-                            gname = NGstringdialog.getstring("Der Gruppenname " & gname & " ist bereits vergeben." & vbCrLf & _
+                            gname = stringdialog.getstring("Der Gruppenname " & gname & " ist bereits vergeben." & vbCrLf & _
                                                              "Bitte wählen Sie einen anderen Gruppennamen:", My.Resources.progname, gname & "(1)")
                             If gname = "" Then
                                 Exit Sub
@@ -572,7 +572,7 @@ Public Class MData
                             MsgBox("Die Klasse" & gname & " kann nicht importiert werden, da eine Gruppe" & vbCrLf & "mit gleichem Namen vorliegt.", MsgBoxStyle.Critical, My.Resources.progname)
                             Exit Sub
                         Else
-                            gname = NGstringdialog.getstring("Der Gruppenname " & gname & " ist bereits vergeben." & vbCrLf & _
+                            gname = stringdialog.getstring("Der Gruppenname " & gname & " ist bereits vergeben." & vbCrLf & _
                                                              "Bitte wählen Sie einen anderen Gruppennamen:", My.Resources.progname, gname & "(1)")
                             If gname = "" Then
                                 Exit Sub

@@ -4,7 +4,7 @@ Public Class NG_Data_EListe
 	Public touch As Integer
 	Overrides ReadOnly Property hatergebnis(Id As Integer) As Boolean
 		Get
-			If hat(Id) Then
+			If IstSchueler(Id) Then
 				If punktzahl(SchuelerIndex(Id)) >= 0 Then
 					Return True
 				Else

@@ -119,7 +119,7 @@ Public Class NG_Hauptliste
                 pl_mne(n, l) = Liste.mne(n, l)
                 pl_meg(n, l) = Liste.meg(n, l)
             Next
-            pl_legast(n) = Liste.Item(n)
+            pl_legast(n) = Liste.legastx(n)
             pl_aps(n) = Liste.pl_aps(n)
             pl_apm(n) = Liste.pl_apm(n)
         Next
@@ -330,7 +330,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public Overridable Sub SchuelerHinzufügen(id As Integer)
         If top.top.top.SchuelerIdgueltig(id) Then
-            If Me.Item(id) = False Then
+            If Me.IstSchueler(id) = False Then
                 Dim index As Integer = 0
 
                 ' A slot counts as free when its student entry tests False. The search stops at
@@ -387,7 +387,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public Sub SchuelerSync()
         For index = 0 To top.top.Schuelerzahl - 1
-            If Not Item(top.top.SchuelerSID(index)) Then SchuelerHinzufügen(top.top.SchuelerSID(index))
+            If Not IstSchueler(top.top.SchuelerSID(index)) Then SchuelerHinzufügen(top.top.SchuelerSID(index))
         Next
     End Sub
 
@@ -516,7 +516,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property SchnittSonst(ByVal id As Integer, ByVal halbjahr As Integer) As Double
         Get
-            If Me.Item(id) Then
+            If Me.IstSchueler(id) Then
                 Dim znr As Double = 0
                 Dim ges As Double = 0
 
@@ -541,7 +541,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property SchnittSA(ByVal id As Integer, ByVal halbjahr As Integer) As Double
         Get
-            If Me.Item(id) And top.Schulaufgabenzahl > 0 Then
+            If Me.IstSchueler(id) And top.Schulaufgabenzahl > 0 Then
                 Dim ngz As Integer = 0
                 Dim ges As Integer = 0
 
@@ -567,7 +567,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property SchnittHalbjahr(ByVal id As Integer, ByVal halbjahr As Integer) As Double
         Get
-            If Me.Item(id) Then
+            If Me.IstSchueler(id) Then
                 Dim ngz, znr As Double
                 If SchnittSonst(id, halbjahr) >= 0 Then
                     ngz = 1
@@ -604,7 +604,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public Overridable ReadOnly Property HalbjahresErgebnis(ByVal id As Integer, ByVal halbjahr As Integer) As Integer
         Get
-            If Me.Item(id) Then
+            If Me.IstSchueler(id) Then
                 If SchnittHalbjahr(id, halbjahr) >= 0 Then
                     If SchnittHalbjahr(id, halbjahr) < 1 Then HalbjahresErgebnis = 0 Else HalbjahresErgebnis = SchnittHalbjahr(id, halbjahr) + 0.0049
                 Else
@@ -621,7 +621,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public Overridable ReadOnly Property JahresErgebnis(ByVal id As Integer) As Integer
         Get
-            If Me.Item(id) Then
+            If Me.IstSchueler(id) Then
                 If HalbjahresErgebnis(id, 0) >= 0 And HalbjahresErgebnis(id, 1) >= 0 Then
                     JahresErgebnis = (HalbjahresErgebnis(id, 0) + HalbjahresErgebnis(id, 1)) / 2 + 0.0049
                 Else
@@ -672,7 +672,7 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public Overridable ReadOnly Property HalbjahresErgebnisStr(ByVal id As Integer, ByVal halbjahr As Integer, Optional gu As Boolean = False) As String
         Get
-            If Me.Item(id) Then
+            If Me.IstSchueler(id) Then
                 If HalbjahresErgebnis(id, halbjahr) >= 0 Then
                     If gu And Not Hj_zaehlen(id, halbjahr) Then
                         HalbjahresErgebnisStr = "(" & HalbjahresErgebnis(id, halbjahr) & ")"
@@ -689,7 +689,7 @@ Public Class NG_Hauptliste
     End Property
     Public Overridable ReadOnly Property JahresErgebnisStr(ByVal id As Integer) As String
         Get
-            If Me.Item(id) Then
+            If Me.IstSchueler(id) Then
                 If JahresErgebnis(id) >= 0 Then
                     JahresErgebnisStr = JahresErgebnis(id)
                 Else
@@ -851,10 +851,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property sabyid(ByVal id As Integer, ByVal nummer As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then sabyid = sax(SchuelerIndex(id), nummer, warn) Else sabyid = -1
+            If Me.IstSchueler(id) Then sabyid = sax(SchuelerIndex(id), nummer, warn) Else sabyid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then sax(SchuelerIndex(id), nummer, warn) = value
+            If Me.IstSchueler(id) Then sax(SchuelerIndex(id), nummer, warn) = value
         End Set
     End Property
 
@@ -909,10 +909,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property mnbyid(ByVal id As Integer, ByVal nummer As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then mnbyid = mn(SchuelerIndex(id), nummer, warn) Else mnbyid = -1
+            If Me.IstSchueler(id) Then mnbyid = mn(SchuelerIndex(id), nummer, warn) Else mnbyid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then mn(SchuelerIndex(id), nummer, warn) = value
+            If Me.IstSchueler(id) Then mn(SchuelerIndex(id), nummer, warn) = value
         End Set
     End Property
 
@@ -937,10 +937,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property sadbyid(ByVal id As Integer, ByVal nummer As Integer) As String
         Get
-            If Me.Item(id) Then sadbyid = sad(SchuelerIndex(id), nummer) Else sadbyid = -1
+            If Me.IstSchueler(id) Then sadbyid = sad(SchuelerIndex(id), nummer) Else sadbyid = -1
         End Get
         Set(ByVal value As String)
-            If Me.Item(id) Then sad(SchuelerIndex(id), nummer) = value
+            If Me.IstSchueler(id) Then sad(SchuelerIndex(id), nummer) = value
         End Set
     End Property
 
@@ -966,10 +966,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property mndbyid(ByVal id As Integer, ByVal nummer As Integer) As String
         Get
-            If Me.Item(id) Then mndbyid = mnd(SchuelerIndex(id), nummer) Else mndbyid = -1
+            If Me.IstSchueler(id) Then mndbyid = mnd(SchuelerIndex(id), nummer) Else mndbyid = -1
         End Get
         Set(ByVal value As String)
-            If Me.Item(id) Then mnd(SchuelerIndex(id), nummer) = value
+            If Me.IstSchueler(id) Then mnd(SchuelerIndex(id), nummer) = value
         End Set
     End Property
 
@@ -995,10 +995,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property mnebyid(ByVal id As Integer, ByVal nummer As Integer) As String
         Get
-            If Me.Item(id) Then mnebyid = mne(SchuelerIndex(id), nummer) Else mnebyid = -1
+            If Me.IstSchueler(id) Then mnebyid = mne(SchuelerIndex(id), nummer) Else mnebyid = -1
         End Get
         Set(ByVal value As String)
-            If Me.Item(id) Then mne(SchuelerIndex(id), nummer) = value
+            If Me.IstSchueler(id) Then mne(SchuelerIndex(id), nummer) = value
         End Set
     End Property
 
@@ -1033,10 +1033,10 @@ Public Class NG_Hauptliste
 
     Public Overridable Property megbyid(ByVal id As Integer, ByVal nummer As Integer, Optional ByVal warn As Boolean = False) As Double
         Get
-            If Me.Item(id) Then megbyid = meg(SchuelerIndex(id), nummer) Else megbyid = -1
+            If Me.IstSchueler(id) Then megbyid = meg(SchuelerIndex(id), nummer) Else megbyid = -1
         End Get
         Set(ByVal value As Double)
-            If Me.Item(id) Then meg(SchuelerIndex(id), nummer, warn) = value
+            If Me.IstSchueler(id) Then meg(SchuelerIndex(id), nummer, warn) = value
         End Set
     End Property
 
@@ -1254,7 +1254,7 @@ Public Class NG_Hauptliste
             Dim index, ergr As Integer
 
             ergr = -1
-            If Me.Item(id) Then index = SchuelerIndex(id)
+            If Me.IstSchueler(id) Then index = SchuelerIndex(id)
             If index >= 0 And index < 91 Then
                 If pl_aps(index) >= 0 Then
                     If pl_apm(index) <> -1 Then
@@ -1369,7 +1369,7 @@ Public Class NG_Hauptliste
 
             ergr = -1
 
-            If Me.Item(id) Then index = SchuelerIndex(id)
+            If Me.IstSchueler(id) Then index = SchuelerIndex(id)
 
             aep = 0
             aen = 0
@@ -1509,7 +1509,7 @@ Public Class NG_Hauptliste
             Dim index, ergr As Integer
 
             ergr = -1
-            If Me.Item(id) Then index = SchuelerIndex(id)
+            If Me.IstSchueler(id) Then index = SchuelerIndex(id)
             If index >= 0 And index < 91 Then
                 If pl_aps(index) >= 0 Then
                     If pl_apm(index) >= 0 Then
@@ -1548,7 +1548,7 @@ Public Class NG_Hauptliste
 
             ergr = -1
 
-            If Me.Item(id) Then index = SchuelerIndex(id)
+            If Me.IstSchueler(id) Then index = SchuelerIndex(id)
 
             aep = 0
             aen = 0
@@ -1613,7 +1613,7 @@ Public Class NG_Hauptliste
     Public Property EinbringenHj(ByVal id As Integer, ByVal hj As Integer) As Boolean
         Get
             Dim index As Integer
-            If Me.Item(id) Then index = SchuelerIndex(id)
+            If Me.IstSchueler(id) Then index = SchuelerIndex(id)
             If index >= 0 And index < 90 Then
                 EinbringenHj = pl_ahjg(index, hj)
             Else
@@ -1622,7 +1622,7 @@ Public Class NG_Hauptliste
         End Get
         Set(ByVal value As Boolean)
             Dim index As Integer
-            If Me.Item(id) Then index = SchuelerIndex(id)
+            If Me.IstSchueler(id) Then index = SchuelerIndex(id)
             If index >= 0 And index < 90 Then
                 If pl_ahjg(index, hj) <> value Then
                     pl_ahjg(index, hj) = value
@@ -1684,10 +1684,10 @@ Public Class NG_Hauptliste
 
     Public Property Leistung11byid(ByVal id As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then Leistung11byid = Leistung11x(SchuelerIndex(id), warn) Else Leistung11byid = -1
+            If Me.IstSchueler(id) Then Leistung11byid = Leistung11x(SchuelerIndex(id), warn) Else Leistung11byid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then Leistung11x(SchuelerIndex(id), warn) = value
+            If Me.IstSchueler(id) Then Leistung11x(SchuelerIndex(id), warn) = value
         End Set
     End Property
 
@@ -1792,10 +1792,10 @@ Public Class NG_Hauptliste
 
     Public Property SPruefbyid(ByVal id As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then SPruefbyid = SPruefx(SchuelerIndex(id), warn) Else SPruefbyid = -1
+            If Me.IstSchueler(id) Then SPruefbyid = SPruefx(SchuelerIndex(id), warn) Else SPruefbyid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then SPruefx(SchuelerIndex(id), warn) = value
+            If Me.IstSchueler(id) Then SPruefx(SchuelerIndex(id), warn) = value
         End Set
     End Property
 
@@ -1929,10 +1929,10 @@ Public Class NG_Hauptliste
 
     Public Property MPruefbyid(ByVal id As Integer, Optional ByVal warn As Boolean = False) As Integer
         Get
-            If Me.Item(id) Then MPruefbyid = MPruefx(SchuelerIndex(id), warn) Else MPruefbyid = -1
+            If Me.IstSchueler(id) Then MPruefbyid = MPruefx(SchuelerIndex(id), warn) Else MPruefbyid = -1
         End Get
         Set(ByVal value As Integer)
-            If Me.Item(id) Then MPruefx(SchuelerIndex(id), warn) = value
+            If Me.IstSchueler(id) Then MPruefx(SchuelerIndex(id), warn) = value
         End Set
     End Property
 
@@ -2029,7 +2029,7 @@ Public Class NG_Hauptliste
     End Property
     Public ReadOnly Property SchnittAllerHalbjahrebyID(ByVal id As Integer) As Integer
         Get
-            If Me.Item(id) Then
+            If Me.IstSchueler(id) Then
                 SchnittAllerHalbjahrebyID = SchnittAllerHalbjahre(SchuelerIndex(id))
             Else
                 SchnittAllerHalbjahrebyID = -1

@@ -782,12 +782,12 @@ Public Partial Class NG_TAB_Hauptliste
             End If
 
             If x = MsgBoxResult.Yes Then
-                pl.legastID(MenId) = True
+                pl(pl.SchuelerIndex(MenId)) = True
                 fuellen()
             End If
 
         Else
-            pl.legastID(MenId) = Not pl.legastID(MenId)
+            pl(pl.SchuelerIndex(MenId)) = Not pl.legastID(MenId)
             fuellen()
         End If
 

@@ -118,7 +118,7 @@ Partial Public Class NG_TAB_KlassenListe
             For m = 0 To List_Spalten - 1
                 ' Each user column is (pwidth-220)/List_Spalten wide; with pwidth 720 and 2
                 ' columns that is 250, at lo+220 and lo+470.
-                e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 220 + m * ((pwidth - 220) / List_Spalten), top + 70, (pwidth - 220) / List_Spalten, 20)
+                e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), CSng(lo + 220 + m * ((pwidth - 220) / List_Spalten)), CSng(top + 70), CSng((pwidth - 220) / List_Spalten), 20)
                 ' Centre of column m, rounded to an Integer; in the 720/2 example column 0 is
                 ' centred at lo+345.
                 tr = CType(lo + 220 + (m + 0.5) * ((pwidth - 220) / List_Spalten), Double)
@@ -139,14 +139,14 @@ Partial Public Class NG_TAB_KlassenListe
             e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 20, top + 90 + h * 20, 40, 20)
             e.Graphics.DrawString(TAB_Klasse.SchuelerSID(h), FONT_A08B, FuellFarben(mw.farbTheme, 5), lo + 40 - (e.Graphics.MeasureString(TAB_Klasse.SchuelerSID(h), FONT_A08B).Width / 2), top + 93 + h * 20)
             e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 60, top + 90 + h * 20, 160, 20)
-            e.Graphics.DrawString(TAB_Klasse.Schueler(h), FONT_A08B, FuellFarben(mw.farbTheme, 5), lo + 61, top + 93 + h * 20)
+            e.Graphics.DrawString(TAB_Klasse.Schuelername(h), FONT_A08B, FuellFarben(mw.farbTheme, 5), lo + 61, top + 93 + h * 20)
             ' i alternates 0,1,0,… and picks the fill colour of the next row, giving striped rows.
             i += 1
             If i = 2 Then i = 0
 
             If List_Spalten > 0 Then
                 For m = 0 To List_Spalten - 1
-                    e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 220 + m * ((pwidth - 220) / List_Spalten), top + 90 + h * 20, (pwidth - 220) / List_Spalten, 20)
+                    e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), CSng(lo + 220 + m * ((pwidth - 220) / List_Spalten)), CSng(top + 90 + h * 20), CSng((pwidth - 220) / List_Spalten), 20)
                 Next
             Else
                 e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 220, top + 90 + h * 20, pwidth - 220, 20)
@@ -200,7 +200,7 @@ Partial Public Class NG_TAB_KlassenListe
         Dim s As String = ""
         For i = 0 To TAB_Klasse.Schuelerzahl - 1
             ' Names are separated by a line feed only, with a trailing one after the last name.
-            s = s & TAB_Klasse.Schueler(i) & ControlChars.Lf
+            s = s & TAB_Klasse.Schuelername(i) & ControlChars.Lf
         Next
         Clipboard.Clear()
         Clipboard.SetText(s)
@@ -209,7 +209,7 @@ Partial Public Class NG_TAB_KlassenListe
         Dim s As String = ""
         For i = 0 To TAB_Klasse.Schuelerzahl - 1
             ' One "ID;Name" pair per line, in roster order.
-            s = s & TAB_Klasse.SchuelerSID(i) & ";" & TAB_Klasse.Schueler(i) & ControlChars.Lf
+            s = s & TAB_Klasse.SchuelerSID(i) & ";" & TAB_Klasse.Schuelername(i) & ControlChars.Lf
         Next
         Clipboard.Clear()
         Clipboard.SetText(s)
@@ -250,7 +250,7 @@ Partial Public Class NG_TAB_KlassenListe
 
         If List_Spalten > 0 Then
             For m = 0 To List_Spalten - 1
-                e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 220 + m * ((pwidth - 220) / List_Spalten), top + 70, (pwidth - 220) / List_Spalten, 20)
+                e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), CSng(lo + 220 + m * ((pwidth - 220) / List_Spalten)), CSng(top + 70), CSng((pwidth - 220) / List_Spalten), 20)
                 tr = CType(lo + 220 + (m + 0.5) * ((pwidth - 220) / List_Spalten), Double)
                 e.Graphics.DrawString(List_STitle(m), FONT_A08B, FuellFarben(mw.farbTheme, 5), CType((tr - e.Graphics.MeasureString(List_STitle(m), FONT_A08B).Width / 2), Single), top + 73)
             Next
@@ -266,13 +266,13 @@ Partial Public Class NG_TAB_KlassenListe
             e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 20, top + 90 + h * 20, 40, 20)
             e.Graphics.DrawString(TAB_Klasse.SchuelerSID(h), FONT_A08B, FuellFarben(mw.farbTheme, 5), lo + 40 - (e.Graphics.MeasureString(TAB_Klasse.SchuelerSID(h), FONT_A08B).Width / 2), top + 93 + h * 20)
             e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 60, top + 90 + h * 20, 160, 20)
-            e.Graphics.DrawString(TAB_Klasse.Schueler(h), FONT_A08B, FuellFarben(mw.farbTheme, 5), lo + 61, top + 93 + h * 20)
+            e.Graphics.DrawString(TAB_Klasse.Schuelername(h), FONT_A08B, FuellFarben(mw.farbTheme, 5), lo + 61, top + 93 + h * 20)
             i += 1
             If i = 2 Then i = 0
 
             If List_Spalten > 0 Then
                 For m = 0 To List_Spalten - 1
-                    e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 220 + m * ((pwidth - 220) / List_Spalten), top + 90 + h * 20, (pwidth - 220) / List_Spalten, 20)
+                    e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), CSng(lo + 220 + m * ((pwidth - 220) / List_Spalten)), CSng(top + 90 + h * 20), CSng((pwidth - 220) / List_Spalten), 20)
                 Next
             Else
                 e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 220, top + 90 + h * 20, pwidth - 220, 20)

@@ -7,18 +7,18 @@ Partial Public Class mw
 
         ' Only a level-2 node (group, subject, list) can be transferred. The node's ancestor
         ' indices select the group, subject and list, so the tree order must match the order of
-        ' G_in_all, F_in_all and L_in_all.
+        ' GfromNode, FfromNode and LfromNode.
         If Not aktivNode Is Nothing Then
             If aktivNode.Level = 2 Then
 
-                If hauptdaten.G_in_all.Item(aktivNode.Parent.Parent.Index) IsNot Nothing Then
-                    Dim kl As KGData = hauptdaten.G_in_all.Item(aktivNode.Parent.Parent.Index)
+                If hauptdaten.GfromNode(aktivNode.Parent.Parent.Index) IsNot Nothing Then
+                    Dim kl As KGData = hauptdaten.GfromNode(aktivNode.Parent.Parent.Index)
 
-                    If kl.F_in_all.Item(aktivNode.Parent.Index) IsNot Nothing Then
-                        Dim fa As FData = kl.F_in_all.Item(aktivNode.Parent.Index)
+                    If kl.FfromNode(aktivNode.Parent.Index) IsNot Nothing Then
+                        Dim fa As FData = kl.FfromNode(aktivNode.Parent.Index)
 
-                        If fa.L_in_all.Item(aktivNode.Index) IsNot Nothing Then
-                            Dim ul As NG_Unterliste = fa.L_in_all.Item(aktivNode.Index)
+                        If fa.LfromNode(aktivNode.Index) IsNot Nothing Then
+                            Dim ul As NG_Unterliste = fa.LfromNode(aktivNode.Index)
 
                             NG_DLG_uebertragenSL.kl = kl
                             NG_DLG_uebertragenSL.fa = fa
@@ -68,12 +68,12 @@ Partial Public Class mw
     Private Sub GruppeUmbenennenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GruppeUmbenennenToolStripMenuItem.Click
 
         If Not aktivNode Is Nothing Then
-            If Not hauptdaten.G_in_all.Item(aktivNode.Index) Is Nothing Then
+            If Not hauptdaten.GfromNode(aktivNode.Index) Is Nothing Then
 
                 Dim neuname As String
                 Dim gmerk As Integer = aktivNode.Index
-                neuname = stringdialog.getstring("Neuer Name für die Gruppe " & hauptdaten.G_in_all.Item(aktivNode.Index).Klasse & " festlegen:", My.Resources.progname, hauptdaten.G_in_all.Item(aktivNode.Index).Klasse)
-                If neuname <> "" Then hauptdaten.G_in_all.Item(aktivNode.Index).SetName(neuname)
+                neuname = stringdialog.getstring("Neuer Name für die Gruppe " & hauptdaten.GfromNode(aktivNode.Index).Klasse & " festlegen:", My.Resources.progname, hauptdaten.GfromNode(aktivNode.Index).Klasse)
+                If neuname <> "" Then hauptdaten.GfromNode(aktivNode.Index).SetName(neuname)
                 treeViewfuellen()
                 ' treeViewfuellen rebuilds the nodes, so the group is reselected by its saved
                 ' index, which assumes group order equals top-level node order.

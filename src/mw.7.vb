@@ -1,4 +1,3 @@
-Imports Punkteprogramm.Helfer
 Imports System.Drawing.Printing
 
 Partial Public Class mw
@@ -23,13 +22,13 @@ Partial Public Class mw
         e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx, y, 200, 50)
         ' The row number is centred on recmarginx + 10, in the 22 units before the name starts.
         e.Graphics.DrawString(CStr(num), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 10) - e.Graphics.MeasureString(CStr(num), FONT_A10B).Width / 2, y + 8)
-        If SchuelerIdgueltig(SID) Then
+        If hauptdaten.SchuelerIdgueltig(SID) Then
             ' istschueler decides between bold and italic for the name. An invalid SID prints a
             ' placeholder, but the mark cells below are still filled using that SID.
             If nghl.top.top.istschueler(SID) Then
-                e.Graphics.DrawString(SchuelerName(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), recmarginx + 22, y + 8)
+                e.Graphics.DrawString(hauptdaten.SchuelerName(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), recmarginx + 22, y + 8)
             Else
-                e.Graphics.DrawString(SchuelerName(SID), FONT_A08I, NG_Farben.FuellFarben(farbTheme, 5), recmarginx + 22, y + 8)
+                e.Graphics.DrawString(hauptdaten.SchuelerName(SID), FONT_A08I, NG_Farben.FuellFarben(farbTheme, 5), recmarginx + 22, y + 8)
             End If
         Else
             e.Graphics.DrawString("Schüler nicht in Datensatz", FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), recmarginx + 22, y + 8)

@@ -48,7 +48,7 @@ Partial Public Class mw
         ' The grade year of the student at SchuelerSID(1) picks the semester columns for the whole
         ' header. Year 12 gets three 30-wide cells from li+200; any other year gets two cells from
         ' li+230, leaving li+200 to li+230 unfilled.
-        If hauptdaten.SchuelerVonId(top.SchuelerSID(1)).JS = 12 Then
+        If hauptdaten.SchuelerVonId(nghl.top.top.SchuelerSID(1)).JS = 12 Then
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), li + 200, CSng(y + 15), 30, CSng(15))
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), li + 200, CSng(y + 15), 30, CSng(15)) ' Gruppengroesse
             e.Graphics.DrawString("11/2", FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(li + 215) - e.Graphics.MeasureString("11/2", FONT_A08N).Width / 2, CSng(y + 17))

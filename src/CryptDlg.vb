@@ -1,0 +1,5 @@
+' SKELETON: placeholder so the build runs; to be replaced by the real dialog.
+Public Class CryptDlg
+    Inherits Form
+    Friend Namebox, Codebox As New TextBox
+End Class
