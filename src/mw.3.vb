@@ -70,6 +70,8 @@ Partial Public Class mw
             client.Dispose()
         End Using
 Beyond:
+        ' Clears the handled error first, or a second failure could not be caught.
+        On Error GoTo -1
         On Error GoTo Gar_nicht_erster_Versuch
         Using client As New WebClient With {.Proxy = Nothing}
             NG_DLG_Update.textb = client.DownloadString("https://www.update-server.example/version.txt")

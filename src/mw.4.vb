@@ -435,7 +435,8 @@ Fehlerbehandlung:
             If Not hauptdaten Is Nothing Then hauptdaten.kill()
         End If
         config.kill()
-        Application.Exit()
+        ' Application.Exit closes this form again; that second round must not call it once more.
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
     Private Sub SchülerdatenEinlesenaktualisierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SchülerdatenEinlesenaktualisierenToolStripMenuItem.Click
