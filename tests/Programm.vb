@@ -56,4 +56,19 @@ Friend Module Programm
     Public Function Antwort(ByVal ergebnis As DialogResult) As Action(Of Form)
         Return Sub(f) f.DialogResult = ergebnis
     End Function
+    ''' <summary>
+    ''' A fresh dataset as the program builds one: teacher, students read from a .prn file (id;class;
+    ''' surname;first name;branch;grade), class 5a with subject Mathematik (M, 2 exams) and its main list.
+    ''' </summary>
+    Public Function Beispieldaten() As MData
+        Dim h As mw = Hauptfenster
+        h.hauptdaten = New MData("K.Lehrer", 2026)
+        Dim prn As String = Path.Combine(Path.GetTempPath(), "pp_beispiel.prn")
+        File.WriteAllText(prn, "101;5a;Adler;Anna;W;5" & vbCrLf & "102;5a;Bauer;Ben;W;5" & vbCrLf & "103;5a;Cramer;Clara;W;5" & vbCrLf & "201;6b;Dorn;David;T;6" & vbCrLf, Text.Encoding.Default)
+        Bedienen(Sub() h.SchuelerEinlesen(prn, True))
+        h.hauptdaten.GruppeAnlegen("5a", True)
+        h.hauptdaten("5a").neuesFach("Mathematik", "M", 2)
+        h.hauptdaten("5a").Fach(0).HauptlisteAnlegen("Hauptliste")
+        Return h.hauptdaten
+    End Function
 End Module

@@ -10,3 +10,12 @@ Public Class ProgrammTests
         Assert.True(Hauptfenster.ischanged)
     End Sub
 End Class
+Public Class FixtureTests
+    <Fact>
+    Public Sub Beispiel()
+        Dim d = Beispieldaten()
+        Assert.Equal(4, d.Schuelerzahl)
+        Assert.Equal(3, d("5a").Schuelerzahl)
+        Assert.Equal(1, d("5a").Fach(0).listenzahl)
+    End Sub
+End Class
