@@ -1,5 +1,9 @@
-' SKELETON: placeholder so the build runs; to be replaced by the real dialog.
+''' <summary>
+''' Asks for the name and code of an encrypted data file when it is opened (mw.3.vb HauptdatenLaden).
+''' </summary>
 Public Class DeCryptDlg
-    Inherits Form
-    Friend Namebox, Codebox As New TextBox
+    Private Sub DeCryptDlg_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The code is typed anew each time; the name stays from the last time.
+        Codebox.Text = ""
+    End Sub
 End Class

@@ -249,6 +249,7 @@ Public Class KGData
             For i = 0 To M_Fachzahl - 1
                 If fn = M_Fach(i).Fach Then
                     MsgBox("Diese Klasse/Gruppe besitzt schon ein Fach mit dem Namen " & fn & ".", MsgBoxStyle.Exclamation, My.Resources.progname)
+                    Exit Sub
                 End If
             Next
             M_Fach(M_Fachzahl) = New FData(fn, Me, fk, sa, pr)

@@ -210,6 +210,9 @@ Public Class NG_DLG_NeuerDatensatz_5_Gruppen
         For i = 0 To InumFach
             ComboBox1.Items.Add(iFach(i))
         Next
+        ' Load runs on every ShowDialog and the refill drops the selection; reset selects the
+        ' first subject again.
+        reset()
 
     End Sub
 End Class

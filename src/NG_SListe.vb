@@ -16,7 +16,7 @@ Public Class NG_SListe
             If (schueler >= 0) And (schueler < AnzSchueler) Then
                 Dim gew As Double = 0
                 Dim erg As Double = 0
-                For i = 0 To anzteil
+                For i = 0 To anzteil - 1
                     If teile(schueler, i) >= 0 Then
                         gew = gew + gewicht(i)
                         erg = erg + teile(schueler, i) * gewicht(i)
@@ -46,7 +46,7 @@ Public Class NG_SListe
 
                 Dim gew As Double = 0
                 Dim erg As Double = 0
-                For i = 0 To anzteil
+                For i = 0 To anzteil - 1
                     If teile(snr, i) >= 0 Then
                         gew = gew + gewicht(i)
                         erg = erg + teile(snr, i) * gewicht(i)

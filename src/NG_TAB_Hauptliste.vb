@@ -10,7 +10,7 @@ Public Partial Class NG_TAB_Hauptliste
     Dim L_Info As Panel
     Dim L_Main As Panel
     Dim Panel1 As Panel
-    Dim Panel2 As Panel
+    Dim Panel2 As scpanel
 
     Dim form_done As Boolean = False
     ''' <summary>
@@ -79,9 +79,7 @@ Public Partial Class NG_TAB_Hauptliste
     Private Sub Panelscroll(ByVal sender As Object, ByVal e As ScrollEventArgs)
         Select Case e.ScrollOrientation
             Case 0
-                Panel2.HorizontalScroll.Minimum = Panel1.HorizontalScroll.Minimum
-                Panel2.HorizontalScroll.Maximum = Panel1.HorizontalScroll.Maximum
-                Panel2.HorizontalScroll.Value = e.NewValue
+                Panel2.sox(-e.NewValue)
         End Select
     End Sub
     ''' <summary>
@@ -859,6 +857,19 @@ Public Partial Class NG_TAB_Hauptliste
     End Sub
 
     ''' <summary>
+    ''' Reloads the header's task names and weights and every row from pl.
+    ''' </summary>
+    Private Sub fuellen()
+        For f As Integer = 0 To 13
+            kopftextfeld(f).Text = pl.ma(f)
+            kopftextfeld(f + 14).Text = CStr(pl.mg(f))
+        Next
+        For zeile As Integer = 0 To zeilen - 1
+            fuellen(zeile)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Reloads one row from pl. y is the pupil id: the per-index getters receive
     ''' SchuelerIndex(y), while Hj_gueltigID and legastID receive y itself.
     ''' </summary>
@@ -973,7 +984,7 @@ Public Partial Class NG_TAB_Hauptliste
         L_Main.BorderStyle = BorderStyle.None
         L_Main.BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
 
-        Panel2 = New Panel
+        Panel2 = New scpanel
         Panel2.Width = L_Main.Width - 2
         Panel2.Height = 77
         Panel2.Location = New Point(0, 0)
@@ -1020,6 +1031,78 @@ Public Partial Class NG_TAB_Hauptliste
 
         CreateForm()
     End Sub
+
+    ''' <summary>
+    ''' Builds the column headers in Panel2, the rows (BuildList) and the statistics in L_Info once,
+    ''' then fills everything from pl. A half-year block is 520 px wide and starts at x 200 or 720:
+    ''' the exam boxes (70), seven task columns of 40 (name, weight and mark stacked), the validity
+    ''' box (20), the other average, the half-year average and the half-year result. The year
+    ''' result follows at x 1240.
+    ''' </summary>
+    Private Sub CreateForm()
+        If Not form_done Then
+            Dim kf As Color = NG_Farben.AFarben(mw.farbTheme, 4)
+            Panel1.SuspendLayout()
+            Panel2.SuspendLayout()
+            kopftext(0) = NeuesLabel(Panel2, "Nr", 0, 17, 30, 60, FONT_A08N, kf)
+            kopftext(1) = NeuesLabel(Panel2, "Name", 30, 17, 170, 60, FONT_A08N, kf)
+            kopftext(16) = NeuesLabel(Panel2, "JF", 1240, 0, 45, 77, FONT_A08B, kf)
+            For h As Integer = 0 To 1
+                Dim bx As Integer = 200 + 520 * h
+                kopftext(2 + h) = NeuesLabel(Panel2, CStr(h + 1) & ". Halbjahr", bx, 0, 520, 17, FONT_A08B, kf)
+                kopftext(4 + h) = NeuesLabel(Panel2, If(pl.top.Schulaufgabenzahl > 0, "SA", ""), bx, 17, 70, 60, FONT_A08N, kf)
+                kopftext(6 + h) = NeuesLabel(Panel2, "Mündliche, sonstige Noten", bx + 70, 57, 280, 20, FONT_A08N, kf)
+                kopftext(8 + h) = NeuesLabel(Panel2, "gü", bx + 350, 17, 20, 60, FONT_A06N, kf)
+                kopftext(10 + h) = NeuesLabel(Panel2, "Schnitt sonst.", bx + 370, 17, 55, 60, FONT_A06N, kf)
+                kopftext(12 + h) = NeuesLabel(Panel2, "Schnitt Halbjahr", bx + 425, 17, 55, 60, FONT_A06N, kf)
+                kopftext(14 + h) = NeuesLabel(Panel2, "HJE", bx + 480, 17, 40, 60, FONT_A08N, kf)
+                For k As Integer = 0 To 6
+                    Dim f As Integer = 7 * h + k
+                    kopftextfeld(f) = NeueBox(Panel2, CStr(f), bx + 70 + 40 * k, 17)
+                    AddHandler kopftextfeld(f).Leave, AddressOf ArtAendernEvent
+                    AddHandler kopftextfeld(f).PreviewKeyDown, AddressOf AAETastendruck
+                    kopftextfeld(f + 14) = NeueBox(Panel2, CStr(f), bx + 70 + 40 * k, 37)
+                    AddHandler kopftextfeld(f + 14).Leave, AddressOf GewichtungAendernEvent
+                    AddHandler kopftextfeld(f + 14).PreviewKeyDown, AddressOf GETastendruck
+                Next
+            Next
+
+            BuildList()
+            Panel2.ResumeLayout()
+            Panel1.ResumeLayout()
+
+            ' Statistics: row 0 holds the points 15 down to 0 from the left, rows 1 to 3 the counts
+            ' for half-year 0, half-year 1 and the year (statistik), column 17 their averages.
+            Dim titel() As String = {"Punkte", "1. Halbjahr", "2. Halbjahr", "Jahresfortgang"}
+            L_Info.SuspendLayout()
+            For l As Integer = 0 To 3
+                Dim sf As Color = NG_Farben.AFarben(mw.farbTheme, (l + 1) Mod 2)
+                statext(l, 0) = NeuesLabel(L_Info, titel(l), 10, 10 + 25 * l, 120, 25, FONT_A08B, sf)
+                statext(l, 0).TextAlign = ContentAlignment.MiddleLeft
+                For m As Integer = 0 To 15
+                    statext(l, m + 1) = NeuesLabel(L_Info, If(l = 0, CStr(m), ""), 130 + (15 - m) * 25, 10 + 25 * l, 25, 25, FONT_A08B, sf)
+                Next
+                If l > 0 Then statext(l, 17) = NeuesLabel(L_Info, "", 530, 10 + 25 * l, 200, 25, FONT_A08B, sf)
+            Next
+            L_Info.ResumeLayout()
+            form_done = True
+            fuellen()
+        End If
+    End Sub
+
+    Private Function NeuesLabel(ByVal ziel As Control, ByVal text As String, ByVal x As Integer, ByVal y As Integer, ByVal breite As Integer, ByVal hoehe As Integer, ByVal schrift As Font, ByVal farbe As Color) As Label
+        Dim l As New Label With {.Text = text, .Location = New Point(x, y), .Size = New Size(breite, hoehe), .Font = schrift,
+                                 .TextAlign = ContentAlignment.MiddleCenter, .BorderStyle = BorderStyle.FixedSingle, .BackColor = farbe}
+        ziel.Controls.Add(l)
+        Return l
+    End Function
+
+    Private Function NeueBox(ByVal ziel As Control, ByVal name As String, ByVal x As Integer, ByVal y As Integer, Optional ByVal breite As Integer = 40) As TextBox
+        Dim t As New TextBox With {.Name = name, .Location = New Point(x, y), .Size = New Size(breite, 20), .Font = FONT_A08N,
+                                   .TextAlign = HorizontalAlignment.Center, .BorderStyle = BorderStyle.FixedSingle}
+        ziel.Controls.Add(t)
+        Return t
+    End Function
 
     ''' <summary>
     ''' Collects the pupil ids, sorts them by name and creates one row per shown pupil. zeilen ends
@@ -1165,6 +1248,55 @@ Public Partial Class NG_TAB_Hauptliste
 
         zeilen = zeile
 
+    End Sub
+
+    ''' <summary>
+    ''' Creates the 60 px row zeile at y for the pupil schuelerSort(i). Boxes and check boxes are
+    ''' named "row;index" with the index their handler hands to pl: exam 0, 1, 3 or 4, task 0 to 13,
+    ''' half-year 0 or 1. The name label carries the row number for NameClick.
+    ''' </summary>
+    Private Sub ZeileAnlegen(ByVal i As Integer, ByVal y As Integer, ByVal zeile As Integer)
+        Dim id As Integer = schuelerSort(i)
+        Dim zf As Color = NG_Farben.AFarben(mw.farbTheme, zeile Mod 2)
+        dyntext(zeile, 0) = NeuesLabel(Panel1, CStr(zeile + 1), 0, y, 30, 60, FONT_A10B, zf)
+        dyntext(zeile, 1) = NeuesLabel(Panel1, mw.hauptdaten.SchuelerName(id), 30, y, 170, 40, FONT_A10B, zf)
+        dyntext(zeile, 1).Name = CStr(zeile)
+        dyntext(zeile, 1).TextAlign = ContentAlignment.MiddleLeft
+        AddHandler dyntext(zeile, 1).MouseClick, AddressOf NameClick
+        dyntext(zeile, 2) = NeuesLabel(Panel1, CStr(id), 30, y + 40, 170, 20, FONT_A06N, zf)
+        dyntext(zeile, 2).TextAlign = ContentAlignment.MiddleRight
+        dyntext(zeile, 9) = NeuesLabel(Panel1, "", 1240, y, 45, 60, FONT_A11B, zf)
+        For h As Integer = 0 To 1
+            Dim bx As Integer = 200 + 520 * h
+            For b As Integer = 0 To 1
+                ' Box 2h + b shows exam 3h + b; the second box of a block only from three exams.
+                Dim sa As TextBox = NeueBox(Panel1, zeile & ";" & (3 * h + b), bx + 35 * b, y + 20, 35)
+                sa.Font = FONT_A10B
+                sa.Visible = pl.top.Schulaufgabenzahl > 2 * b
+                AddHandler sa.Leave, AddressOf SAAendern
+                AddHandler sa.PreviewKeyDown, AddressOf SATastendruck
+                dyntextfeld(zeile, 2 * h + b) = sa
+            Next
+            For k As Integer = 0 To 6
+                Dim f As Integer = 7 * h + k
+                dyntextfeld(zeile, 4 + f) = NeueBox(Panel1, zeile & ";" & f, bx + 70 + 40 * k, y)
+                AddHandler dyntextfeld(zeile, 4 + f).Leave, AddressOf MAAendern
+                AddHandler dyntextfeld(zeile, 4 + f).PreviewKeyDown, AddressOf MATastendruck
+                dyntextfeld(zeile, 18 + f) = NeueBox(Panel1, zeile & ";" & f, bx + 70 + 40 * k, y + 20)
+                AddHandler dyntextfeld(zeile, 18 + f).Leave, AddressOf MGAendern
+                AddHandler dyntextfeld(zeile, 18 + f).PreviewKeyDown, AddressOf MGTastendruck
+                dyntextfeld(zeile, 32 + f) = NeueBox(Panel1, zeile & ";" & f, bx + 70 + 40 * k, y + 40)
+                dyntextfeld(zeile, 32 + f).Font = FONT_A10B
+                AddHandler dyntextfeld(zeile, 32 + f).Leave, AddressOf MNAendern
+                AddHandler dyntextfeld(zeile, 32 + f).PreviewKeyDown, AddressOf MNTastendruck
+            Next
+            gueltigFeld(zeile, h) = New CheckBox With {.Name = zeile & ";" & h, .Location = New Point(bx + 352, y + 20), .Size = New Size(18, 20)}
+            Panel1.Controls.Add(gueltigFeld(zeile, h))
+            AddHandler gueltigFeld(zeile, h).Click, AddressOf GFClick
+            dyntext(zeile, 3 + 3 * h) = NeuesLabel(Panel1, "", bx + 370, y, 55, 60, FONT_A08N, zf)
+            dyntext(zeile, 4 + 3 * h) = NeuesLabel(Panel1, "", bx + 425, y, 55, 60, FONT_A08B, zf)
+            dyntext(zeile, 5 + 3 * h) = NeuesLabel(Panel1, "", bx + 480, y, 40, 60, FONT_A11B, zf)
+        Next
     End Sub
 
     ''' <summary>

@@ -9,7 +9,7 @@ Public Class NG_TAB_Pruefungsliste
     Private L_Info As Panel
     Private L_Main As Panel
     Private Panel1 As Panel
-    Private Panel2 As Panel
+    Private Panel2 As scpanel
     Dim form_done As Boolean = False
     Dim dialog As Boolean = False
     Public wbub As Boolean = True
@@ -45,13 +45,11 @@ Public Class NG_TAB_Pruefungsliste
 
     ''' <summary>
     ''' Keeps the column headers in Panel2 aligned with the rows in Panel1 when Panel1 is scrolled
-    ''' sideways. The range is copied first so that NewValue lies inside Panel2's range.
+    ''' sideways.
     ''' </summary>
     Private Sub Panelscroll(sender As Object, e As ScrollEventArgs)
         If e.ScrollOrientation = ScrollOrientation.HorizontalScroll Then
-            Panel2.HorizontalScroll.Minimum = Panel1.HorizontalScroll.Minimum
-            Panel2.HorizontalScroll.Maximum = Panel1.HorizontalScroll.Maximum
-            Panel2.HorizontalScroll.Value = e.NewValue
+            Panel2.sox(-e.NewValue)
         End If
     End Sub
 
@@ -399,6 +397,79 @@ Public Class NG_TAB_Pruefungsliste
 
     End Sub
 
+    ''' <summary>
+    ''' Reloads one row from pl: the marks, the inclusion flags and the what-if cells, which show
+    ''' for each oral exam mark 15 to 0 the exam result (upper half) and the final result (lower
+    ''' half) it would give, coloured by their distance to the current results.
+    ''' </summary>
+    Private Sub fuellen(ByVal zeile As Integer)
+        Dim schuelerId As Integer = CInt(dyntext(zeile, 0).Name)
+        dyntextf(zeile, 0).Text = pl.Leistung11ByIdStr(schuelerId)
+        dyntextf(zeile, 1).Text = pl.SPruefByIdStr(schuelerId)
+        dyntextf(zeile, 2).Text = pl.MPruefByIdStr(schuelerId)
+        For hj As Integer = 0 To 2
+            gueltigFeld(zeile, hj).Checked = pl.EinbringenHj(schuelerId, hj)
+        Next
+        For k As Integer = 0 To 15
+            vsprtext(zeile, k).Text = pl.WWPruefungsergebnisStr(schuelerId, 15 - k)
+            vsprtext(zeile, k).BackColor = pl.WWPEFarbe(schuelerId, 15 - k)
+            vsprtext(zeile, 16 + k).Text = pl.WWAbschlussergebnisStr(schuelerId, 15 - k)
+            vsprtext(zeile, 16 + k).BackColor = pl.WWAEFarbe(schuelerId, 15 - k)
+        Next
+        CalcLine(zeile)
+    End Sub
+
+    ''' <summary>
+    ''' Creates the 30 px row zeile at y for the student schuelerSort(i) under the columns of
+    ''' CreateForm. Boxes and check boxes are named "row;column"; dyntext(row, 0).Name holds the id.
+    ''' </summary>
+    Private Sub ZeileAnlegen(ByVal i As Integer, ByVal y As Integer, ByVal zeile As Integer)
+        Dim id As Integer = schuelerSort(i)
+        Dim zf As Color = NG_Farben.AFarben(mw.farbTheme, zeile Mod 2)
+        Dim lx() As Integer = {0, 30, 265, 310, 445, 490}
+        Dim lb() As Integer = {30, 190, 28, 28, 45, 45}
+        For s As Integer = 0 To 5
+            dyntext(zeile, s) = New Label With {.Location = New Point(lx(s), y), .Size = New Size(lb(s), 30), .Font = FONT_A10B,
+                                                .TextAlign = ContentAlignment.MiddleCenter, .BorderStyle = BorderStyle.FixedSingle, .BackColor = zf}
+            Panel1.Controls.Add(dyntext(zeile, s))
+        Next
+        dyntext(zeile, 0).Name = CStr(id)
+        dyntext(zeile, 0).Text = CStr(zeile + 1)
+        dyntext(zeile, 1).Name = zeile & ";1"
+        dyntext(zeile, 1).Text = mw.hauptdaten.SchuelerName(id)
+        dyntext(zeile, 1).TextAlign = ContentAlignment.MiddleLeft
+        AddHandler dyntext(zeile, 1).Click, AddressOf debKlick
+
+        Dim fx() As Integer = {220, 355, 400}
+        For s As Integer = 0 To 2
+            dyntextf(zeile, s) = New TextBox With {.Name = zeile & ";" & s, .Location = New Point(fx(s), y + 5), .Size = New Size(If(s = 0, 28, 45), 20),
+                                                   .Font = FONT_A10B, .TextAlign = HorizontalAlignment.Center, .BorderStyle = BorderStyle.FixedSingle}
+            Panel1.Controls.Add(dyntextf(zeile, s))
+        Next
+        dyntextf(zeile, 0).Visible = IstK12
+        AddHandler dyntextf(zeile, 0).Leave, AddressOf L1Aendern
+        AddHandler dyntextf(zeile, 0).PreviewKeyDown, AddressOf L1Tastendruck
+        AddHandler dyntextf(zeile, 1).Leave, AddressOf SPAendern
+        AddHandler dyntextf(zeile, 1).PreviewKeyDown, AddressOf SPTastendruck
+        AddHandler dyntextf(zeile, 2).Leave, AddressOf MPAendern
+        AddHandler dyntextf(zeile, 2).PreviewKeyDown, AddressOf MPTastendruck
+
+        ' Check box hj says whether 11/2 (0), the first (1) or the second half-year (2) counts.
+        For hj As Integer = 0 To 2
+            gueltigFeld(zeile, hj) = New CheckBox With {.Name = zeile & ";" & hj, .Location = New Point(249 + 45 * hj, y + 5), .Size = New Size(16, 20)}
+            Panel1.Controls.Add(gueltigFeld(zeile, hj))
+            AddHandler gueltigFeld(zeile, hj).Click, AddressOf GFClick
+        Next
+        gueltigFeld(zeile, 0).Visible = IstK12
+
+        For k As Integer = 0 To 31
+            vsprtext(zeile, k) = New Label With {.Location = New Point(535 + 20 * (k Mod 16), y + 15 * (k \ 16)), .Size = New Size(20, 15), .Font = FONT_A06N,
+                                                 .TextAlign = ContentAlignment.MiddleCenter, .BorderStyle = BorderStyle.FixedSingle}
+            Panel1.Controls.Add(vsprtext(zeile, k))
+        Next
+    End Sub
+
+
 
     ''' <summary>
     ''' Shows the student id and pl.SchnittAllerHalbjahrebyID for the clicked row. dialog blocks the
@@ -499,7 +570,7 @@ Public Class NG_TAB_Pruefungsliste
         Me.TAB_layer.Controls.Add(L_Main)
         L_Main.BorderStyle = BorderStyle.None
         L_Main.BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
-        Panel2 = New Panel
+        Panel2 = New scpanel
         Panel2.Width = L_Main.Width - 2
         Panel2.Height = 35
         Panel2.Location = New Point(0, 0)
@@ -898,6 +969,7 @@ Public Class NG_TAB_Pruefungsliste
             ' form_done is set only here. It keeps CalcLine, ActivateTab and focusEnter from
             ' touching rows before they exist, and keeps CreateForm from building twice.
             form_done = True
+            fuellen()
 
         End If
 
@@ -959,7 +1031,7 @@ Public Class NG_TAB_Pruefungsliste
                 For cis As Integer = 0 To pl.AnzSchueler - 1
                     change = True
                     For czk As Integer = 0 To anzKl - 1
-                        If onofflag(czk) = mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse Then
+                        If mw.hauptdaten.SchuelerVonId(schuelerSort(cis)) IsNot Nothing AndAlso onofflag(czk) = mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse Then
                             change = False
                             Exit For
                         End If
@@ -1019,7 +1091,7 @@ Public Class NG_TAB_Pruefungsliste
                         klassenfeld(i).Name = "Klasse" & CStr(i)
                         ' klgrenze adds 40 for each header already shown. For the first class the
                         ' header sits at y 0 and its rows at 40, 70 and so on.
-                        klassenfeld(i).Location = New Point(0, sortCount * 60 + klgrenze)
+                        klassenfeld(i).Location = New Point(0, sortCount * 30 + klgrenze)
                         Panel1.Controls.Add(klassenfeld(i))
                         klassenfeld(i).Width = 300
                         klassenfeld(i).Height = 40

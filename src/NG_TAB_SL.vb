@@ -665,7 +665,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     Private Sub WarnenUb(sender As Object, e As EventArgs)
         ' warnUb is passed to set_eintragstr for every later entry in this tab.
         warnUb = Not warnUb
-        DirectCast(TAB_Menu.Items(13), ToolStripMenuItem).Checked = warnUb
+        DirectCast(TAB_Menu.Items(12), ToolStripMenuItem).Checked = warnUb
     End Sub
     Private Sub EinstellungenAendern(sender As Object, e As EventArgs)
         ' The list is rebuilt with new settings, so this is refused while another tab shows it.

@@ -108,8 +108,13 @@ Public Class TAB_Master
             ControlObject = New TabControl With {.Name = "Tabs", .Dock = DockStyle.Fill}
             TAB_Form.Controls.Add(ControlObject)
             TAB_eb = ControlObject
-            TAB_eb.TabPages.Add(Me)
+            ' Focus leaves the page first, and the page leaves mw before it joins the window: Mono
+            ' takes a page out of its new parent when the old tab control removes it, and leaves a
+            ' removed page hidden.
+            mw.TabAnsichten.Focus()
             mw.TabAnsichten.TabPages.Remove(Me)
+            TAB_eb.TabPages.Add(Me)
+            Show()
             'Catchme-Action zum schließen
             AddHandler TAB_Form.FormClosing, AddressOf CloseinWin
             ' Focus setzen
@@ -130,8 +135,9 @@ Public Class TAB_Master
     Public Overridable Sub CatchMe()
         If TAB_Form IsNot Nothing Then
             'zurückholen
-            mw.TabAnsichten.TabPages.Add(Me)
+            TAB_eb.Focus()
             TAB_eb.TabPages.Remove(Me)
+            mw.TabAnsichten.TabPages.Add(Me)
             TAB_isfree = False
             'Form zerstörren
             TAB_Form.Dispose()

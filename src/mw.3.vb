@@ -52,6 +52,8 @@ Partial Public Class mw
                 HauptdatenLaden = False
             End If
         End If
+        ' The empty MData of a failure marks itself as changed, but it holds nothing to save.
+        If Not HauptdatenLaden Then ischanged = False
     End Function
 
     Private Sub mw_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
@@ -105,6 +107,8 @@ Gar_nicht_erster_Versuch:
             FastPrint.DefaultPageSettings.Margins.Top = 59
             FastPrint.DefaultPageSettings.Margins.Left = 59
             FastPrint.DefaultPageSettings.Margins.Right = 59
+            ' Mono's printer Graphics misplaces text, so there pages print as pictures.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then BildDruckSteuerung.Einrichten(FastPrint)
             drucken = True
         Else
             drucken = False
@@ -132,7 +136,7 @@ Gar_nicht_erster_Versuch:
     Private Sub ExitToolsStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         If ischanged Then
             If MsgBox("Es liegen ungespeicherte Änderungen vor." & vbCrLf & "Jetzt speichern?", MsgBoxStyle.YesNo, "Punkteprogramm") = MsgBoxResult.Yes Then
-                save()
+                speichern()
             End If
         End If
         ' Releases the data after the optional save. The changes are lost if the user answers No.
@@ -371,10 +375,10 @@ Gar_nicht_erster_Versuch:
         If Not BackupDone Then
             Dim vpfad, endung, dname As String
             Dim i As Integer = Len(fn)
-            ' Scans back to the last backslash, so fn must hold a full path, and further down a
-            ' dot in the file name. For C:\D\k.pdmx this gives vpfad "C:\D\", dname "k" and endung
-            ' ".pdmx".
-            While Mid(fn, i, 1) <> "\"
+            ' Scans back to the last path separator (a backslash on Windows), so fn must hold a
+            ' full path, and further down a dot in the file name. For C:\D\k.pdmx this gives vpfad
+            ' "C:\D\", dname "k" and endung ".pdmx".
+            While Mid(fn, i, 1) <> Path.DirectorySeparatorChar
                 i -= 1
             End While
             vpfad = Strings.Left(fn, i)

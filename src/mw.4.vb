@@ -18,7 +18,7 @@ Partial Public Class mw
                     Case "pdmx"
                         If ischanged Then
                             If MsgBox("Es liegen ungespeicherte Änderungen vor." + vbCrLf + "Jetzt speichern?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
-                                save()
+                                speichern()
                             End If
                         End If
                         ' altes hauptdaten-Blatt freigeben, falls vorhanden
@@ -45,7 +45,7 @@ Partial Public Class mw
                         If MsgBox("Sie sind dabei eine Backupdatei zu öffnen! Diese könnte alte Daten enthalten." + vbCrLf + "Wenn Sie speichern könnten neuere Daten überschrieben werden." + vbCrLf + "Trotzdem fortsetzen?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
                             If ischanged Then
                                 If MsgBox("Es liegen ungespeicherte Änderungen vor." + vbCrLf + "Jetzt speichern?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
-                                    save()
+                                    speichern()
                                 End If
                             End If
                             ' altes hauptdaten-Blatt freigeben, falls vorhanden
@@ -498,18 +498,18 @@ Fehlerbehandlung:
                 If KS IsNot Nothing Then
                     If KS.IstKlasse Then
                         If MsgBox("Soll die Klasse " + KS.Klasse + " mit allen Fächern und Listen" + ControlChars.Lf + ControlChars.Cr + "gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
-                            For T = 0 To My_Tabs_count - 1
+                            For T = My_Tabs_count - 1 To 0 Step -1
                                 ' Tabs showing this class or group are closed before it is
                                 ' removed, so none refers to deleted data.
-                                If My_Tabs(T).TAB_Klasse.Equals(KS) Then My_Tabs(T).schließen()
+                                If My_Tabs(T).TAB_Klasse Is KS Then My_Tabs(T).schließen()
                             Next
                             hauptdaten.GruppeEntfernen(KS.Klasse)
                             Call treeViewfuellen()
                         End If
                     Else
                         If MsgBox("Soll die Gruppe " + KS.Klasse + " mit allen Fächern und Listen" + ControlChars.Lf + ControlChars.Cr + "gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
-                            For T = 0 To My_Tabs_count - 1
-                                If My_Tabs(T).TAB_Klasse.Equals(KS) Then My_Tabs(T).schließen()
+                            For T = My_Tabs_count - 1 To 0 Step -1
+                                If My_Tabs(T).TAB_Klasse Is KS Then My_Tabs(T).schließen()
                             Next
                             hauptdaten.GruppeEntfernen(KS.Klasse)
                             Call treeViewfuellen()

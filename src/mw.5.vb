@@ -87,12 +87,12 @@ Partial Public Class mw
         fa = kl.FfromNode(aktivNode.Index)
         If MsgBox("Soll das Fach " & fa.Fach & " der Gruppe " & kl.Klasse & " mit allen Listen" & vbCrLf & "gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
             ' Tabs showing the subject are closed before the subject and its lists are removed.
-            For i As Integer = 0 To My_Tabs_count - 1
-                If My_Tabs(i).TAB_Fach.Equals(fa) Then
+            For i As Integer = My_Tabs_count - 1 To 0 Step -1
+                If My_Tabs(i).TAB_Fach Is fa Then
                     My_Tabs(i).schließen()
                 End If
             Next
-            kl.fachentf(fa.Node)
+            kl.fachentf(Enumerable.Range(0, kl.Faecherzahl).First(Function(k) kl.Fach(k) Is fa))
             treeViewfuellen()
         End If
     End Sub
@@ -316,12 +316,10 @@ Partial Public Class mw
         Dim li As NG_Unterliste
         li = fa.LfromNode(aktivNode.Index)
         If MsgBox("Soll die Liste " & li.titel & " der Klasse " & kl.Klasse & vbCrLf & "gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
-            ' The list is closed in every open child window before it is removed, so no window
-            ' keeps showing the deleted list.
-            For Each f As PForm In Me.MdiChildren
-                f.closeliste(li)
-            Next
-            fa.ListeEntfernen(li.Node)
+            ' The list is closed in every tab and window before it is removed, so no view keeps
+            ' showing the deleted list.
+            PForm.closeliste(li)
+            fa.ListeEntfernen(Enumerable.Range(0, fa.listenzahl).First(Function(k) fa(k) Is li))
             ' The False argument is passed on unchanged, as in the other calls after list data
             ' changes.
             Listenanzeigen(False)
@@ -679,7 +677,7 @@ BeginAgain:
         st = New StringSave(bo1, Nothing)
         ' The export starts with an empty text and is filled from GROUP; Fach is Nothing for a
         ' whole-class export.
-        GROUP.Exportieren(st, 1, Fach)
+        GROUP.Exportieren(st, My.Resources.FileVersion, Fach)
         ' The password from the export dialog is applied only when its checkbox is ticked.
         ' Unticked, the file holds plain text beginning with "<KGData>", which DatenImportieren
         ' reads without a password.
@@ -693,19 +691,19 @@ BeginAgain:
         ' Tabs showing the class or subject are closed before the data they show is removed.
         If NG_DLG_Export.CheckBox2.Checked Then
             If Fach Is Nothing Then
-                For i = 0 To My_Tabs_count - 1
-                    If My_Tabs(i).TAB_Klasse.Equals(GROUP) Then
+                For i = My_Tabs_count - 1 To 0 Step -1
+                    If My_Tabs(i).TAB_Klasse Is GROUP Then
                         My_Tabs(i).schließen()
                     End If
                 Next
                 hauptdaten.GruppeEntfernen(GROUP.Klasse)
             Else
-                For i = 0 To My_Tabs_count - 1
-                    If My_Tabs(i).TAB_Fach.Equals(Fach) Then
+                For i = My_Tabs_count - 1 To 0 Step -1
+                    If My_Tabs(i).TAB_Fach Is Fach Then
                         My_Tabs(i).schließen()
                     End If
                 Next
-                GROUP.fachentf(Fach.Node)
+                GROUP.fachentf(Enumerable.Range(0, GROUP.Faecherzahl).First(Function(k) GROUP.Fach(k) Is Fach))
             End If
             treeViewfuellen()
         End If

@@ -8,12 +8,22 @@ Public Class scpanel
     Private versatz As Point = Point.Empty
 
     Public Sub sox(ByVal x As Integer)
-        verschieben(New Point(x, versatz.Y))
+        verschieben(New Point(x, jetzt.Y))
     End Sub
 
     Public Sub soy(ByVal y As Integer)
-        verschieben(New Point(versatz.X, y))
+        verschieben(New Point(jetzt.X, y))
     End Sub
+
+    ''' <summary>
+    ''' The current offset; a panel that scrolls by itself may have been moved by its scroll bars.
+    ''' </summary>
+    Private ReadOnly Property jetzt As Point
+        Get
+            If AutoScroll Then Return DisplayRectangle.Location
+            Return versatz
+        End Get
+    End Property
 
     Private Sub verschieben(ByVal neu As Point)
         If AutoScroll Then

@@ -1,0 +1,120 @@
+Imports System.Drawing.Printing
+''' <summary>
+''' The prints of the lists and their dialogs, run through the program's shared print document with
+''' a preview controller, so no printer is needed and the pages can be counted.
+''' </summary>
+Public Class DruckTests
+    ''' <summary>
+    ''' The sample dataset with marks in the main list, and a work list (3 tasks, points and key), an
+    ''' SListe (2 parts) and an EListe beside it, each with entries for the three students of 5a.
+    ''' </summary>
+    Private Function Druckdaten() As FData
+        Dim fa As FData = Beispieldaten()("5a").Fach(0)
+        Dim hl As NG_Hauptliste = fa(0)
+        For i As Integer = 0 To 2
+            hl.sax(i, 0) = 12 - 4 * i
+            hl.mn(i, 0) = 11 - 3 * i
+        Next
+        fa.ArbeitlisteAnlegen("1. Schulaufgabe")
+        Dim al As NG_Arbeitliste = fa(1)
+        al.setaufgaben(3)
+        Dim schluessel() As Integer = {0, 20, 27, 33, 40, 45, 50, 55, 60, 65, 70, 75, 80, 85, 90, 95}
+        For p As Integer = 0 To 15
+            al.spkey(p) = schluessel(p)
+        Next
+        For j As Integer = 0 To 2
+            al.etitel(j) = "A" & (j + 1)
+            al.mpunkt(j) = 10
+            For i As Integer = 0 To 2
+                al.eintrag(i, j) = 9 - 3 * i + j
+            Next
+        Next
+        fa.SammellisteAnlegen("Tests")
+        Dim sl As NG_SListe = fa(2)
+        sl.steile = 2
+        For i As Integer = 0 To 2
+            sl.eintrag(i, 0) = 13 - 4 * i
+            sl.eintrag(i, 1) = 10 - 4 * i
+        Next
+        fa.EinfachelisteAnlegen("Stegreifaufgabe")
+        Dim el As NG_Data_EListe = fa(3)
+        For i As Integer = 0 To 2
+            el.punktzahl(i) = 14 - 5 * i
+        Next
+        Return fa
+    End Function
+
+    ''' <summary>
+    ''' Runs job with the shared print document on a preview controller (the print dialog answered
+    ''' with OK) and gives the number of pages printed.
+    ''' </summary>
+    Private Function Seiten(ByVal job As Action, ParamArray schritte() As Action(Of Form)) As Integer
+        Dim vorschau As New PreviewPrintController
+        Hauptfenster.FastPrint.PrintController = vorschau
+        Hauptfenster.drucken = True
+        Bedienen(job, If(schritte.Length > 0, schritte, {Antwort(DialogResult.OK)}))
+        Return vorschau.GetPreviewPageInfo().Length
+    End Function
+
+    <Fact>
+    Public Sub Liste_drucken_gibt_je_Liste_eine_Seite()
+        Dim fa = Druckdaten()
+        For i As Integer = 0 To 3
+            Assert.Equal(1, Seiten(Sub() Hauptfenster.NG_Printlist(fa(i), 0)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Mantelbogen_behaelt_Angaben_und_druckt_eine_Seite()
+        Dim al As NG_Unterliste = Druckdaten()(1)
+        Punkteprogramm.My.MyProject.Forms.NG_Manteldrucken.fuellen(al)
+        Dim n = Seiten(Sub() Punkteprogramm.My.MyProject.Forms.NG_Manteldrucken.ShowDialog(),
+                       Sub(f)
+                           Punkteprogramm.My.MyProject.Forms.NG_Manteldrucken.Geschriebenbox.Text = "12.10.2026"
+                           f.BeginInvoke(New Action(Sub() Punkteprogramm.My.MyProject.Forms.NG_Manteldrucken.OK_Button.PerformClick()))
+                       End Sub, Antwort(DialogResult.OK))
+        Assert.Equal(1, n)
+        Assert.Equal("12.10.2026", al.geschrieben)
+        ' Abbrechen keeps the list's texts.
+        Punkteprogramm.My.MyProject.Forms.NG_Manteldrucken.fuellen(al)
+        Bedienen(Sub() Punkteprogramm.My.MyProject.Forms.NG_Manteldrucken.ShowDialog(), Sub(f)
+                                                          Punkteprogramm.My.MyProject.Forms.NG_Manteldrucken.Geschriebenbox.Text = "anders"
+                                                          f.DialogResult = DialogResult.Cancel
+                                                      End Sub)
+        Assert.Equal("12.10.2026", al.geschrieben)
+    End Sub
+
+    <Fact>
+    Public Sub Punktestreifen_fuer_die_gewaehlten_Schueler()
+        Dim al As NG_Arbeitliste = Druckdaten()(1)
+        Punkteprogramm.My.MyProject.Forms.NG_NotenblattplusDruckDlg.vorbereiten(al, al.top.top, al.top)
+        Punkteprogramm.My.MyProject.Forms.NG_NotenblattplusDruckDlg.Show()
+        Punkteprogramm.My.MyProject.Forms.NG_NotenblattplusDruckDlg.Schuelerliste.SetItemChecked(1, False)
+        Assert.Equal(1, Seiten(Sub() Punkteprogramm.My.MyProject.Forms.NG_NotenblattplusDruckDlg.Drucken.PerformClick()))
+        ' A strip too tall for two on a page: 140 tasks take ten rows of columns, so each of the
+        ' three students gets a page.
+        al.setaufgaben(140)
+        Punkteprogramm.My.MyProject.Forms.NG_NotenblattplusDruckDlg.vorbereiten(al, al.top.top, al.top)
+        Punkteprogramm.My.MyProject.Forms.NG_NotenblattplusDruckDlg.Show()
+        Assert.Equal(3, Seiten(Sub() Punkteprogramm.My.MyProject.Forms.NG_NotenblattplusDruckDlg.Drucken.PerformClick()))
+    End Sub
+
+    <Fact>
+    Public Sub Druckgroesse_zeigt_die_Groesse_der_Liste()
+        For Each m In {1, 2, 3, 0}
+            Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.einrichten(m)
+            Assert.Equal({m <> 2 And m <> 3, m = 2, m = 3}, {Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.RadioButton1.Checked, Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.RadioButton2.Checked, Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.RadioButton3.Checked})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Unter_Mono_geht_ein_Druck_nach_der_Vorschau_an_den_Drucker()
+        Dim doc As New PrintDocument
+        AddHandler doc.PrintPage, Sub(o, e) e.Graphics.DrawString("Druck", FONT_A11B, Brushes.Black, 100, 100)
+        BildDruckSteuerung.Einrichten(doc)
+        ' Mono's preview leaves its controller on the document.
+        doc.PrintController = New PreviewPrintController
+        doc.Print()
+        Assert.IsType(Of BildDruckSteuerung)(doc.PrintController)
+    End Sub
+End Class
