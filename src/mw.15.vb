@@ -44,7 +44,12 @@ Partial Public Class mw
     End Sub
 
     Private Sub OnlinehilfeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OnlinehilfeToolStripMenuItem.Click
-        System.Diagnostics.Process.Start("https://www.punktehilfe.example/index.php/punkte")
+        Try
+            System.Diagnostics.Process.Start("https://www.punktehilfe.example/index.php/punkte")
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono cannot open a web address itself; the desktop's opener hands it to the browser.
+            System.Diagnostics.Process.Start("xdg-open", "https://www.punktehilfe.example/index.php/punkte")
+        End Try
     End Sub
 
     Private Sub ImportierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImportierenToolStripMenuItem.Click
