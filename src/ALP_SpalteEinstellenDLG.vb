@@ -1,17 +1,18 @@
 ''' <summary>
 ''' Print settings of one column of a work list (NG_Punkteliste: double click or context menu
-''' on a task's title or maximum): a page break before it, a gap before it, or left out of the print.
-''' The caller reads RadioButton1 to 3 and TextBox1 (the gap in mm, stored times four).
+''' on a task's title or maximum): the dialog of ALP_ZeileEinstellenDLG with its own texts.
 ''' </summary>
 Public Class ALP_SpalteEinstellenDLG
-    ''' <summary>
-    ''' Shows the current setting: -1 is a page break, below -1 not printed, otherwise the gap.
-    ''' </summary>
-    Public Sub einrichten(ByVal abstand As Integer, ByVal titel As String)
+    Inherits ALP_ZeileEinstellenDLG
+
+    Public Sub New()
+        RadioButton1.Text = "Seitenumbruch vor dieser Spalte"
+        RadioButton3.Text = "Spalte nicht drucken"
+        Text = "Spalten Einstellungen"
+    End Sub
+
+    Public Overrides Sub einrichten(ByVal abstand As Integer, ByVal titel As String)
+        MyBase.einrichten(abstand, titel)
         Label1.Text = "Spalte: " & titel
-        RadioButton1.Checked = (abstand = -1)
-        RadioButton3.Checked = (abstand < -1)
-        RadioButton2.Checked = (abstand >= 0)
-        If abstand >= 0 Then TextBox1.Text = abstand / 4 Else TextBox1.Text = "0"
     End Sub
 End Class

@@ -7,7 +7,7 @@ Public Class ALP_ZeileEinstellenDLG
     ''' <summary>
     ''' Shows the current setting: -1 is a page break, below -1 not printed, otherwise the gap.
     ''' </summary>
-    Public Sub einrichten(ByVal abstand As Integer, ByVal titel As String)
+    Public Overridable Sub einrichten(ByVal abstand As Integer, ByVal titel As String)
         Label1.Text = "Zeile: " & titel
         RadioButton1.Checked = (abstand = -1)
         RadioButton3.Checked = (abstand < -1)

@@ -1,9 +1,12 @@
 ''' <summary>
-''' Asks for the name and code of an encrypted data file when it is opened (mw.3.vb HauptdatenLaden).
+''' Asks for the name and code of an encrypted data file when it is opened (mw.3.vb HauptdatenLaden):
+''' the dialog of CryptDlg with its own texts.
 ''' </summary>
 Public Class DeCryptDlg
-    Private Sub DeCryptDlg_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' The code is typed anew each time; the name stays from the last time.
-        Codebox.Text = ""
+    Inherits CryptDlg
+
+    Public Sub New()
+        Label1.Text = "Die Datei ist verschlüsselt. Name und Code eingeben:"
+        Text = "Verschlüsselte Datei öffnen"
     End Sub
 End Class
