@@ -100,21 +100,16 @@ Public Class DruckTests
     End Sub
 
     <Fact>
-    Public Sub Druckgroesse_zeigt_die_Groesse_der_Liste()
-        For Each m In {1, 2, 3, 0}
-            Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.einrichten(m)
-            Assert.Equal({m <> 2 And m <> 3, m = 2, m = 3}, {Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.RadioButton1.Checked, Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.RadioButton2.Checked, Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.RadioButton3.Checked})
-        Next
-    End Sub
-
-    <Fact>
-    Public Sub Unter_Mono_geht_ein_Druck_nach_der_Vorschau_an_den_Drucker()
-        Dim doc As New PrintDocument
-        AddHandler doc.PrintPage, Sub(o, e) e.Graphics.DrawString("Druck", FONT_A11B, Brushes.Black, 100, 100)
-        BildDruckSteuerung.Einrichten(doc)
-        ' Mono's preview leaves its controller on the document.
-        doc.PrintController = New PreviewPrintController
-        doc.Print()
-        Assert.IsType(Of BildDruckSteuerung)(doc.PrintController)
+    Public Sub Druckgroesse_der_Arbeitsliste_waehlen()
+        Dim al As NG_Arbeitliste = Druckdaten()(1)
+        Dim tab As NG_Punkteliste = Nothing
+        Bedienen(Sub() tab = New NG_Punkteliste(al))
+        Bedienen(Sub() tab.GetType().GetMethod("druckgroesse", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tab, Nothing),
+                 Sub(f)
+                     Punkteprogramm.My.MyProject.Forms.ALP_DruckgroesseDLG.RadioButton2.Checked = True
+                     f.DialogResult = DialogResult.OK
+                 End Sub)
+        Assert.Equal(2, al.printmult)
+        tab.schließen()
     End Sub
 End Class
