@@ -57,6 +57,7 @@ Public Class MData
             ' Files from a newer version are rejected, while equal or older versions are read.
             If v <= My.Resources.FileVersion Then
                 M_Schulname = file.readline
+                mw.config.Schule = M_Schulname
                 M_Lehrer = file.readline
                 M_Schuljahr = file.readline
                 M_Sdata_Date = file.readline
@@ -171,6 +172,7 @@ Public Class MData
         ' The school name is still empty in a new object, so the default name from the resources
         ' is always used here.
         If M_Schulname = "" Then M_Schulname = My.Resources.Schule
+        mw.config.Schule = M_Schulname
         mw.config.D_Vorbes = True
         M_S_Anz = 0
         M_G_Anz = 0

@@ -101,7 +101,9 @@ Public Class NG_DLG_SchuelerUebersicht
 
     Private Sub DRefresh()
         ' Removing and re-adding hides the group tab when no group is set; the re-added tab is
-        ' appended after the all-students tab.
+        ' appended after the all-students tab. The all-students tab is selected first: Mono
+        ' does not show the page that moves into the removed selected page's place.
+        TabControl1.SelectedTab = TabPage2
         TabControl1.TabPages.Remove(TabPage1)
 
         If Gruppe IsNot Nothing Then

@@ -179,12 +179,12 @@ Partial Public Class NG_TAB_KlassenListe
             List_Spalten = DLG_klassenliste_spalten.ListBox1.Items.Count
         End If
         ' Repaints the panel so the new columns show at once.
-        Me.Refresh()
+        List_Layer.Refresh()
     End Sub
 
     Private Sub QuerryTitle()
         List_Title = stringdialog.getstring("Listentitel:", My.Resources.progname, "")
-        Me.Refresh()
+        List_Layer.Refresh()
     End Sub
 
     Private Sub FrmPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)

@@ -155,6 +155,9 @@ Public Class TAB_Master
             TAB_Form.Dispose()
             Me.Dispose()
         Else
+            ' Another page is selected first: Mono leaves the page that moves into a removed
+            ' selected page's place hidden.
+            If mw.TabAnsichten.SelectedTab Is Me Then mw.TabAnsichten.DeselectTab(Me)
             mw.TabAnsichten.TabPages.Remove(Me)
             Me.Dispose()
         End If

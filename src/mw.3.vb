@@ -59,7 +59,7 @@ Partial Public Class mw
     Private Sub mw_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Dim FN As String
         If My.Application.CommandLineArgs.Count > 0 Then
-            FN = My.Application.CommandLineArgs.Item(0)
+            FN = Path.GetFullPath(My.Application.CommandLineArgs.Item(0))
         Else
             FN = ""
         End If

@@ -21,10 +21,8 @@ Partial Public Class mw
         If nod.Level <> 0 Then Exit Sub
         kl = hauptdaten.GfromNode(nod.Index)
         If kl Is Nothing Then Exit Sub
-        ' The new tab is stored in the next free slot, and the counter then counts the open tabs.
+        ' The new tab registers itself in My_Tabs (TAB_Master.New).
         Dim NG_TAB_Result As New NG_TAB_KlassenListe(kl)
-        My_Tabs(My_Tabs_count) = NG_TAB_Result
-        My_Tabs_count += 1
     End Sub
 
 #End Region
@@ -177,6 +175,8 @@ Partial Public Class mw
         ' treated as a work list.
         Select Case li.typenr
             Case 11
+                ' The exam list's node follows its main list's node and shows the exam list.
+                If aktivNode.Index <> li.Node Then NG_PrintVorschau(li, aktivNode.Index) : Exit Sub
                 ' These fields are set on every print so they hold the list now printed, not the
                 ' one from an earlier print.
                 nggr = kl
@@ -246,6 +246,7 @@ Partial Public Class mw
         li = fa.LfromNode(aktivNode.Index)
         Select Case li.typenr
             Case 11
+                If aktivNode.Index <> li.Node Then NG_Printlist(li, aktivNode.Index) : Exit Sub
                 nggr = kl
                 ngfa = fa
                 nghl = li

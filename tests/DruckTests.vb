@@ -112,4 +112,34 @@ Public Class DruckTests
         Assert.Equal(2, al.printmult)
         tab.schließen()
     End Sub
+
+    ''' <summary>
+    ''' The exam list's node in the navigator prints the exam list, not the main list beside it.
+    ''' </summary>
+    <Fact>
+    Public Sub Pruefungsliste_drucken_aus_dem_Navigator()
+        Dim h = Hauptfenster
+        Dim fa As FData = Beispieldaten()("5a").Fach(0)
+        fa.IsPrFach = True
+        Dim hl As NG_Hauptliste = fa(0)
+        h.Listenanzeigen()
+        Dim knoten As TreeNode = h.TreeView1.Nodes(0).Nodes(0).Nodes(1)
+        Assert.Equal("Prüfungsliste", knoten.Text)
+        Dim bild = Function(job As Action)
+                       Dim vorschau As New PreviewPrintController
+                       h.FastPrint.PrintController = vorschau
+                       h.drucken = True
+                       Bedienen(job, Antwort(DialogResult.OK))
+                       Dim ms As New IO.MemoryStream
+                       vorschau.GetPreviewPageInfo()(0).Image.Save(ms, Drawing.Imaging.ImageFormat.Png)
+                       Return Convert.ToBase64String(ms.ToArray())
+                   End Function
+        ' The right-click on the node sets the active node, then Liste drucken.
+        Dim ausNavigator = bild(Sub()
+                                    GetType(mw).GetField("aktivNode", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(h, h.TreeView1.Nodes(0).Nodes(0).Nodes(1))
+                                    GetType(mw).GetMethod("ListeItem7_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(h, {Nothing, EventArgs.Empty})
+                                End Sub)
+        Assert.Equal(bild(Sub() h.NG_Printlist(hl, knoten.Index)), ausNavigator)
+        Assert.NotEqual(bild(Sub() h.NG_Printlist(hl, hl.Node)), ausNavigator)
+    End Sub
 End Class

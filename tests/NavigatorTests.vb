@@ -340,4 +340,55 @@ Public Class NavigatorTests
         Assert.EndsWith(";5a", zeilen(0))
         Assert.Equal(11, zeilen(0).Split(";"c).Length)
     End Sub
+
+    <Fact>
+    Public Sub Schueler_anzeigen_alle_und_Gruppe()
+        Beispieldaten()
+        Klick("SchülerAnzeigenToolStripMenuItem1_Click")
+        Dim f = Punkteprogramm.My.MyProject.Forms.NG_DLG_SchuelerUebersicht
+        Assert.True(f.SList_All.Visible)
+        Assert.Equal(4, f.SList_All.Items.Count)
+        f.Close()
+        Waehle(0)
+        Klick("SchülerAnzeigenToolStripMenuItem_Click")
+        f = Punkteprogramm.My.MyProject.Forms.NG_DLG_SchuelerUebersicht
+        Assert.True(f.SList_All.Visible)
+        Assert.Equal(3, f.SList_Gruppe.Items.Count)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Gruppenliste_Spalten_und_Titel()
+        Beispieldaten()
+        Waehle(0)
+        Klick("KlasseItem3b_Click")
+        Dim tab = DirectCast(h.TabAnsichten.SelectedTab, NG_TAB_KlassenListe)
+        Bedienen(Sub() tab.TAB_Menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Spalten bearbeiten").PerformClick(),
+                 Sub(f)
+                     DirectCast(f, DLG_klassenliste_spalten).ListBox1.Items.AddRange({"Anwesend", "Geld"})
+                     f.DialogResult = DialogResult.OK
+                 End Sub)
+        Bedienen(Sub() tab.TAB_Menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Überschrift bearbeiten").PerformClick(), Eingabe("Ausflug"))
+        Assert.Equal(2, tab.List_Spalten)
+        Assert.Equal("Geld", tab.List_STitle(1))
+        Assert.Equal("Ausflug", tab.List_Title)
+        tab.schließen()
+    End Sub
+
+    <Fact>
+    Public Sub Info_Schulname_der_Datei_gilt_fuer_Drucke()
+        Dim d = Beispieldaten()
+        d.Schule = "FOS Musterstadt"
+        Dim s As New StringSave("", Nothing)
+        d.speichern(s)
+        ' A new run: the settings hold no school name until a file is loaded.
+        h.config.Schule = ""
+        h.hauptdaten = New MData(New StringSave(s.Text, Nothing))
+        Klick("AboutToolStripMenuItem_Click")
+        Dim info = DirectCast(h.TabAnsichten.SelectedTab, TAB_Info)
+        info.ActivateTab()
+        Assert.Equal("FOS Musterstadt", h.config.Schule)
+        Assert.Equal("FOS Musterstadt", h.hauptdaten.Schule)
+        info.schließen()
+    End Sub
 End Class
