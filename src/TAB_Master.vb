@@ -156,8 +156,10 @@ Public Class TAB_Master
             Me.Dispose()
         Else
             ' Another page is selected first: Mono leaves the page that moves into a removed
-            ' selected page's place hidden.
+            ' selected page's place hidden. The focus leaves the page before it is removed, as in
+            ' FreeMe, or Mono moves it into a tab control that may have no page left.
             If mw.TabAnsichten.SelectedTab Is Me Then mw.TabAnsichten.DeselectTab(Me)
+            mw.TabAnsichten.Focus()
             mw.TabAnsichten.TabPages.Remove(Me)
             Me.Dispose()
         End If

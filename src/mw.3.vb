@@ -308,15 +308,15 @@ Gar_nicht_erster_Versuch:
             If resgerner = MsgBoxResult.Cancel Then Exit Sub
         End If
 
-        If hauptdaten IsNot Nothing Then
-            hauptdaten.kill()
-            hauptdaten = Nothing
-        End If
-
         ' Closes all open tabs before the data they show is released.
         For k = My_Tabs_count - 1 To 0 Step -1
             If My_Tabs(k) IsNot Nothing Then My_Tabs(k).AlleSchliessen()
         Next
+
+        If hauptdaten IsNot Nothing Then
+            hauptdaten.kill()
+            hauptdaten = Nothing
+        End If
 
         ' hauptdaten is Nothing here, so this only clears the tree.
         treeViewfuellen()

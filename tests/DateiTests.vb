@@ -266,4 +266,19 @@ Public Class DateiTests
         Assert.Equal("", h.NG_Dateiname)
         Assert.True(h.ischanged)
     End Sub
+
+    <Fact>
+    Public Sub Oeffnen_schliesst_die_Tabs_bevor_die_Daten_gehen()
+        SichtbaresHauptfenster()
+        Beispieldaten()
+        h.AboutToolStripMenuItem.PerformClick()
+        Dim schule = CType(GetType(TAB_Info).GetField("textb", Privat).GetValue(h.TabAnsichten.SelectedTab), TextBox)
+        schule.Focus()
+        schule.Text = "FOS Neu"
+        ' Unsaved changes: not saved; the file dialog is cancelled.
+        Bedienen(AddressOf h.OpenToolStripMenuItem.PerformClick, Antwort(DialogResult.No))
+        Assert.Empty(h.TabAnsichten.TabPages)
+        Assert.Equal("FOS Neu", h.config.Schule)
+        h.Hide()
+    End Sub
 End Class

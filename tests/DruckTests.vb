@@ -45,15 +45,25 @@ Public Class DruckTests
     End Function
 
     ''' <summary>
-    ''' Runs job with the shared print document on a preview controller (the print dialog answered
-    ''' with OK) and gives the number of pages printed.
+    ''' The number of pages that job prints (see Vorschau).
     ''' </summary>
     Private Function Seiten(ByVal job As Action, ParamArray schritte() As Action(Of Form)) As Integer
-        Dim vorschau As New PreviewPrintController
-        Hauptfenster.FastPrint.PrintController = vorschau
+        Return Vorschau(job, schritte).GetPreviewPageInfo().Length
+    End Function
+
+    ''' <summary>
+    ''' Runs job with the shared print document on a preview controller (the print dialog answered
+    ''' with OK) and gives the controller with the pages printed.
+    ''' </summary>
+    Private Function Vorschau(ByVal job As Action, ParamArray schritte() As Action(Of Form)) As PreviewPrintController
+        Dim steuerung As New PreviewPrintController
+        ' Set as each print begins, after the start's own controller (mw_Load) is put in.
+        Dim setzen As PrintEventHandler = Sub() Hauptfenster.FastPrint.PrintController = steuerung
+        AddHandler Hauptfenster.FastPrint.BeginPrint, setzen
         Hauptfenster.drucken = True
         Bedienen(job, If(schritte.Length > 0, schritte, {Antwort(DialogResult.OK)}))
-        Return vorschau.GetPreviewPageInfo().Length
+        RemoveHandler Hauptfenster.FastPrint.BeginPrint, setzen
+        Return steuerung
     End Function
 
     <Fact>
@@ -126,12 +136,8 @@ Public Class DruckTests
         Dim knoten As TreeNode = h.TreeView1.Nodes(0).Nodes(0).Nodes(1)
         Assert.Equal("Prüfungsliste", knoten.Text)
         Dim bild = Function(job As Action)
-                       Dim vorschau As New PreviewPrintController
-                       h.FastPrint.PrintController = vorschau
-                       h.drucken = True
-                       Bedienen(job, Antwort(DialogResult.OK))
                        Dim ms As New IO.MemoryStream
-                       vorschau.GetPreviewPageInfo()(0).Image.Save(ms, Drawing.Imaging.ImageFormat.Png)
+                       Vorschau(job).GetPreviewPageInfo()(0).Image.Save(ms, Drawing.Imaging.ImageFormat.Png)
                        Return Convert.ToBase64String(ms.ToArray())
                    End Function
         ' The right-click on the node sets the active node, then Liste drucken.

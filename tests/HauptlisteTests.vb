@@ -132,4 +132,14 @@ Public Class HauptlisteTests
         tab.schließen()
         Assert.DoesNotContain(tab, Hauptfenster.TabAnsichten.TabPages.Cast(Of TabPage)())
     End Sub
+
+    <Fact>
+    Public Sub Einzigen_Tab_mit_dem_Fokus_in_einem_Feld_schliessen()
+        Dim h = SichtbaresHauptfenster()
+        Dim tab As New NG_TAB_Hauptliste(Hauptliste())
+        CType(Feld(tab, "dyntextfeld"), TextBox(,))(0, 0).Focus()
+        tab.TAB_Menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Ansicht schließen").PerformClick()
+        Assert.Empty(h.TabAnsichten.TabPages)
+        h.Hide()
+    End Sub
 End Class

@@ -14,6 +14,16 @@ Friend Module Programm
     End Property
 
     ''' <summary>
+    ''' The main window shown, so that the focus moves as it does for a user. Its start reads the
+    ''' test runner's first argument as a data file; the windows that this opens are cancelled.
+    ''' </summary>
+    Public Function SichtbaresHauptfenster() As mw
+        Dim h As mw = Hauptfenster
+        If Not h.Visible Then Bedienen(Sub() h.Show())
+        Return h
+    End Function
+
+    ''' <summary>
     ''' Runs job; each modal window it opens (message box or dialog) is handed in turn to the next
     ''' step, which fills it in and closes it. Returns the captions and texts of the windows seen.
     ''' </summary>
