@@ -133,7 +133,8 @@ Public Class KGData
     ' method to import a new subject
     Public Function FachImportieren(ByVal file As StringSave, ByVal lv As Integer) As Boolean
         ' The subject name is read here, so the FData constructor goes on with the line after it.
-        ' It returns False when the tag is missing or the name already exists in this class.
+        ' It returns False when the tag is missing, the name already exists in this class or the
+        ' class already has 40 subjects.
         If file.readline = "<FData>" Then
             Dim fn As String = file.readline
             For i = 0 To Faecherzahl - 1
@@ -142,6 +143,10 @@ Public Class KGData
                     Return False
                 End If
             Next
+            If M_Fachzahl >= 40 Then
+                MsgBox("Maximale Anzahl von 40 Fächern für diese Klasse/Gruppe ist erreicht!", MsgBoxStyle.Exclamation, My.Resources.progname)
+                Return False
+            End If
             M_Fach(M_Fachzahl) = New FData(fn, file, lv, Me)
             M_Fachzahl += 1
             Return True
@@ -266,6 +271,7 @@ Public Class KGData
             For i = 0 To M_Fachzahl - 1
                 If fn.Fach = M_Fach(i).Fach Then
                     MsgBox("Diese Klasse/Gruppe besitzt schon ein Fach mit dem Namen " & fn.Fach & ".", MsgBoxStyle.Exclamation, My.Resources.progname)
+                    Exit Sub
                 End If
             Next
             M_Fach(M_Fachzahl) = New FData(fn, Me)

@@ -16,6 +16,11 @@ Public Class MData
     Private M_G_Anz As Integer
     Private M_S_Klassen(300) As String
     Private M_S_Klassenzahl
+    ''' <summary>
+    ''' True once the loading constructor has read a file up to its closing tag; HauptdatenLaden
+    ''' accepts nothing less.
+    ''' </summary>
+    Public Gelesen As Boolean
 
     ''' <summary>
     ''' Writes the record in a fixed line order: tag, version, school, teacher, year, date, flag,
@@ -94,6 +99,7 @@ Public Class MData
                 ' group.
                 If file.readline = "</Punktemanager>" Then
                     mw.ischanged = False
+                    Gelesen = True
                 Else
                     MsgBox("Fehler beim Einladen der Dateiinfo.")
                     Me.Finalize()
@@ -319,7 +325,7 @@ Public Class MData
     ''' Group names are kept unique, and a duplicate is refused with a message.
     ''' </summary>
     Public Function GruppeAnlegen(ByRef Name As String, Optional ByRef istKlasse As Boolean = False) As Boolean
-        If M_G_Anz < 199 Then
+        If M_G_Anz < 200 Then
             Dim j As Integer
             Dim exist = False
             For j = 0 To M_G_Anz - 1
@@ -356,7 +362,7 @@ Public Class MData
     ''' Copies an existing group into this record without checking its name against existing groups.
     ''' </summary>
     Public Function GruppeAnlegen(ByVal KG As KGData) As Boolean
-        If M_G_Anz < 199 Then
+        If M_G_Anz < 200 Then
             M_Gruppen(M_G_Anz) = New KGData(KG, Me)
             If KG.IstKlasse Then
                 For j = 0 To (M_S_Anz - 1)
@@ -466,8 +472,8 @@ Public Class MData
     ''' example, pupils in 5b, 5a, 5b give 5a, 5b with a count of 2.
     ''' </summary>
     Public Sub KlassenUebersicht()
+        M_S_Klassenzahl = 0
         If M_S_Anz > 0 Then
-            M_S_Klassenzahl = 0
             Dim flag As Boolean
             For i As Integer = 0 To M_S_Anz - 1
                 flag = False

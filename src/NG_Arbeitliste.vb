@@ -131,7 +131,7 @@ Public Class NG_Arbeitliste
         al_transto = 0
         t_ch = False
         For i = 0 To 50
-            L_Schueler(i) = t.SchuelerIndex(i)
+            L_Schueler(i) = t.SchuelerId(i)
             For j = 0 To 139
                 al_eintrag(i, j) = t.eintrag(i, j, False, False)
             Next
@@ -897,7 +897,7 @@ Public Class NG_Arbeitliste
                         k = k + 1
                         j = j + temp
                     End If
-                    If temp = -0.75 Then k = k + 1
+                    If temp = -0.75 And zscount(nr, i) Then k = k + 1
                 Next
             ElseIf nr < zws And schueler = -1 Then
                 For i = 0 To teilaufgaben - 1
@@ -906,7 +906,7 @@ Public Class NG_Arbeitliste
                         k = k + 1
                         j = j + temp
                     End If
-                    If temp = -0.75 Then k = k + 1
+                    If temp = -0.75 And zscount(nr, i) Then k = k + 1
                 Next
             End If
             If k > 0 Then Return j Else Return -0.25
@@ -1234,7 +1234,8 @@ Public Class NG_Arbeitliste
     End Function
     ''' <summary>
     ''' Repeats the v_seiten fill and reports whether the closing block extro had to move to a page
-    ''' of its own. The two must stay in step, or page counts and layout will disagree.
+    ''' of its own. The two must stay in step, or page counts and layout will disagree. The closing
+    ''' block prints at its own size at every printmult, so extro is not scaled in the test.
     ''' </summary>
     Function infoseite(ByVal sh As Integer, Optional ByVal intro As Integer = 30, Optional ByVal extro As Integer = 180) As Boolean
         Dim hoehe(50) As Integer, i As Integer, j As Integer
@@ -1262,7 +1263,7 @@ Public Class NG_Arbeitliste
             j = j + 1
         Loop
 
-        If hoehe(i) < extro * printmult Then
+        If hoehe(i) < extro Then
             i = i + 1
             hoehe(i) = hoehe(i) - (intro + extro) * printmult
             infoseite = True

@@ -122,6 +122,10 @@ Public Class NG_Hauptliste
             pl_legast(n) = Liste.legastx(n)
             pl_aps(n) = Liste.pl_aps(n)
             pl_apm(n) = Liste.pl_apm(n)
+            pl_ahj11(n) = Liste.pl_ahj11(n)
+            For l = 0 To 2
+                pl_ahjg(n, l) = Liste.pl_ahjg(n, l)
+            Next
         Next
         ' Runs after the row copy, so students already copied are not added a second time.
         SchuelerSync()
@@ -400,7 +404,7 @@ Public Class NG_Hauptliste
             End If
         End Get
         Set(ByVal value As Boolean)
-            If schueler >= 0 And schueler < 89 Then
+            If schueler >= 0 And schueler < 90 Then
                 If pl_legast(schueler) <> value Then
                     pl_legast(schueler) = value
                     mw.ischanged = True
@@ -473,7 +477,7 @@ Public Class NG_Hauptliste
             End If
         End Get
         Set(ByVal value As Boolean)
-            If schueler >= 0 And schueler < 89 Then
+            If schueler >= 0 And schueler < 90 Then
                 If pl_gueltig(schueler, halbjahr) <> value Then
                     pl_gueltig(schueler, halbjahr) = value
                     mw.ischanged = True
@@ -778,12 +782,14 @@ Public Class NG_Hauptliste
                     If value >= 0 And value <= 10 Then
                         Dim erg As MsgBoxResult
                         ' Without warn the change is applied without asking. If the user answers
-                        ' No, the default stays unchanged.
+                        ' No, the default and the rows stay unchanged.
                         If warn Then erg = MsgBox("Soll die Gewichtung geändert werden?", MsgBoxStyle.YesNo, My.Resources.progname) Else erg = MsgBoxResult.Yes
                         If erg = MsgBoxResult.Yes Then
                             pl_mg(nummer) = Math.Ceiling(value * 10) / 10
                             AenderungSetzen()
                             mw.ischanged = True
+                        Else
+                            Exit Property
                         End If
                     End If
                 End If

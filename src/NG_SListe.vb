@@ -54,10 +54,9 @@ Public Class NG_SListe
                 Next
                 Dim ret As Double
                 If gew > 0 Then
-                    ' Two decimal places, nudged by the same 0.0049 first. Example: a mean of
-                    ' 11.3333 becomes 1133.82 after the nudge and scaling, CInt gives 1134, so the
-                    ' result is 11.34.
-                    ret = CInt(((erg / gew) + 0.0049) * 100) / 100
+                    ' Two decimal places, nudged by the same 0.0049 after scaling. Example: a mean
+                    ' of 11.3333 becomes 1133.3382, CInt gives 1133, so the result is 11.33.
+                    ret = CInt((erg / gew) * 100 + 0.0049) / 100
                 Else
                     ret = -1
                 End If
@@ -69,9 +68,7 @@ Public Class NG_SListe
     End Property
     Public Overrides ReadOnly Property hatergebnis(Id As Integer) As Boolean
         Get
-            ' The Integer result is converted to Boolean: any nonzero value, -1 included, passes,
-            ' and 0 fails.
-            If ergebnis(Id) Then
+            If IstSchueler(Id) Then
                 If punktzahl(SchuelerIndex(Id)) >= 0 Then
                     Return True
                 Else
@@ -458,7 +455,7 @@ Public Class NG_SListe
         Next
         For i = 0 To 10
             gewicht(i) = t.gewicht(i)
-            teiltitel(i) = t.teiltitel(i)
+            ueberschrift(i) = t.ueberschrift(i)
         Next
         anzteil = t.anzteil
 
@@ -590,7 +587,7 @@ Public Class NG_SListe
             Next
             temp = file.readline
             z = z + 1
-            If z > 89 Then
+            If z > 89 And temp <> "</SListe>" Then
                 MsgBox("Fehler beim Laden von " & titel)
                 Finalize()
                 Exit Sub
@@ -650,7 +647,7 @@ Public Class NG_SListe
         Else
             L_Schueler(0) = Id
             For k = 0 To 10
-                eintrag(0, k) = -1
+                teile(0, k) = (-1)
             Next
             mw.ischanged = True
         End If
@@ -709,13 +706,13 @@ Public Class NG_SListe
 
     Public Property teilerg(snr As Integer, teil As Integer) As Integer
         Get
-            If ((snr >= 0) And (snr < teilnehmer)) Then
+            If ((snr >= 0) And (snr < AnzSchueler)) Then
                 Return teile(snr, teil)
             End If
             Return (-1)
         End Get
         Set(value As Integer)
-            If ((snr >= 0) And (snr < teilnehmer)) Then
+            If ((snr >= 0) And (snr < AnzSchueler)) Then
                 teile(snr, teil) = value
             End If
         End Set

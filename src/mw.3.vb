@@ -19,7 +19,7 @@ Partial Public Class mw
             daten = New MData(sstream)
             force_crypt = False
             VerschlüsselnToolStripMenuItem.Checked = False
-            HauptdatenLaden = True
+            HauptdatenLaden = daten.Gelesen
         Else
             If DeCryptDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                 sstream.cryptstring(DeCryptDlg.Namebox.Text, DeCryptDlg.Codebox.Text)
@@ -36,10 +36,10 @@ Partial Public Class mw
                         ng_Username = DeCryptDlg.Namebox.Text
                         daten = New MData(sstream)
                         VerschlüsselnToolStripMenuItem.Checked = True
-                        HauptdatenLaden = True
+                        HauptdatenLaden = daten.Gelesen
                     Else
-                        ' On every failure the data is replaced by an empty MData and False is
-                        ' returned, so the caller's reference never stays Nothing here.
+                        ' On a failed code check the data is replaced by an empty MData and False
+                        ' is returned, so the caller's reference never stays Nothing here.
                         daten = New MData("", 0)
                         HauptdatenLaden = False
                     End If

@@ -116,6 +116,22 @@ Public Class DateiTests
     End Sub
 
     <Fact>
+    Public Sub Neuere_oder_unvollstaendige_Datei_wird_nicht_geladen()
+        Beispieldaten()
+        Dim datei = Path.Combine(Ordner(), "klasse.pdmx")
+        Speichern(datei, False)
+        Dim zeilen = File.ReadAllLines(datei)
+        File.WriteAllLines(datei, zeilen.Take(zeilen.Length - 1))
+        Dim ok As Boolean = True
+        Assert.Contains("Fehler beim Einladen", Bedienen(Sub() ok = Laden(datei)).Single())
+        Assert.False(ok)
+        zeilen(1) = "99"
+        File.WriteAllLines(datei, zeilen)
+        Assert.Contains("neuere Version", Bedienen(Sub() ok = Laden(datei)).Single())
+        Assert.False(ok)
+    End Sub
+
+    <Fact>
     Public Sub Erstes_Speichern_rotiert_die_Sicherungen()
         Beispieldaten()
         Dim dir = Ordner()

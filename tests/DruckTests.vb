@@ -121,6 +121,19 @@ Public Class DruckTests
                  End Sub)
         Assert.Equal(2, al.printmult)
         tab.schließen()
+        ' The closing block keeps its size at twice the size: with a gap that leaves room for it
+        ' only unscaled, it stays on the last page, and the first page names the right total.
+        al.setaufgaben(10)
+        al.vabstand(0) = 300
+        Dim gesamt = GetType(mw).GetField("p_sz", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim angekuendigt As Integer = 0
+        Dim seite As PrintPageEventHandler = Sub() If angekuendigt = 0 Then angekuendigt = gesamt.GetValue(Hauptfenster)
+        Dim steuerung = Vorschau(Sub()
+                                     AddHandler Hauptfenster.FastPrint.BeginPrint, Sub() AddHandler Hauptfenster.FastPrint.PrintPage, seite
+                                     Hauptfenster.NG_Printlist(al, 0)
+                                 End Sub)
+        RemoveHandler Hauptfenster.FastPrint.PrintPage, seite
+        Assert.Equal(steuerung.GetPreviewPageInfo().Length, angekuendigt)
     End Sub
 
     ''' <summary>

@@ -89,6 +89,9 @@ Public Class HauptlisteTests
         Bedienen(Sub() Eingeben(k(0), "Ex"), Antwort(DialogResult.Cancel))
         Assert.Equal("mü", pl.ma(0))
         Assert.Equal("mü", k(0).Text)
+        ' Refused with warn and alle: neither the header nor the rows take the new weight.
+        Bedienen(Sub() pl.mg(1, True, True) = 4, Antwort(DialogResult.No))
+        Assert.Equal({1.0, 1.0}, {pl.mg(1), pl.meg(0, 1)})
         tab.schließen()
     End Sub
 

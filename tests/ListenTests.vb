@@ -91,6 +91,11 @@ Public Class ListenTests
         Assert.Equal(90, li.spkey(15))
         ' The old tab closed and a new one shows the list.
         Assert.Equal(1, li.touch)
+        ' A "-" only in the task outside the subtotal leaves Bauer's subtotal empty.
+        li.eintrag(1, 0) = -0.25
+        li.eintrag(1, 1) = -0.25
+        li.eintrag(1, 2) = -0.75
+        Assert.Equal(-0.25, li.ZWSumme(1, 0))
     End Sub
 
     <Fact>
@@ -153,6 +158,10 @@ Public Class ListenTests
         Eingeben(tab, tab.dyntextfeld(0, 1), "9")
         ' (2 * 12 + 9) / 3 = 11
         Assert.Equal({"11", "11"}, {tab.dyntext(0, 2).Text, tab.dyntext(0, 3).Text})
+        ' (2 * 12 + 10) / 3 = 11.333 shows two decimals, rounded down.
+        Eingeben(tab, tab.dyntextfeld(1, 0), "12")
+        Eingeben(tab, tab.dyntextfeld(1, 1), "10")
+        Assert.Equal("11,33", tab.dyntext(1, 3).Text)
         ' Warnen beim Überschreiben toggles its own menu entry.
         Rufe(tab, "WarnenUb", Nothing, EventArgs.Empty)
         Assert.False(DirectCast(tab.TAB_Menu.Items(12), ToolStripMenuItem).Checked)
@@ -172,6 +181,32 @@ Public Class ListenTests
                                                                                    End Sub)
         Assert.Equal(1, sl.steile)
         Assert.Equal(12, sl.ergebnis(0))
+    End Sub
+
+    <Fact>
+    Public Sub Leer_geladene_Sammelliste_nimmt_den_ersten_Schueler_ohne_Teile_auf()
+        Dim h = Hauptfenster
+        Bedienen(Sub() h.TabsSchliessen(True, True))
+        Dim d = Beispieldaten()
+        d("5a").Fach(0).SammellisteAnlegen("Leer")
+        Dim leer As NG_SListe = d("5a").Fach(0)(1)
+        For i = 1 To 3
+            leer.schuelerentf(0)
+        Next
+        Dim s As New StringSave("", Nothing)
+        d.speichern(s)
+        h.hauptdaten = New MData(New StringSave(s.Text, Nothing))
+        Dim sl As NG_SListe = h.hauptdaten("5a").Fach(0)(1)
+        ' Set up with two parts and Adler: no question about old entries, no part left at 0.
+        Dim tab As NG_TAB_SL = Nothing
+        Dim gesehen = Bedienen(Sub() tab = New NG_TAB_SL(sl), Sub(f)
+                                                                  Dim e = DirectCast(f, NG_SListEinrichten)
+                                                                  e.NumericUpDown1.Value = 2
+                                                                  e.CheckedListBox1.SetItemChecked(0, True)
+                                                                  e.BeginInvoke(Sub() e.OK_Button.PerformClick())
+                                                              End Sub)
+        Assert.Single(gesehen)
+        Assert.Equal({-1, -1, -1}, {sl.teilergID(101, 0), sl.teilergID(101, 2), sl.teilergID(101, 10)})
     End Sub
 
     <Fact>
