@@ -81,6 +81,10 @@ Beyond:
             client.Dispose()
         End Using
 Gar_nicht_erster_Versuch:
+        ' Clears a failed second download and ends the handling of the update checks, so that a
+        ' later error does not run the start again.
+        On Error GoTo -1
+        On Error GoTo 0
         hauptdaten = New MData("", 2018)
         NG_Dateiname = ""
         ischanged = False
@@ -116,6 +120,8 @@ Gar_nicht_erster_Versuch:
         AddHandler TreeView1.NodeMouseClick, AddressOf TreeView1_NodeMouseClick
         If FN <> "" Then
             hauptdaten.kill()
+            ' A file that cannot be read (missing, locked) is not loaded either.
+            On Error GoTo Nicht_geladen
             ' hauptdaten is passed ByRef and is replaced by the loaded data or by an empty MData.
             If HauptdatenLaden(FN, hauptdaten) Then
                 NG_Dateiname = FN
@@ -127,6 +133,7 @@ Gar_nicht_erster_Versuch:
                 ischanged = False
                 treeViewfuellen()
             Else
+Nicht_geladen:
                 NG_Dateiname = ""
                 hauptdaten.kill()
             End If
@@ -339,6 +346,13 @@ Gar_nicht_erster_Versuch:
                 NG_Dateiname = ""
                 hauptdaten.kill()
             End If
+        End If
+        ' A cancelled dialog loads nothing; an empty MData takes the place of the released data, as
+        ' in anlegen, so saving and closing find no Nothing.
+        If hauptdaten Is Nothing Then
+            hauptdaten = New MData("", 0)
+            ischanged = False
+            NG_Dateiname = ""
         End If
     End Sub
 

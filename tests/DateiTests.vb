@@ -275,10 +275,14 @@ Public Class DateiTests
         Dim schule = CType(GetType(TAB_Info).GetField("textb", Privat).GetValue(h.TabAnsichten.SelectedTab), TextBox)
         schule.Focus()
         schule.Text = "FOS Neu"
+        Dim alt = h.hauptdaten
         ' Unsaved changes: not saved; the file dialog is cancelled.
         Bedienen(AddressOf h.OpenToolStripMenuItem.PerformClick, Antwort(DialogResult.No))
         Assert.Empty(h.TabAnsichten.TabPages)
-        Assert.Equal("FOS Neu", h.config.Schule)
+        Assert.Equal("FOS Neu", alt.Schule)
+        ' Nothing is open now: Speichern writes nothing and asks nothing.
+        Assert.Empty(Bedienen(AddressOf h.SaveToolStripMenuItem.PerformClick))
+        Assert.False(h.ischanged)
         h.Hide()
     End Sub
 End Class
