@@ -133,8 +133,10 @@ Partial Public Class mw
             Do Until prnFile.EndOfStream
                 ' Each line needs at least six ';'-separated fields (index 0 to 5). A shorter line
                 ' raises an error that jumps to Fehlerbehandlung and aborts the rest of the
-                ' import.
+                ' import. An empty line, such as one at the end of the file, holds no record and is
+                ' skipped.
                 satz = Split(prnFile.ReadLine, ";")
+                If UBound(satz) = 0 AndAlso satz(0) = "" Then Continue Do
                 ' Es ergaben sich Fehler, daher wurden die "kleinen Klassen" speziell behandelt
                 If satz(4) = "WVR" Then satz(4) = "W"
                 If hauptdaten.SchuelerIdgueltig(satz(0)) Then
@@ -181,6 +183,7 @@ Partial Public Class mw
         End If
 Fehlerbehandlung:
         ' Der Fehler wird nur ausgegeben, wenn es im Try an keiner Stelle geklappt hat
+        If Not fehler Then prnFile.Close()
         If Not fehler Then MsgBox("Beim Einlesen der Datei " + datei + " trat ein Fehler auf!", MsgBoxStyle.Exclamation, My.Resources.progname)
     End Sub
 

@@ -150,8 +150,8 @@ Public Class DateiTests
     Public Sub Schuelerdaten_einlesen_und_aktualisieren()
         Beispieldaten()
         Dim prn = Path.Combine(Ordner(), "neu.csv")
-        ' 101 has a new first name, 104 is new, 201 is no longer in the file.
-        File.WriteAllText(prn, "101;5a;Adler;Annabell;W;5" & vbCrLf & "102;5a;Bauer;Ben;W;5" & vbCrLf & "103;5a;Cramer;Clara;W;5" & vbCrLf & "104;5a;Dietz;Dora;W;5" & vbCrLf, Text.Encoding.Default)
+        ' 101 has a new first name, 104 is new, 201 is no longer in the file; an empty line ends it.
+        File.WriteAllText(prn, "101;5a;Adler;Annabell;W;5" & vbCrLf & "102;5a;Bauer;Ben;W;5" & vbCrLf & "103;5a;Cramer;Clara;W;5" & vbCrLf & "104;5a;Dietz;Dora;W;5" & vbCrLf & vbCrLf, Text.Encoding.Default)
         Dim texte = Bedienen(Sub() h.SchuelerEinlesen(prn), Antwort(DialogResult.Yes), Antwort(DialogResult.OK))
         Assert.Contains("1 Schüler im Datensatz nicht mehr gefunden", texte(0))
         Assert.Contains("Es wurden 1 Schüler in die Datenbank übernommen", texte(1))
