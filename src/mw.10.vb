@@ -118,16 +118,19 @@ Partial Public Class mw
                 Sondz = 0
                 For i = 0 To nghl.AnzSchueler - 1
                     ' i counts hidden students too, so LetzteZeile from the previous page is an
-                    ' index into liste, not a count of printed rows.
+                    ' index into liste, not a count of printed rows. The row numbers go on from
+                    ' spaltenposition, the listed students before it.
                     If (nghl.top.top.istschueler(liste(i)) Or nghl.anzeigenAlle = True) AndAlso i >= LetzteZeile Then
                         If Inhalt_H - 100 - (50 * ischueler) < 50 Then
                             Exit For
                         Else
                             If i >= LetzteZeile Then
-                                Print_HL_Schueler(e, x1 + 100 + ischueler * 50, liste(i), ischueler + 1 + LetzteZeile)
+                                Print_HL_Schueler(e, x1 + 100 + ischueler * 50, liste(i), ischueler + 1 + spaltenposition)
                             End If
                             ischueler = ischueler + 1
                         End If
+                    ElseIf nghl.top.top.istschueler(liste(i)) Or nghl.anzeigenAlle = True Then
+                        spaltenposition = spaltenposition + 1
                     End If
 
                 Next

@@ -141,9 +141,9 @@ Partial Public Class mw
         xm = e.Graphics.MeasureString("Lehrer : " & ngfa.Fachlehrer, FONT_A11B).Width
         e.Graphics.DrawString("Lehrer : " & ngfa.Fachlehrer, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left - 1 + h - xm, top + 42)
         If (p_sn <= p_sz) And (p_sz > 1) Then
-            e.Graphics.DrawString("Seite " & p_sn & " von " & p_sz, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), zentrum - e.Graphics.MeasureString("Seite " & snr & " von " & szah, FONT_A08B).Width / 2, top + 66)
+            e.Graphics.DrawString("Seite " & p_sn & " von " & p_sz, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), zentrum - e.Graphics.MeasureString("Seite " & p_sn & " von " & p_sz, FONT_A08B).Width / 2, top + 66)
         ElseIf p_sz > 1 Then
-            e.Graphics.DrawString("Seite " & p_sn - p_sz & " Kommentar", FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), zentrum - e.Graphics.MeasureString("Seite " & snr - szah & " Kommentar", FONT_A08B).Width / 2, top + 66)
+            e.Graphics.DrawString("Seite " & p_sn - p_sz & " Kommentar", FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), zentrum - e.Graphics.MeasureString("Seite " & p_sn - p_sz & " Kommentar", FONT_A08B).Width / 2, top + 66)
         End If
         al = 80
         ' akteller keeps the subtotal state at page start. It is restored at the start of every
@@ -229,7 +229,7 @@ Partial Public Class mw
                 Loop
                 ' The sum column (50) and the points column (40) need y*printmult = 90*printmult
                 ' more width. They appear only on the page where the task columns end.
-                If (za >= prn.aufgaben) AndAlso (h > xr + y * prn.printmult) Then
+                If (za > prn.aufgaben) AndAlso (h > xr + y * prn.printmult) Then
                     printblock(e, xr, al, 50 * prn.printmult, 15 * prn.printmult, "Summe", NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                     printblock(e, xr, al + 15 * prn.printmult, 50 * prn.printmult, 15 * prn.printmult, prn.SummeStr(-1), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                     xr = xr + 50 * prn.printmult
@@ -326,7 +326,7 @@ Partial Public Class mw
                         ' ganzelinie ends true only if the last printed row reached its sum and
                         ' result columns. It decides whether the next page continues with the next
                         ' students or with the next columns for the same students.
-                        If (za >= prn.aufgaben) AndAlso (h > xr + y * prn.printmult) Then
+                        If (za > prn.aufgaben) AndAlso (h > xr + y * prn.printmult) Then
                             ganzelinie = True
                             printblock(e, xr, al + 15 * prn.printmult, 50 * prn.printmult, 15 * prn.printmult, prn.SummeStr(p_lu), fb2, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                             xr = xr + 50 * prn.printmult

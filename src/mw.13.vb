@@ -363,6 +363,8 @@ Partial Public Class mw
                         e.PageBounds.Height - 61)
         e.Graphics.DrawString(My.Resources.printtext1 & " Version " & My.Application.Info.Version.ToString(), FONT_A06I, Brushes.Black,
                         e.PageBounds.Left + 35, e.PageBounds.Height - 61)
+        kadarstrich.Dispose()
+        dickbl.Dispose()
 
     End Sub
 

@@ -2,8 +2,14 @@ Partial Class mw
     Inherits Form
 
     ''' <summary>
-    ''' e.HasMorePages is never set, so the document ends after this one page. Rows or statistics
-    ''' that run past the page bottom are not continued on another page.
+    ''' The first student row that NG_SLPrint has not printed yet. It carries over to the next page
+    ''' and is 0 again once the last page is printed.
+    ''' </summary>
+    Dim SL_Zeile As Integer = 0
+
+    ''' <summary>
+    ''' Rows that run past the page bottom, and the statistics with the chart below them, go on
+    ''' another page (e.HasMorePages), which repeats the header.
     ''' </summary>
     Public Sub NG_SLPrint(sender As Object, e As Drawing.Printing.PrintPageEventArgs)
 
@@ -92,8 +98,11 @@ Partial Class mw
             ' Drucke Schülerdaten
             t = 0
             ' Row j spans k + 85 + j * 20 to k + 105 + j * 20, and its text sits 3 units below the
-            ' row top.
-            For j = 0 To .AnzSchueler - 1
+            ' row top. k moves up by the rows of earlier pages, so this page starts with SL_Zeile.
+            ' Each page takes at least one row.
+            k = k - 20 * SL_Zeile
+            For j = SL_Zeile To .AnzSchueler - 1
+                If j > SL_Zeile And k + 105 + j * 20 > e.MarginBounds.Bottom Then Exit For
 
                 ' Drucke Spalte für fortlaufende Nummer und Name
                 e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, t + 2), rand, k + 85 + j * 20, 200, 20)
@@ -130,6 +139,11 @@ Partial Class mw
                 If t = 2 Then t = 0
 
             Next
+            ' The statistics and the chart end at k + 290 + 20 * .AnzSchueler. If rows are left or
+            ' these do not fit below this page's rows, they go on the next page.
+            e.HasMorePages = j > SL_Zeile And k + 290 + 20 * .AnzSchueler > e.MarginBounds.Bottom
+            SL_Zeile = If(e.HasMorePages, j, 0)
+            If e.HasMorePages Then GoTo Fusszeile
 
             'Drücke Klammer: Teilnehmer u. Noten
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), rand, k + 90 + 20 * .AnzSchueler, 700, 40)
@@ -192,6 +206,7 @@ Partial Class mw
             ' statistics boxes, 15 units clear of them.
             If t > 0 Then Print_Graph(e, t, rand + 115, k + 135 + 20 * .AnzSchueler, drpkt)
 
+Fusszeile:
             'Copyright-Zeilen drucken
             e.Graphics.DrawString(My.Resources.Copystring, Fonts_global.FONT_A06I, Brushes.Black, e.PageBounds.Width - 50 - e.Graphics.MeasureString(My.Resources.Copystring, Fonts_global.FONT_A06I).Width, e.PageBounds.Height - 61)
             ' The footer lines are positioned from PageBounds, not the margins, 61 units above the

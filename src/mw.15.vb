@@ -163,6 +163,7 @@ Partial Public Class mw
 
         po.Graphics.FillRectangle(bgf, LEFT + xp, TOP + yp, bo, ho)
         po.Graphics.DrawRectangle(fgf, LEFT + xp, TOP + yp, bo, ho)
+        fgf.Dispose()
 
         ' MeasureString returns Single values that are rounded into Integer pixels here.
         x_diff = po.Graphics.MeasureString(name, fo).Width

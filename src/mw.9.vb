@@ -119,13 +119,16 @@ Partial Public Class mw
                 For s = 0 To nghl.AnzSchueler - 1
                     If nghl.top.top.istschueler(SchuelerID(s)) Or nghl.anzeigenAlle Then
                         ' LetzteZeile is a position in the sorted list and includes students that
-                        ' are not shown, because the stop index s is stored as it is.
+                        ' are not shown, because the stop index s is stored as it is. The row
+                        ' numbers go on from PR_Zeiger, the listed students before it.
                         If s >= LetzteZeile Then
                             ' Exit For leaves s at the first student not printed. If the loop
                             ' finishes, s ends at AnzSchueler.
                             If dy - 100 - 30 * Zeiger < 30 Then Exit For
-                            If s >= LetzteZeile Then Print_PrL_Schueler(e, y + 100 + (Zeiger * 30), SchuelerID(s), Zeiger + 1 + LetzteZeile)
+                            If s >= LetzteZeile Then Print_PrL_Schueler(e, y + 100 + (Zeiger * 30), SchuelerID(s), Zeiger + 1 + PR_Zeiger)
                             Zeiger = Zeiger + 1
+                        Else
+                            PR_Zeiger = PR_Zeiger + 1
                         End If
                     End If
                 Next s
@@ -200,16 +203,16 @@ Partial Public Class mw
 
                     End If
                     If nghl.anzeigenAlle Or NeueSeite = True Then
-                        ' This check counts every row at 50 and needs 100 free. It is stricter
-                        ' than the student check at 186, so after the inner Exit For the next
-                        ' class also ends the page.
-                        If dy - 100 - 50 * (Zeiger + KLASSE_Zeile_Zeiger) < 100 Then Exit For
+                        ' A class needs 100 free, for its header and a first student row. That is
+                        ' more than the student check below needs, so after the inner Exit For the
+                        ' next class also ends the page.
+                        If dy - 100 - (Zeiger * 30) - (KLASSE_Zeile_Zeiger * 50) < 100 Then Exit For
                         ' PR_Zeiger counts listed students in class order across all pages. A
                         ' class carried over from the previous page gets no new header, because
                         ' its count is still below LetzteZeile when the header would be drawn.
                         If PR_Zeiger >= LetzteZeile Then
-                            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 6), x, y + 101 + (Zeiger + KLASSE_Zeile_Zeiger) * 50, dx, 49)
-                            e.Graphics.DrawString(Klassen(Klasse_Nr), Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), (x) + 20, y + 115 + (Zeiger + KLASSE_Zeile_Zeiger) * 50)
+                            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 6), x, y + 101 + (Zeiger * 30) + (KLASSE_Zeile_Zeiger * 50), dx, 49)
+                            e.Graphics.DrawString(Klassen(Klasse_Nr), Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), (x) + 20, y + 115 + (Zeiger * 30) + (KLASSE_Zeile_Zeiger * 50))
                             KLASSE_Zeile_Zeiger = KLASSE_Zeile_Zeiger + 1
                         End If
                         For s = 0 To nghl.AnzSchueler - 1
@@ -217,7 +220,7 @@ Partial Public Class mw
                             If Not hauptdaten.SchuelerVonId(SchuelerID(s)) Is Nothing Then
                                 If hauptdaten.SchuelerVonId(SchuelerID(s)).Klasse = Klassen(Klasse_Nr) Then
                                     If nghl.top.top.istschueler(SchuelerID(s)) Or nghl.anzeigenAlle Then
-                                        If dy - 100 - 50 * (Zeiger + KLASSE_Zeile_Zeiger) < 50 Then Exit For
+                                        If dy - 100 - (Zeiger * 30) - (KLASSE_Zeile_Zeiger * 50) < 30 Then Exit For
                                         If PR_Zeiger >= LetzteZeile Then
                                             Print_PrL_Schueler(e, y + 100 + (Zeiger * 30) + (KLASSE_Zeile_Zeiger * 50), SchuelerID(s), Zeiger + 1 + LetzteZeile)
                                             Zeiger = Zeiger + 1

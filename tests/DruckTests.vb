@@ -45,6 +45,24 @@ Public Class DruckTests
     End Function
 
     ''' <summary>
+    ''' Class 5a with 40 students (the most a class takes), its exam subject Physik with the main
+    ''' list and an SListe, built as the program builds them.
+    ''' </summary>
+    Private Function GrosseKlasse() As FData
+        Dim h = Hauptfenster
+        h.hauptdaten = New MData("K.Lehrer", 2026)
+        Dim prn As String = Path.Combine(Path.GetTempPath(), "pp_gross.prn")
+        File.WriteAllLines(prn, Enumerable.Range(101, 40).Select(Function(i) i & ";5a;Name" & i & ";Vorname;W;5"), Text.Encoding.Default)
+        Bedienen(Sub() h.SchuelerEinlesen(prn, True))
+        h.hauptdaten.GruppeAnlegen("5a", True)
+        h.hauptdaten("5a").neuesFach("Physik", "Ph", 2, True)
+        Dim fa As FData = h.hauptdaten("5a").Fach(0)
+        fa.HauptlisteAnlegen("Hauptliste")
+        fa.SammellisteAnlegen("Tests")
+        Return fa
+    End Function
+
+    ''' <summary>
     ''' The number of pages that job prints (see Vorschau).
     ''' </summary>
     Private Function Seiten(ByVal job As Action, ParamArray schritte() As Action(Of Form)) As Integer
@@ -56,7 +74,7 @@ Public Class DruckTests
     ''' with OK) and gives the controller with the pages printed.
     ''' </summary>
     Private Function Vorschau(ByVal job As Action, ParamArray schritte() As Action(Of Form)) As PreviewPrintController
-        Dim steuerung As New PreviewPrintController
+        Dim steuerung As New Vorschausteuerung
         ' Set as each print begins, after the start's own controller (mw_Load) is put in.
         Dim setzen As PrintEventHandler = Sub() Hauptfenster.FastPrint.PrintController = steuerung
         AddHandler Hauptfenster.FastPrint.BeginPrint, setzen
@@ -66,12 +84,48 @@ Public Class DruckTests
         Return steuerung
     End Function
 
+    ''' <summary>
+    ''' A preview that ends a print after twenty pages, so a print that would not end fails the
+    ''' test instead of running on.
+    ''' </summary>
+    Private Class Vorschausteuerung
+        Inherits PreviewPrintController
+        Private seiten As Integer
+
+        Public Overrides Sub OnEndPage(ByVal document As PrintDocument, ByVal e As PrintPageEventArgs)
+            MyBase.OnEndPage(document, e)
+            seiten += 1
+            If seiten = 20 Then e.HasMorePages = False
+        End Sub
+    End Class
+
     <Fact>
     Public Sub Liste_drucken_gibt_je_Liste_eine_Seite()
         Dim fa = Druckdaten()
         For i As Integer = 0 To 3
             Assert.Equal(1, Seiten(Sub() Hauptfenster.NG_Printlist(fa(i), 0)))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub Lange_Listen_gehen_auf_weitere_Seiten()
+        Dim fa = GrosseKlasse()
+        ' 40 rows of the SListe fill the page; the statistics and the chart follow on a second.
+        Assert.Equal(2, Seiten(Sub() Hauptfenster.NG_Printlist(fa(1), 0)))
+        ' The exam list by classes: rows are 30 high, so the 40 rows and the statistics take two pages.
+        Dim hl As NG_Hauptliste = fa(0)
+        hl.Sortierung = 1
+        Assert.Equal(2, Seiten(Sub() Hauptfenster.NG_Printlist(hl, 1)))
+        ' A work list of 23 tasks whose four subtotals after the last task do not fit beside them:
+        ' the subtotals, the sum and the summary go on a third page, and the print ends there.
+        Dim al As NG_Arbeitliste = Druckdaten()(1)
+        al.setaufgaben(23)
+        al.zws = 4
+        For i = 0 To 3
+            al.zspos(i) = 22
+            al.zstitel(i) = "Z" & (i + 1)
+        Next
+        Assert.Equal(3, Seiten(Sub() Hauptfenster.NG_Printlist(al, 0)))
     End Sub
 
     <Fact>
