@@ -134,17 +134,20 @@ Public Class KGData
     Public Function FachImportieren(ByVal file As StringSave, ByVal lv As Integer) As Boolean
         ' The subject name is read here, so the FData constructor goes on with the line after it.
         ' It returns False when the tag is missing, the name already exists in this class or the
-        ' class already has 40 subjects.
+        ' class already has 40 subjects. A refused subject is still read to its end tag, so the next
+        ' subject of the file starts at its own tag.
         If file.readline = "<FData>" Then
             Dim fn As String = file.readline
             For i = 0 To Faecherzahl - 1
                 If Fach(i).Fach = fn Then
                     MsgBox("In der Klasse " & Klasse & " ist das Fach " & fn & vbNewLine & "bereits vorhanden.", MsgBoxStyle.Critical, My.Resources.progname)
+                    Dim uebergangen As New FData(fn, file, lv, Me)
                     Return False
                 End If
             Next
             If M_Fachzahl >= 40 Then
                 MsgBox("Maximale Anzahl von 40 Fächern für diese Klasse/Gruppe ist erreicht!", MsgBoxStyle.Exclamation, My.Resources.progname)
+                Dim uebergangen As New FData(fn, file, lv, Me)
                 Return False
             End If
             M_Fach(M_Fachzahl) = New FData(fn, file, lv, Me)

@@ -269,6 +269,19 @@ Public Class NavigatorTests
     End Sub
 
     <Fact>
+    Public Sub Import_in_die_vorhandene_Klasse_uebergeht_nur_das_doppelte_Fach()
+        Dim d = Beispieldaten()
+        d("5a").neuesFach("Deutsch", "D")
+        Dim o = Ordner()
+        Exportieren(o, "", False, 0)
+        d("5a").fachentf(1)
+        Dim texte = Bedienen(Sub() Fallenlassen(Path.Combine(o, "5a_M_D.pge")), Antwort(DialogResult.OK))
+        Assert.Contains("bereits vorhanden", texte.Single())
+        Assert.Equal(2, d("5a").Faecherzahl)
+        Assert.Equal("Deutsch", d("5a").Fach(1).Fach)
+    End Sub
+
+    <Fact>
     Public Sub Export_und_Import_mit_Passwort()
         Dim d = Beispieldaten()
         Dim o = Ordner()
