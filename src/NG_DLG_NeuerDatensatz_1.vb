@@ -1,8 +1,14 @@
 Public Class NG_DLG_NeuerDatensatz_1
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
-        ' The first four characters must be the start year or CInt throws; step two relies on
-        ' hauptdaten being set here.
-        mw.hauptdaten = New MData(Lehrer.Text, CInt(Mid(schuljahr.Text, 1, 4)))
+        ' The first four characters must be the start year; otherwise the dialog stays open with
+        ' a message. Step two relies on hauptdaten being set here.
+        Dim jahr As Integer
+        If Not Integer.TryParse(Mid(schuljahr.Text, 1, 4), jahr) Then
+            MsgBox("Fehler: Ungültiges Format für Schuljahr." & vbLf & vbCr &
+                   "Verlangt: 20nn/no", MsgBoxStyle.Exclamation, My.Resources.progname)
+            Exit Sub
+        End If
+        mw.hauptdaten = New MData(Lehrer.Text, jahr)
         mw.SLLehrer.Text = Lehrer.Text
         mw.SLschuljahr.Text = schuljahr.Text
         '/* alle schüler müssen eingelsen werden */

@@ -209,6 +209,13 @@ Public Class DateiTests
 
     <Fact>
     Public Sub Neuer_Datensatz_mit_dem_Assistenten()
+        ' A school year that does not start with its year is refused with a message.
+        Dim alt = h.hauptdaten
+        Dim erster = Punkteprogramm.My.MyProject.Forms.NG_DLG_NeuerDatensatz_1
+        erster.schuljahr.Text = "Herbst"
+        Dim texte = Bedienen(Sub() GetType(NG_DLG_NeuerDatensatz_1).GetMethod("OK_Button_Click", Privat).Invoke(erster, {Nothing, EventArgs.Empty}))
+        Assert.Contains("Schuljahr", texte.Single())
+        Assert.Same(alt, h.hauptdaten)
         Dim dir = Ordner()
         File.WriteAllText(Path.Combine(dir, "schueler.prn"), "1001;11T;Adler;Anna;T;11" & vbCrLf & "1002;11T;Bauer;Ben;T;11" & vbCrLf & "2001;12S;Dorn;David;S;12" & vbCrLf, Text.Encoding.Default)
         Dim vorher = Environment.CurrentDirectory
