@@ -19,12 +19,11 @@ Public Class NG_Punkteliste
         li.touch += 1
         ' touch counts the open tabs that use this list. Only the first tab on a list without
         ' tasks asks for the setup. Cancelling leaves donefine False, and the tab closes without
-        ' building the grid.
+        ' building the grid; schließen gives back its count.
         If (li.aufgaben = 0) And (li.touch = 1) Then
             NG_PunktelisteEinrichten.li = li
             If (NG_PunktelisteEinrichten.ShowDialog = DialogResult.Cancel) Then
                 donefine = False
-                li.touch -= 1
             Else
                 donefine = True
             End If

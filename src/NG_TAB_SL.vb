@@ -32,7 +32,6 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             NG_SListEinrichten.li = li
             If NG_SListEinrichten.ShowDialog() = DialogResult.Cancel Then
                 donefine = False
-                li.touch -= 1
             Else
                 donefine = True
             End If

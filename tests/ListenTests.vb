@@ -91,6 +91,12 @@ Public Class ListenTests
         Assert.Equal(90, li.spkey(15))
         ' The old tab closed and a new one shows the list.
         Assert.Equal(1, li.touch)
+        ' Cancelling the setup of a new list closes its tab, and the next opening asks again.
+        li.top.ArbeitlisteAnlegen("Ex 2")
+        Dim neu As NG_Arbeitliste = li.top(li.top.listenzahl - 1)
+        Bedienen(Sub() tab = New NG_Punkteliste(neu))
+        Assert.Single(Bedienen(Sub() tab = New NG_Punkteliste(neu)))
+        Assert.Equal(0, neu.touch)
     End Sub
 
     <Fact>
@@ -172,6 +178,12 @@ Public Class ListenTests
                                                                                    End Sub)
         Assert.Equal(1, sl.steile)
         Assert.Equal(12, sl.ergebnis(0))
+        ' Cancelling the setup of a new list closes its tab, and the next opening asks again.
+        sl.top.SammellisteAnlegen("SL 2")
+        Dim neu As NG_SListe = sl.top(sl.top.listenzahl - 1)
+        Bedienen(Sub() tab = New NG_TAB_SL(neu))
+        Assert.Single(Bedienen(Sub() tab = New NG_TAB_SL(neu)))
+        Assert.Equal(0, neu.touch)
     End Sub
 
     <Fact>
