@@ -1325,7 +1325,7 @@ Public Partial Class NG_TAB_Hauptliste
             End If
 
         End If
-        Panel1.Height = L_Main.Height - 62
+        Panel1.Height = L_Main.Height - 102
         Panel1.Width = L_Main.Width - 2
         Panel2.Width = L_Main.Width - 2
     End Sub

@@ -126,6 +126,8 @@ Public Class HauptlisteTests
         Assert.True(tab.TAB_isfree)
         Assert.Same(tab.TAB_Form, tab.FindForm())
         Assert.True(tab.TAB_Form.Visible)
+        ' The rows' panel, with its scrollbar, fits below the header in the window's new size.
+        Assert.InRange(CType(Feld(tab, "Panel1"), Panel).Bottom, 0, CType(Feld(tab, "L_Main"), Panel).Height)
         tab.toggleScreen()
         Assert.False(tab.TAB_isfree)
         Assert.Same(Hauptfenster.TabAnsichten, tab.Parent)
