@@ -16,8 +16,8 @@ Public Class TAB_Pruefen
     Dim bu(5) As System.Windows.Forms.Button
     Dim comb As ComboBox
     ''' <summary>
-    ''' fn and kl run parallel to the list box: item i shows kl(i) and fn(i). Both hold at most 101
-    ''' entries, indices 0 to 100.
+    ''' fn and kl run parallel to the list box: item i shows kl(i) and fn(i). Both start with 101
+    ''' entries, indices 0 to 100, and fillKlassen enlarges them for more pairs.
     ''' </summary>
     Dim fn(100) As FData
     Dim kl(100) As KGData
@@ -282,6 +282,7 @@ Public Class TAB_Pruefen
         For count = 0 To mw.hauptdaten.Gruppenzahl - 1
             For count2 = 0 To mw.hauptdaten(count).Faecherzahl - 1
                 lb.Items.Add(mw.hauptdaten(count).Klasse & " - " & mw.hauptdaten(count).Fach(count2).Fach)
+                If lb.Items.Count > fn.Length Then ReDim Preserve fn(lb.Items.Count - 1), kl(lb.Items.Count - 1)
                 fn(lb.Items.Count - 1) = mw.hauptdaten(count).Fach(count2)
                 kl(lb.Items.Count - 1) = mw.hauptdaten(count)
             Next

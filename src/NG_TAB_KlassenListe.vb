@@ -202,8 +202,9 @@ Partial Public Class NG_TAB_KlassenListe
             ' Names are separated by a line feed only, with a trailing one after the last name.
             s = s & TAB_Klasse.Schuelername(i) & ControlChars.Lf
         Next
+        ' A group without students leaves the clipboard empty; SetText refuses an empty text.
         Clipboard.Clear()
-        Clipboard.SetText(s)
+        If s <> "" Then Clipboard.SetText(s)
     End Sub
     Private Sub InZwischenAb()
         Dim s As String = ""
@@ -212,7 +213,7 @@ Partial Public Class NG_TAB_KlassenListe
             s = s & TAB_Klasse.SchuelerSID(i) & ";" & TAB_Klasse.Schuelername(i) & ControlChars.Lf
         Next
         Clipboard.Clear()
-        Clipboard.SetText(s)
+        If s <> "" Then Clipboard.SetText(s)
     End Sub
 
     ''' <summary>

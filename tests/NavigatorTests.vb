@@ -373,6 +373,34 @@ Public Class NavigatorTests
         Assert.Equal("Geld", tab.List_STitle(1))
         Assert.Equal("Ausflug", tab.List_Title)
         tab.schließen()
+        ' Copying the names of a group without students leaves the clipboard empty.
+        h.hauptdaten.GruppeAnlegen("Förder", False)
+        Clipboard.SetText("alt")
+        Waehle(1)
+        Klick("KlasseItem3b_Click")
+        tab = DirectCast(h.TabAnsichten.SelectedTab, NG_TAB_KlassenListe)
+        tab.TAB_Menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Namen in Zwischenablage").PerformClick()
+        Assert.False(Clipboard.ContainsText())
+        tab.schließen()
+    End Sub
+
+    <Fact>
+    Public Sub Daten_pruefen_fuer_mehr_als_101_Faecher()
+        Dim d = Beispieldaten()
+        For g = 1 To 51
+            d.GruppeAnlegen("G" & g, False)
+            d("G" & g).neuesFach("Deutsch", "D", 2)
+            d("G" & g).neuesFach("Physik", "Ph", 2)
+        Next
+        Bedienen(Sub() Klick("PrüfenToolStripMenuItem_Click_1"))
+        Dim tab = DirectCast(h.TabAnsichten.SelectedTab, TAB_Pruefen)
+        Dim lb = tab.TAB_layer.Controls.OfType(Of ListBox)().Single()
+        Assert.Equal(103, lb.Items.Count)
+        ' The last pair is checked as well: it has no main list.
+        lb.SetSelected(102, True)
+        GetType(TAB_Pruefen).GetMethod("checkHj1", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tab, Nothing)
+        Assert.Contains("G51 - Physik kat keine Hauptliste", tab.TAB_layer.Controls.OfType(Of TextBox)().Single().Text)
+        tab.schließen()
     End Sub
 
     <Fact>
