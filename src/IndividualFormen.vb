@@ -422,14 +422,14 @@ Public Class TAB_Info
         lab(0).Text = My.Resources.progname
         lab(0).Font = Fonts_global.FONT_A14B
         lab(0).Width = 500
-        lab(0).Height = 35
+        lab(0).Height = 30
         lab(1) = New Label
         lab(1).Location = New Point(310, 80)
         TAB_layer.Controls.Add(lab(1))
         lab(1).Text = "Version " & My.Application.Info.Version.ToString()
         lab(1).Font = Fonts_global.FONT_A08N
         lab(1).Width = 400
-        lab(0).Height = 20
+        lab(1).Height = 20
         lab(2) = New Label
         lab(2).Location = New Point(310, 100)
         TAB_layer.Controls.Add(lab(2))

@@ -499,10 +499,10 @@ Public Class NG_TAB_SL : Inherits TAB_Master
 
         End If
         ' This replaces the red marking set in Feldenter. The name label takes the stripe colour
-        ' of its number label, and the title box takes colour 4.
+        ' of its number label, and the title box takes colour 6 as at its creation.
         If doit < 61 Then
             dyntext(doit, 1).BackColor = dyntext(doit, 0).BackColor
-            dyntextfeld(62, lope).BackColor = NG_Farben.AFarben(mw.farbTheme, 4)
+            dyntextfeld(62, lope).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
         End If
 
     End Sub
