@@ -96,6 +96,12 @@ Public Class ListenTests
         li.eintrag(1, 1) = -0.25
         li.eintrag(1, 2) = -0.75
         Assert.Equal(-0.25, li.ZWSumme(1, 0))
+        ' Cancelling the setup of a new list closes its tab, and the next opening asks again.
+        li.top.ArbeitlisteAnlegen("Ex 2")
+        Dim neu As NG_Arbeitliste = li.top(li.top.listenzahl - 1)
+        Bedienen(Sub() tab = New NG_Punkteliste(neu))
+        Assert.Single(Bedienen(Sub() tab = New NG_Punkteliste(neu)))
+        Assert.Equal(0, neu.touch)
     End Sub
 
     <Fact>
@@ -181,6 +187,12 @@ Public Class ListenTests
                                                                                    End Sub)
         Assert.Equal(1, sl.steile)
         Assert.Equal(12, sl.ergebnis(0))
+        ' Cancelling the setup of a new list closes its tab, and the next opening asks again.
+        sl.top.SammellisteAnlegen("SL 2")
+        Dim neu As NG_SListe = sl.top(sl.top.listenzahl - 1)
+        Bedienen(Sub() tab = New NG_TAB_SL(neu))
+        Assert.Single(Bedienen(Sub() tab = New NG_TAB_SL(neu)))
+        Assert.Equal(0, neu.touch)
     End Sub
 
     <Fact>
