@@ -149,5 +149,6 @@ Public Class NG_Manteldrucken
                      e.PageBounds.Width - 50 - g.MeasureString(My.Resources.Copystring, FONT_A06I).Width, e.PageBounds.Height - 61)
         g.DrawString(My.Resources.printtext1 & " Version " & My.Application.Info.Version.ToString(), FONT_A06I, Brushes.Black,
                      e.PageBounds.Left + 35, e.PageBounds.Height - 61)
+        kadarstrich.Dispose()
     End Sub
 End Class

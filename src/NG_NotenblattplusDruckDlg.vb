@@ -103,5 +103,6 @@ Public Class NG_NotenblattplusDruckDlg
         ' Resetting naechster lets the next print run start again with the first student.
         e.HasMorePages = naechster < gewaehlt.Count
         If Not e.HasMorePages Then naechster = 0
+        kadarstrich.Dispose()
     End Sub
 End Class
