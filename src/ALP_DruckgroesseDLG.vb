@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Chooses the print size of a work list (NG_Punkteliste.druckgroesse): printmult 1, 2 or 3
-''' multiplies every cell and picks the font of the print (mw.11.vb NG_ArbeitlisteDrucken).
+''' multiplies every cell and picks the font of the print (mw.DruckArbeitsliste.vb NG_ArbeitlisteDrucken).
 ''' </summary>
 Public Class ALP_DruckgroesseDLG
     ''' <summary>

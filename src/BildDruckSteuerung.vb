@@ -3,7 +3,7 @@ Imports System.Drawing.Printing
 ''' Prints each page through a picture. Under Mono (libgdiplus) a printer's Graphics places text in
 ''' points but lines and boxes in the page unit (Display, 1/100 inch), so every text of the prints
 ''' lands 100/72 too far right and down. The page is drawn on a bitmap instead, where both agree,
-''' and the bitmap is put on the printer page. Used under Mono only (mw.3.vb mw_Load).
+''' and the bitmap is put on the printer page. Used under Mono only (mw.Dateien.vb mw_Load).
 ''' </summary>
 Public Class BildDruckSteuerung
     Inherits PrintController
@@ -31,7 +31,7 @@ Public Class BildDruckSteuerung
         druckerGrafik = drucker.OnStartPage(document, e)
         ' One pixel per 1/100 inch: on a bitmap the Display unit is a pixel, and at 100 dpi a font
         ' keeps its size in points. The prints reset transforms and page scales themselves
-        ' (mw.11.vb, NG_TAB_KlassenListe.vb), so a finer bitmap could not be scaled to.
+        ' (mw.DruckArbeitsliste.vb, NG_TAB_KlassenListe.vb), so a finer bitmap could not be scaled to.
         bild = New Bitmap(e.PageBounds.Width, e.PageBounds.Height)
         bild.SetResolution(100, 100)
         Dim g As Graphics = Graphics.FromImage(bild)

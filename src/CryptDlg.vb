@@ -1,5 +1,5 @@
 ''' <summary>
-''' Asks for the name and code that encrypt the data file when it is saved (mw.3.vb save, saveAs).
+''' Asks for the name and code that encrypt the data file when it is saved (mw.Dateien.vb save, saveAs).
 ''' </summary>
 Public Class CryptDlg
     Private Sub CryptDlg_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Asks for the name and code of an encrypted data file when it is opened (mw.3.vb HauptdatenLaden):
+''' Asks for the name and code of an encrypted data file when it is opened (mw.Dateien.vb HauptdatenLaden):
 ''' the dialog of CryptDlg with its own texts.
 ''' </summary>
 Public Class DeCryptDlg

@@ -1,6 +1,6 @@
 Imports System.Drawing.Printing
 ''' <summary>
-''' The cover sheet (Mantelbogen) of a work list, SListe or EListe (mw.13.vb and the list tabs):
+''' The cover sheet (Mantelbogen) of a work list, SListe or EListe (mw.ListenOeffnen.vb and the list tabs):
 ''' fuellen shows the list's cover-sheet texts, Drucken keeps the edited texts in the list and
 ''' prints them with the list's grade distribution on one portrait page.
 ''' </summary>
@@ -56,7 +56,7 @@ Public Class NG_Manteldrucken
         Dim y As Integer = e.MarginBounds.Top
         Dim b As Integer = e.MarginBounds.Width
 
-        ' Header band as on the Respizienz form (mw.13.vb resprint).
+        ' Header band as on the Respizienz form (mw.ListenOeffnen.vb resprint).
         g.FillRectangle(Brushes.WhiteSmoke, x, y, b, 60)
         g.DrawString(mw.config.Schule, FONT_A11B, Brushes.Black, x + (b - g.MeasureString(mw.config.Schule, FONT_A11B).Width) / 2, y + 1)
         If kl.IstKlasse Then s = "Klasse : " & kl.Klasse Else s = "Gruppe : " & kl.Klasse
