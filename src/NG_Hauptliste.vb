@@ -521,17 +521,17 @@ Public Class NG_Hauptliste
     Public ReadOnly Property SchnittSonst(ByVal id As Integer, ByVal halbjahr As Integer) As Double
         Get
             If Me.IstSchueler(id) Then
-                Dim znr As Double = 0
+                Dim gewichte As Double = 0
                 Dim ges As Double = 0
 
 
                 For n = 0 To 6
                     If pl_mn(SchuelerIndex(id), n + 7 * halbjahr) >= 0 Then
                         ges += pl_mn(SchuelerIndex(id), n + 7 * halbjahr) * pl_meg(SchuelerIndex(id), n + 7 * halbjahr)
-                        znr += pl_meg(SchuelerIndex(id), n + 7 * halbjahr)
+                        gewichte += pl_meg(SchuelerIndex(id), n + 7 * halbjahr)
                     End If
                 Next
-                If znr > 0 Then SchnittSonst = ges / znr Else SchnittSonst = -1
+                If gewichte > 0 Then SchnittSonst = ges / gewichte Else SchnittSonst = -1
             Else
                 SchnittSonst = -1
             End If
@@ -546,17 +546,17 @@ Public Class NG_Hauptliste
     Public ReadOnly Property SchnittSA(ByVal id As Integer, ByVal halbjahr As Integer) As Double
         Get
             If Me.IstSchueler(id) And top.Schulaufgabenzahl > 0 Then
-                Dim ngz As Integer = 0
+                Dim anzahl As Integer = 0
                 Dim ges As Integer = 0
 
                 For n = 0 To top.Schulaufgabenzahl / 2 - 1
                     If pl_sa(SchuelerIndex(id), n + 3 * halbjahr) >= 0 Then
                         ' Kein Restschnitt
                         ges += pl_sa(SchuelerIndex(id), n + 3 * halbjahr)
-                        ngz += 1
+                        anzahl += 1
                     End If
                 Next
-                If ngz > 0 Then SchnittSA = ges / ngz Else SchnittSA = -1
+                If anzahl > 0 Then SchnittSA = ges / anzahl Else SchnittSA = -1
             Else
                 SchnittSA = -1
             End If
@@ -572,30 +572,30 @@ Public Class NG_Hauptliste
     Public ReadOnly Property SchnittHalbjahr(ByVal id As Integer, ByVal halbjahr As Integer) As Double
         Get
             If Me.IstSchueler(id) Then
-                Dim ngz, znr As Double
+                Dim anzahl, punktsumme As Double
                 If SchnittSonst(id, halbjahr) >= 0 Then
-                    ngz = 1
-                    znr = SchnittSonst(id, halbjahr)
+                    anzahl = 1
+                    punktsumme = SchnittSonst(id, halbjahr)
                 Else
-                    ngz = 0
-                    znr = 0
+                    anzahl = 0
+                    punktsumme = 0
                 End If
 
                 If legastID(id) Then
                     If SchnittSA(id, halbjahr) >= 0 Then
-                        znr += SchnittSA(id, halbjahr)
-                        ngz += 1
+                        punktsumme += SchnittSA(id, halbjahr)
+                        anzahl += 1
                     End If
                 ElseIf top.Schulaufgabenzahl > 0 Then
                     For n = 0 To top.Schulaufgabenzahl / 2 - 1
                         If pl_sa(SchuelerIndex(id), n + 3 * halbjahr) >= 0 Then
-                            znr += pl_sa(SchuelerIndex(id), n + 3 * halbjahr)
-                            ngz += 1
+                            punktsumme += pl_sa(SchuelerIndex(id), n + 3 * halbjahr)
+                            anzahl += 1
                         End If
                     Next
                 End If
 
-                If ngz > 0 Then SchnittHalbjahr = znr / ngz Else SchnittHalbjahr = -1
+                If anzahl > 0 Then SchnittHalbjahr = punktsumme / anzahl Else SchnittHalbjahr = -1
             Else
                 SchnittHalbjahr = -1
             End If
@@ -1184,15 +1184,15 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property PunkteSchnittStr(ByVal halbjahr As Integer) As String
         Get
-            Dim erg, zwdt As Integer
-            zwdt = 0
+            Dim erg, anzahl As Integer
+            anzahl = 0
             erg = 0
             For n = 0 To 15
                 erg += n * AnzahlPunkte(n, halbjahr)
-                zwdt += AnzahlPunkte(n, halbjahr)
+                anzahl += AnzahlPunkte(n, halbjahr)
             Next
-            If zwdt > 0 Then
-                PunkteSchnittStr = CInt(100 * erg / zwdt) / 100
+            If anzahl > 0 Then
+                PunkteSchnittStr = CInt(100 * erg / anzahl) / 100
                 If InStr(PunkteSchnittStr, ",") = 0 Then PunkteSchnittStr = PunkteSchnittStr & ",00"
                 If Len(PunkteSchnittStr) < InStr(PunkteSchnittStr, ",") + 2 Then PunkteSchnittStr = PunkteSchnittStr & "0"
             Else
@@ -1207,19 +1207,19 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property NotenSchnittStr(ByVal halbjahr As Integer) As String
         Get
-            Dim erg, zwdt As Integer
+            Dim erg, anzahl As Integer
             erg = AnzahlPunkte(15, halbjahr) + AnzahlPunkte(14, halbjahr) + AnzahlPunkte(13, halbjahr) _
             + 2 * (AnzahlPunkte(12, halbjahr) + AnzahlPunkte(11, halbjahr) + AnzahlPunkte(10, halbjahr)) _
             + 3 * (AnzahlPunkte(9, halbjahr) + AnzahlPunkte(8, halbjahr) + AnzahlPunkte(7, halbjahr)) _
             + 4 * (AnzahlPunkte(6, halbjahr) + AnzahlPunkte(5, halbjahr) + AnzahlPunkte(4, halbjahr)) _
             + 5 * (AnzahlPunkte(3, halbjahr) + AnzahlPunkte(2, halbjahr) + AnzahlPunkte(1, halbjahr)) _
             + 6 * (AnzahlPunkte(0, halbjahr))
-            zwdt = 0
+            anzahl = 0
             For n = 0 To 15
-                zwdt += AnzahlPunkte(n, halbjahr)
+                anzahl += AnzahlPunkte(n, halbjahr)
             Next
-            If zwdt > 0 Then
-                NotenSchnittStr = CInt(100 * erg / zwdt) / 100
+            If anzahl > 0 Then
+                NotenSchnittStr = CInt(100 * erg / anzahl) / 100
                 If InStr(NotenSchnittStr, ",") = 0 Then NotenSchnittStr = NotenSchnittStr & ",00"
                 If Len(NotenSchnittStr) < InStr(NotenSchnittStr, ",") + 2 Then NotenSchnittStr = NotenSchnittStr & "0"
             Else
@@ -1234,14 +1234,14 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property Proz56Str(ByVal halbjahr As Integer) As String
         Get
-            Dim erg, zwdt As Integer
+            Dim erg, anzahl As Integer
             erg = AnzahlPunkte(3, halbjahr) + AnzahlPunkte(2, halbjahr) + AnzahlPunkte(1, halbjahr) + AnzahlPunkte(0, halbjahr)
-            zwdt = 0
+            anzahl = 0
             For n = 0 To 15
-                zwdt += AnzahlPunkte(n, halbjahr)
+                anzahl += AnzahlPunkte(n, halbjahr)
             Next
-            If zwdt > 0 Then
-                Proz56Str = CInt(1000 * erg / zwdt) / 10 & "%"
+            If anzahl > 0 Then
+                Proz56Str = CInt(1000 * erg / anzahl) / 10 & "%"
             Else
                 Proz56Str = ""
             End If
@@ -1371,47 +1371,47 @@ Public Class NG_Hauptliste
     Public ReadOnly Property WWAbschlussergebnis(ByVal id As Integer, ByVal mu As Integer) As Integer
         Get
 
-            Dim index, ergr, aep, aen As Integer
+            Dim index, ergr, gewichte, punktsumme As Integer
 
             ergr = -1
 
             If Me.IstSchueler(id) Then index = SchuelerIndex(id)
 
-            aep = 0
-            aen = 0
+            gewichte = 0
+            punktsumme = 0
 
             If index >= 0 And index < 91 Then
                 If pl_gueltig(index, 0) = True And pl_gueltig(index, 1) = True And HalbjahresErgebnis(id, 0) >= 0 And HalbjahresErgebnis(id, 1) >= 0 And WWPruefungsergebnis(id, mu) >= 0 Then
                     If pl_ahj11(index) >= 0 Then
                         If pl_ahjg(index, 0) Then
-                            aep = 1
-                            aen = pl_ahj11(index)
+                            gewichte = 1
+                            punktsumme = pl_ahj11(index)
                         End If
                         If pl_ahjg(index, 1) Then
-                            aep += 1
-                            aen += HalbjahresErgebnis(id, 0)
+                            gewichte += 1
+                            punktsumme += HalbjahresErgebnis(id, 0)
                         End If
                         If pl_ahjg(index, 2) Then
-                            aep += 1
-                            aen += HalbjahresErgebnis(id, 1)
+                            gewichte += 1
+                            punktsumme += HalbjahresErgebnis(id, 1)
                         End If
-                        aep += 3
-                        aen += 3 * WWPruefungsergebnis(id, mu)
-                        Dim neu As Double = aen / aep
+                        gewichte += 3
+                        punktsumme += 3 * WWPruefungsergebnis(id, mu)
+                        Dim neu As Double = punktsumme / gewichte
                         If neu < 1 Then neu = 0
                         ergr = Int(neu + 0.505)
                     Else
                         If pl_ahjg(index, 1) Then
-                            aep += 1
-                            aen += HalbjahresErgebnis(id, 0)
+                            gewichte += 1
+                            punktsumme += HalbjahresErgebnis(id, 0)
                         End If
                         If pl_ahjg(index, 2) Then
-                            aep += 1
-                            aen += HalbjahresErgebnis(id, 1)
+                            gewichte += 1
+                            punktsumme += HalbjahresErgebnis(id, 1)
                         End If
-                        aep += 2
-                        aen += 2 * WWPruefungsergebnis(id, mu)
-                        Dim neu As Double = aen / aep
+                        gewichte += 2
+                        punktsumme += 2 * WWPruefungsergebnis(id, mu)
+                        Dim neu As Double = punktsumme / gewichte
                         If neu < 1 Then neu = 0
                         ergr = Int(neu + 0.505)
                     End If
@@ -1550,14 +1550,14 @@ Public Class NG_Hauptliste
     Public ReadOnly Property Abschlussergebnis(ByVal id As Integer) As Integer
         Get
 
-            Dim index, ergr, aep, aen As Integer
+            Dim index, ergr, gewichte, punktsumme As Integer
 
             ergr = -1
 
             If Me.IstSchueler(id) Then index = SchuelerIndex(id)
 
-            aep = 0
-            aen = 0
+            gewichte = 0
+            punktsumme = 0
 
             If index >= 0 And index < 91 Then
                 If pl_gueltig(index, 0) = True And pl_gueltig(index, 1) = True And HalbjahresErgebnis(id, 0) >= 0 And HalbjahresErgebnis(id, 1) >= 0 And Pruefungsergebnis(id) >= 0 Then
@@ -1565,34 +1565,34 @@ Public Class NG_Hauptliste
                     ' the exam weighs 2.
                     If pl_ahj11(index) >= 0 Then
                         If pl_ahjg(index, 0) Then
-                            aep = 1
-                            aen = pl_ahj11(index)
+                            gewichte = 1
+                            punktsumme = pl_ahj11(index)
                         End If
                         If pl_ahjg(index, 1) Then
-                            aep += 1
-                            aen += HalbjahresErgebnis(id, 0)
+                            gewichte += 1
+                            punktsumme += HalbjahresErgebnis(id, 0)
                         End If
                         If pl_ahjg(index, 2) Then
-                            aep += 1
-                            aen += HalbjahresErgebnis(id, 1)
+                            gewichte += 1
+                            punktsumme += HalbjahresErgebnis(id, 1)
                         End If
-                        aep += 3
-                        aen += 3 * Pruefungsergebnis(id)
-                        Dim neu As Double = aen / aep
+                        gewichte += 3
+                        punktsumme += 3 * Pruefungsergebnis(id)
+                        Dim neu As Double = punktsumme / gewichte
                         If neu < 1 Then neu = 0
                         ergr = Int(neu + 0.505)
                     Else
                         If pl_ahjg(index, 1) Then
-                            aep += 1
-                            aen += HalbjahresErgebnis(id, 0)
+                            gewichte += 1
+                            punktsumme += HalbjahresErgebnis(id, 0)
                         End If
                         If pl_ahjg(index, 2) Then
-                            aep += 1
-                            aen += HalbjahresErgebnis(id, 1)
+                            gewichte += 1
+                            punktsumme += HalbjahresErgebnis(id, 1)
                         End If
-                        aep += 2
-                        aen += 2 * Pruefungsergebnis(id)
-                        Dim neu As Double = aen / aep
+                        gewichte += 2
+                        punktsumme += 2 * Pruefungsergebnis(id)
+                        Dim neu As Double = punktsumme / gewichte
                         If neu < 1 Then neu = 0
                         ergr = Int(neu + 0.505)
                     End If
@@ -2007,24 +2007,24 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property SchnittAllerHalbjahre(ByVal index As Integer) As Integer
         Get
-            Dim ges, znr As Integer
+            Dim ges, anzahl As Integer
             ges = 0
-            znr = 0
+            anzahl = 0
             If index >= 0 Then
                 If Hj_gueltigID(SchuelerId(index), 0) And pl_ahjg(index, 1) And HalbjahresErgebnis(SchuelerId(index), 0) >= 0 Then
                     ges += HalbjahresErgebnis(SchuelerId(index), 0)
-                    znr += 1
+                    anzahl += 1
                 End If
                 If Hj_gueltigID(SchuelerId(index), 1) And pl_ahjg(index, 2) And HalbjahresErgebnis(SchuelerId(index), 1) >= 0 Then
                     ges += HalbjahresErgebnis(SchuelerId(index), 1)
-                    znr += 1
+                    anzahl += 1
                 End If
                 If pl_ahjg(index, 0) And pl_ahj11(index) >= 0 Then
                     ges += pl_ahj11(index)
-                    znr += 1
+                    anzahl += 1
                 End If
-                If znr > 0 Then
-                    SchnittAllerHalbjahre = Int(ges / znr + 0.505)
+                If anzahl > 0 Then
+                    SchnittAllerHalbjahre = Int(ges / anzahl + 0.505)
                 Else
                     SchnittAllerHalbjahre = -1
                 End If
@@ -2088,15 +2088,15 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property PunkteSchnittPrStr(ByVal halbjahr As Integer) As String
         Get
-            Dim erg, zwdt As Integer
-            zwdt = 0
+            Dim erg, anzahl As Integer
+            anzahl = 0
             erg = 0
             For n = 0 To 15
                 erg += n * AnzahlPunktePr(n, halbjahr)
-                zwdt += AnzahlPunktePr(n, halbjahr)
+                anzahl += AnzahlPunktePr(n, halbjahr)
             Next
-            If zwdt > 0 Then
-                PunkteSchnittPrStr = CInt(100 * erg / zwdt) / 100
+            If anzahl > 0 Then
+                PunkteSchnittPrStr = CInt(100 * erg / anzahl) / 100
                 If InStr(PunkteSchnittPrStr, ",") = 0 Then PunkteSchnittPrStr = PunkteSchnittPrStr & ",00"
                 If Len(PunkteSchnittPrStr) < InStr(PunkteSchnittPrStr, ",") + 2 Then PunkteSchnittPrStr = PunkteSchnittPrStr & "0"
             Else
@@ -2111,19 +2111,19 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property NotenSchnittPrStr(ByVal halbjahr As Integer) As String
         Get
-            Dim erg, zwdt As Integer
+            Dim erg, anzahl As Integer
             erg = AnzahlPunktePr(15, halbjahr) + AnzahlPunktePr(14, halbjahr) + AnzahlPunktePr(13, halbjahr) _
             + 2 * (AnzahlPunktePr(12, halbjahr) + AnzahlPunktePr(11, halbjahr) + AnzahlPunktePr(10, halbjahr)) _
             + 3 * (AnzahlPunktePr(9, halbjahr) + AnzahlPunktePr(8, halbjahr) + AnzahlPunktePr(7, halbjahr)) _
             + 4 * (AnzahlPunktePr(6, halbjahr) + AnzahlPunktePr(5, halbjahr) + AnzahlPunktePr(4, halbjahr)) _
             + 5 * (AnzahlPunktePr(3, halbjahr) + AnzahlPunktePr(2, halbjahr) + AnzahlPunktePr(1, halbjahr)) _
             + 6 * (AnzahlPunktePr(0, halbjahr))
-            zwdt = 0
+            anzahl = 0
             For n = 0 To 15
-                zwdt += AnzahlPunktePr(n, halbjahr)
+                anzahl += AnzahlPunktePr(n, halbjahr)
             Next
-            If zwdt > 0 Then
-                NotenSchnittPrStr = CInt(100 * erg / zwdt) / 100
+            If anzahl > 0 Then
+                NotenSchnittPrStr = CInt(100 * erg / anzahl) / 100
                 If InStr(NotenSchnittPrStr, ",") = 0 Then NotenSchnittPrStr = NotenSchnittPrStr & ",00"
                 If Len(NotenSchnittPrStr) < InStr(NotenSchnittPrStr, ",") + 2 Then NotenSchnittPrStr = NotenSchnittPrStr & "0"
             Else
@@ -2137,14 +2137,14 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property Proz56PrStr(ByVal halbjahr As Integer) As String
         Get
-            Dim erg, zwdt As Integer
+            Dim erg, anzahl As Integer
             erg = AnzahlPunktePr(3, halbjahr) + AnzahlPunktePr(2, halbjahr) + AnzahlPunktePr(1, halbjahr) + AnzahlPunktePr(0, halbjahr)
-            zwdt = 0
+            anzahl = 0
             For n = 0 To 15
-                zwdt += AnzahlPunktePr(n, halbjahr)
+                anzahl += AnzahlPunktePr(n, halbjahr)
             Next
-            If zwdt > 0 Then
-                Proz56PrStr = CInt(1000 * erg / zwdt) / 10 & "%"
+            If anzahl > 0 Then
+                Proz56PrStr = CInt(1000 * erg / anzahl) / 10 & "%"
             Else
                 Proz56PrStr = ""
             End If
