@@ -441,13 +441,13 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public ReadOnly Property Klassenzeilen As Integer
         Get
-            Dim arr(40) As String
+            Dim klassen(40) As String
             Dim z As Integer = 0
             For n = 0 To AnzSchueler - 1
                 Dim neu As Boolean = True
                 For m = 0 To z - 1
                     If Not mw.hauptdaten.SchuelerVonId(L_Schueler(n)) Is Nothing Then
-                        If arr(m) = mw.hauptdaten.SchuelerVonId(L_Schueler(n)).Klasse Then
+                        If klassen(m) = mw.hauptdaten.SchuelerVonId(L_Schueler(n)).Klasse Then
                             neu = False
                             Exit For
                         End If
@@ -455,10 +455,10 @@ Public Class NG_Hauptliste
                 Next
                 If neu Then
                     If Not mw.hauptdaten.SchuelerVonId(L_Schueler(n)) Is Nothing Then
-                        arr(z) = mw.hauptdaten.SchuelerVonId(L_Schueler(n)).Klasse
+                        klassen(z) = mw.hauptdaten.SchuelerVonId(L_Schueler(n)).Klasse
                         z += 1
                     Else
-                        arr(z) = "Gelöscht"
+                        klassen(z) = "Gelöscht"
                         z += 1
                     End If
                 End If
@@ -644,11 +644,11 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public Overridable ReadOnly Property SchnittHalbjahrStr(ByVal id As Integer, ByVal halbjahr As Integer) As String
         Get
-            Dim i As Double = Math.Round(SchnittHalbjahr(id, halbjahr), 3)
-            If i < 0 Then
+            Dim schnitt As Double = Math.Round(SchnittHalbjahr(id, halbjahr), 3)
+            If schnitt < 0 Then
                 SchnittHalbjahrStr = ""
             Else
-                SchnittHalbjahrStr = i
+                SchnittHalbjahrStr = schnitt
                 If InStr(SchnittHalbjahrStr, ",") = 0 Then SchnittHalbjahrStr = SchnittHalbjahrStr & ",000"
                 If Len(SchnittHalbjahrStr) < InStr(SchnittHalbjahrStr, ",") + 3 Then SchnittHalbjahrStr = SchnittHalbjahrStr & "0"
                 If Len(SchnittHalbjahrStr) < InStr(SchnittHalbjahrStr, ",") + 3 Then SchnittHalbjahrStr = SchnittHalbjahrStr & "0"
@@ -660,11 +660,11 @@ Public Class NG_Hauptliste
     ''' </summary>
     Public Overridable ReadOnly Property SchnittSonstStr(ByVal id As Integer, ByVal halbjahr As Integer) As String
         Get
-            Dim i As Double = Math.Round(SchnittSonst(id, halbjahr), 3)
-            If i < 0 Then
+            Dim schnitt As Double = Math.Round(SchnittSonst(id, halbjahr), 3)
+            If schnitt < 0 Then
                 SchnittSonstStr = ""
             Else
-                SchnittSonstStr = i
+                SchnittSonstStr = schnitt
                 If InStr(SchnittSonstStr, ",") = 0 Then SchnittSonstStr = SchnittSonstStr & ",000"
                 If Len(SchnittSonstStr) < InStr(SchnittSonstStr, ",") + 3 Then SchnittSonstStr = SchnittSonstStr & "0"
                 If Len(SchnittSonstStr) < InStr(SchnittSonstStr, ",") + 3 Then SchnittSonstStr = SchnittSonstStr & "0"
@@ -821,23 +821,23 @@ Public Class NG_Hauptliste
 
                 If value >= -2 And value < 16 Then
                     Dim erg As MsgBoxResult
-                    Dim o As String
+                    Dim alt As String
                     Select Case pl_sa(index, nummer)
                         Case -2
-                            o = "-"
+                            alt = "-"
                         Case -1
-                            o = ""
+                            alt = ""
                         Case Else
-                            o = pl_sa(index, nummer)
+                            alt = pl_sa(index, nummer)
                     End Select
                     If warn And pl_sa(index, nummer) <> -1 And value <> pl_sa(index, nummer) Then
                         Select Case value
                             Case -2
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case -1
-                                erg = MsgBox("Soll der Eintrag """ & o & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag """ & alt & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case Else
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
                         End Select
 
                     Else
@@ -880,23 +880,23 @@ Public Class NG_Hauptliste
             If index >= 0 And index < 91 And nummer >= 0 And nummer < 15 Then
                 If value >= -2 And value < 16 Then
                     Dim erg As MsgBoxResult
-                    Dim o As String
+                    Dim alt As String
                     Select Case pl_mn(index, nummer)
                         Case -2
-                            o = "-"
+                            alt = "-"
                         Case -1
-                            o = ""
+                            alt = ""
                         Case Else
-                            o = pl_mn(index, nummer)
+                            alt = pl_mn(index, nummer)
                     End Select
                     If warn And pl_mn(index, nummer) <> -1 And value <> pl_mn(index, nummer) Then
                         Select Case value
                             Case -2
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case -1
-                                erg = MsgBox("Soll der Eintrag """ & o & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag """ & alt & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case Else
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
                         End Select
                     Else
                         erg = MsgBoxResult.Yes
@@ -1655,23 +1655,23 @@ Public Class NG_Hauptliste
             If index >= 0 And index < 91 Then
                 If value >= -2 And value < 16 Then
                     Dim erg As MsgBoxResult
-                    Dim o As String
+                    Dim alt As String
                     Select Case pl_ahj11(index)
                         Case -2
-                            o = "-"
+                            alt = "-"
                         Case -1
-                            o = ""
+                            alt = ""
                         Case Else
-                            o = pl_ahj11(index)
+                            alt = pl_ahj11(index)
                     End Select
                     If warn And pl_ahj11(index) <> -1 And value <> pl_ahj11(index) Then
                         Select Case value
                             Case -2
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case -1
-                                erg = MsgBox("Soll der Eintrag """ & o & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag """ & alt & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case Else
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
                         End Select
                     Else
                         erg = MsgBoxResult.Yes
@@ -1763,23 +1763,23 @@ Public Class NG_Hauptliste
             If index >= 0 And index < 91 Then
                 If value >= -2 And value < 16 Then
                     Dim erg As MsgBoxResult
-                    Dim o As String
+                    Dim alt As String
                     Select Case pl_aps(index)
                         Case -2
-                            o = "-"
+                            alt = "-"
                         Case -1
-                            o = ""
+                            alt = ""
                         Case Else
-                            o = pl_aps(index)
+                            alt = pl_aps(index)
                     End Select
                     If warn And pl_aps(index) <> -1 And value <> pl_aps(index) Then
                         Select Case value
                             Case -2
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case -1
-                                erg = MsgBox("Soll der Eintrag """ & o & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag """ & alt & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case Else
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
                         End Select
                     Else
                         erg = MsgBoxResult.Yes
@@ -1900,23 +1900,23 @@ Public Class NG_Hauptliste
             If index >= 0 And index < 91 Then
                 If value >= -2 And value < 16 Then
                     Dim erg As MsgBoxResult
-                    Dim o As String
+                    Dim alt As String
                     Select Case pl_apm(index)
                         Case -2
-                            o = "-"
+                            alt = "-"
                         Case -1
-                            o = ""
+                            alt = ""
                         Case Else
-                            o = pl_apm(index)
+                            alt = pl_apm(index)
                     End Select
                     If warn And pl_apm(index) <> -1 And value <> pl_apm(index) Then
                         Select Case value
                             Case -2
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch ""-""", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case -1
-                                erg = MsgBox("Soll der Eintrag """ & o & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag """ & alt & """ gelöscht werden?", MsgBoxStyle.YesNo, My.Resources.progname)
                             Case Else
-                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & o & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
+                                erg = MsgBox("Soll der Eintrag überschrieben werden?" & vbLf & vbCr & """" & alt & """ durch """ & value & """", MsgBoxStyle.YesNo, My.Resources.progname)
                         End Select
                     Else
                         erg = MsgBoxResult.Yes
