@@ -416,8 +416,7 @@ Public Class NG_Hauptliste
 
     Public Overridable ReadOnly Property legastID(ByVal ID As Integer) As Boolean
         Get
-            Dim index As Integer = SchuelerIndex(ID)
-            legastID = legastx(index)
+            legastID = legastx(SchuelerIndex(ID))
         End Get
     End Property
 
@@ -489,12 +488,10 @@ Public Class NG_Hauptliste
 
     Public Property Hj_gueltigID(ByVal Id As Integer, ByVal halbjahr As Integer) As Boolean
         Get
-            Dim index As Integer = SchuelerIndex(Id)
-            Return Hj_gueltigx(index, halbjahr)
+            Return Hj_gueltigx(SchuelerIndex(Id), halbjahr)
         End Get
         Set(value As Boolean)
-            Dim index As Integer = SchuelerIndex(Id)
-            Hj_gueltigx(index, halbjahr) = value
+            Hj_gueltigx(SchuelerIndex(Id), halbjahr) = value
         End Set
     End Property
 
@@ -2053,10 +2050,8 @@ Public Class NG_Hauptliste
             AnzahlPunktePr = 0
             If zeile = 0 Then
                 If punkte >= 0 And punkte < 16 Then
-                    Dim id As Integer
                     For n = 0 To top.top.Schuelerzahl - 1
-                        id = top.top.SchuelerSID(n)
-                        If SchnittAllerHalbjahrebyID(id) = punkte Then AnzahlPunktePr += 1
+                        If SchnittAllerHalbjahrebyID(top.top.SchuelerSID(n)) = punkte Then AnzahlPunktePr += 1
                     Next
                 End If
             End If
