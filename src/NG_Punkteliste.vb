@@ -262,7 +262,7 @@ Public Class NG_Punkteliste
             dyntext(62, 51).BackColor = AFarben(mw.farbTheme, 4)
             dyntext(62, 51).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             Dim zzz As Integer = 0
-            Dim ll, qq, qq2, ss, ll2 As Integer
+            Dim ll, qq, qq2 As Integer
             For ll = 0 To li.aufgaben - 1
                 ControlObject = New TextBox
                 ControlObject.Name = "TextBox61-" & ll & "#61"
@@ -937,7 +937,6 @@ Public Class NG_Punkteliste
     End Sub
     Private Sub gettopline()
         Dim ll, aa3 As Integer
-        Dim dummy(40) As Double
         If fdone Then
             'Aufsammeln der Aufgabengewichte
             For ll = 0 To li.aufgaben - 1
@@ -973,8 +972,6 @@ Public Class NG_Punkteliste
         Next
     End Sub
     Private Sub getline(ByVal ll As Integer)
-        Dim Werte(40) As Double
-        Dim Werte3(40) As Boolean
         Dim j, aa3 As Integer
         If fdone Then
             For j = 0 To li.aufgaben - 1
@@ -994,7 +991,7 @@ Public Class NG_Punkteliste
         End If
     End Sub
     Private Sub statistik()
-        Dim ll, mm As Integer
+        Dim ll As Integer
         Dim Notenliste(15) As Integer
         For ll = 0 To li.aufgaben - 1
             dyntextfeld(63, ll).Text = li.eintragProzentStr(ll)
@@ -1084,7 +1081,6 @@ Public Class NG_Punkteliste
         ' gives row 12, and the text between "-" and "#" gives column 3.
         Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
         Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
-        Dim zahl3 As Integer = CInt(Mid(sender.name, InStr(sender.name, "#") + 1))
         Dim sunst As Integer
         Dim sout As Integer
         ' ev blocks reentry while a value is stored and redrawn. It also stops ActivateTab and
@@ -1125,7 +1121,6 @@ Public Class NG_Punkteliste
         End If
     End Sub
     Private Sub MausaufAufgabe(ByVal sender As Object, ByVal e As EventArgs)
-        Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
         Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
         ALP_SpalteEinstellenDLG.einrichten(li.habstand(zahl2), li.etitel(zahl2))
         If ALP_SpalteEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -1139,7 +1134,6 @@ Public Class NG_Punkteliste
     End Sub
     Private Sub MausaufName(ByVal sender As Object, ByVal e As EventArgs)
         Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-        Dim zahl3 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
         ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl1), li.names(zahl1))
         If ALP_ZeileEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If ALP_ZeileEinstellenDLG.RadioButton1.Checked Then
@@ -1194,7 +1188,6 @@ Public Class NG_Punkteliste
     Private Sub FeldEingabe(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
         Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
-        Dim zahl3 As Integer = CInt(Mid(sender.name, InStr(sender.name, "#") + 1))
         ' Typing "v" fills the cell with the column's maximum points. Clearing KeyChar keeps the
         ' letter itself out of the box. The value is stored only when the box is left.
         If CStr(e.KeyChar) = "v" Then
@@ -1205,7 +1198,6 @@ Public Class NG_Punkteliste
     Private Sub Tastendruck(ByVal sender As Object, ByVal e As PreviewKeyDownEventArgs)
         Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
         Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
-        Dim zahl3 As Integer = CInt(Mid(sender.name, InStr(sender.name, "#") + 1))
         Dim nx As Integer
         Dim ny As Integer
         Dim di As Integer
@@ -1412,7 +1404,7 @@ tab_aus:
         namen.soy(main.DisplayRectangle.Y)
     End Sub
     Private Sub skalaaendern()
-        Dim i, xh As Integer
+        Dim i As Integer
         ' The dialog gets the current maximum sum from row 62, or -1 when that cell shows no
         ' number.
         If IsNumeric(dyntext(62, 2).Text) Then i = CInt(dyntext(62, 2).Text) Else i = -1
@@ -1559,9 +1551,7 @@ tab_aus:
     End Sub
     Private Sub ZeilenEinstellen(sender As Object, e As EventArgs)
         Dim zahl As Integer
-        Dim sp As Integer
         zahl = cm_zeile
-        sp = cm_spalte
 
         ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl), li.names(zahl))
         If ALP_ZeileEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -1607,8 +1597,6 @@ tab_aus:
     End Sub
     Private Sub SpalteEinstellen(sender As Object, e As EventArgs)
         Dim sp As Integer
-        Dim zeile As Integer
-        zeile = cm_zeile
         sp = cm_spalte
         ALP_SpalteEinstellenDLG.einrichten(li.habstand(sp), li.etitel(sp))
         If ALP_SpalteEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
