@@ -1437,8 +1437,7 @@ tab_aus:
     End Sub
     Private Sub druckgroesse()
         ALP_DruckgroesseDLG.einrichten(li.printmult)
-        ' 1 is the value of DialogResult.OK.
-        If (ALP_DruckgroesseDLG.ShowDialog() = 1) Then
+        If (ALP_DruckgroesseDLG.ShowDialog() = DialogResult.OK) Then
             If ALP_DruckgroesseDLG.RadioButton2.Checked Then li.printmult = 2
             If ALP_DruckgroesseDLG.RadioButton3.Checked Then li.printmult = 3
             If ALP_DruckgroesseDLG.RadioButton1.Checked Then li.printmult = 1
