@@ -1074,7 +1074,6 @@ Public Class NG_Punkteliste
         dyntextfeld(zeile, spalte).Text = li.eintragstr(zeile, spalte, False, False)
     End Sub
     Private Sub DynCtrl_Event(ByVal sender As Object, ByVal e As EventArgs)
-        Dim TextBox1 As TextBox = DirectCast(sender, TextBox)
         ' Every grid control is named "<seven-letter prefix><row>-<column>#<row>", and all
         ' handlers recover row and column from that name, so renaming a control breaks editing and
         ' navigation. Example: in "TextBox12-3#12" the "-" is at position 10, so Mid(name, 8, 2)
