@@ -434,7 +434,7 @@ Public Class NG_Punkteliste
             Dim mm As Integer = 0
 
             For ll = 0 To li.AnzSchueler - 1
-                mw.ToolStripProgressBar1.Value = CInt((ll / li.AnzSchueler) * 100)
+                mw.ToolStripProgressBar1.Value = (ll / li.AnzSchueler) * 100
                 ControlObject = New Label
                 ControlObject.Name = "dyntext" & ll & "-0#" + ll.ToString
                 ControlObject.Location = New System.Drawing.Point(0, 24 * ll)
@@ -860,7 +860,7 @@ Public Class NG_Punkteliste
             For ll = 0 To 15
                 ' Reads the counts back from the labels that statistik filled. "-" and empty
                 ' labels count as zero.
-                If IsNumeric(dynblock(ll, 2).Text) Then statst(ll) = CInt(dynblock(ll, 2).Text) Else statst(ll) = 0
+                If IsNumeric(dynblock(ll, 2).Text) Then statst(ll) = dynblock(ll, 2).Text Else statst(ll) = 0
             Next ll
             ' Groups the 16 point values into the six grade bands. The largest band count goes to
             ' Paint_Graph together with the 16 single counts.
@@ -1078,8 +1078,8 @@ Public Class NG_Punkteliste
         ' handlers recover row and column from that name, so renaming a control breaks editing and
         ' navigation. Example: in "TextBox12-3#12" the "-" is at position 10, so Mid(name, 8, 2)
         ' gives row 12, and the text between "-" and "#" gives column 3.
-        Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-        Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         Dim sunst As Integer
         Dim sout As Integer
         ' ev blocks reentry while a value is stored and redrawn. It also stops ActivateTab and
@@ -1120,7 +1120,7 @@ Public Class NG_Punkteliste
         End If
     End Sub
     Private Sub MausaufAufgabe(ByVal sender As Object, ByVal e As EventArgs)
-        Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         ALP_SpalteEinstellenDLG.einrichten(li.habstand(zahl2), li.etitel(zahl2))
         If ALP_SpalteEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If ALP_SpalteEinstellenDLG.RadioButton1.Checked Then li.habstand(zahl2) = -1
@@ -1132,7 +1132,7 @@ Public Class NG_Punkteliste
         End If
     End Sub
     Private Sub MausaufName(ByVal sender As Object, ByVal e As EventArgs)
-        Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
+        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
         ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl1), li.names(zahl1))
         If ALP_ZeileEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If ALP_ZeileEinstellenDLG.RadioButton1.Checked Then
@@ -1147,8 +1147,8 @@ Public Class NG_Punkteliste
     End Sub
 
     Private Sub Feldenter(ByVal sender As Object, ByVal e As EventArgs)
-        Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-        Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         Dim sunst As Integer
         If zahl1 < 61 Then
             ' Body cells scroll main. The name column and the header strip are moved to the same
@@ -1185,18 +1185,18 @@ Public Class NG_Punkteliste
 
     End Sub
     Private Sub FeldEingabe(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-        Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-        Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         ' Typing "v" fills the cell with the column's maximum points. Clearing KeyChar keeps the
         ' letter itself out of the box. The value is stored only when the box is left.
-        If CStr(e.KeyChar) = "v" Then
+        If e.KeyChar = "v" Then
             dyntextfeld(zahl1, zahl2).Text = dyntextfeld(62, zahl2).Text
             e.KeyChar = ""
         End If
     End Sub
     Private Sub Tastendruck(ByVal sender As Object, ByVal e As PreviewKeyDownEventArgs)
-        Dim zahl1 As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-        Dim zahl2 As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         Dim nx As Integer
         Dim ny As Integer
         Dim di As Integer
@@ -1406,7 +1406,7 @@ tab_aus:
         Dim i As Integer
         ' The dialog gets the current maximum sum from row 62, or -1 when that cell shows no
         ' number.
-        If IsNumeric(dyntext(62, 2).Text) Then i = CInt(dyntext(62, 2).Text) Else i = -1
+        If IsNumeric(dyntext(62, 2).Text) Then i = dyntext(62, 2).Text Else i = -1
         ' max and li have to be set before ShowDialog, because the dialog works on them.
         NG_DLG_AL_SkalierungAendern.max = i
         NG_DLG_AL_SkalierungAendern.li = li
@@ -1528,8 +1528,8 @@ tab_aus:
             s = s.Parent
         Loop
         If ev3.Button = MouseButtons.Right Then
-            zahl1 = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-            zahl3 = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+            zahl1 = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+            zahl3 = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
             ' Menu item handlers receive no cell, so the clicked row and column are kept in
             ' cm_zeile and cm_spalte.
             cm_zeile = zahl1
@@ -1582,8 +1582,8 @@ tab_aus:
             s = s.Parent
         Loop
         If ev3.Button = MouseButtons.Right Then
-            zahl1 = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-            zahl2 = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+            zahl1 = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+            zahl2 = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
             cm_zeile = zahl1
             ' Row and column of the clicked header box are kept for SpalteEinstellen. Only task
             ' columns carry this handler, so cm_spalte is always below 140.
