@@ -261,15 +261,15 @@ Public Class NG_Punkteliste
             dyntext(62, 51).BorderStyle = BorderStyle.FixedSingle
             dyntext(62, 51).BackColor = AFarben(mw.farbTheme, 4)
             dyntext(62, 51).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Dim zzz As Integer = 0
+            Dim zsSpalten As Integer = 0
             Dim ll, qq, qq2 As Integer
             For ll = 0 To li.aufgaben - 1
                 ControlObject = New TextBox
                 ControlObject.Name = "TextBox61-" & ll & "#61"
-                ' zzz counts the subtotal columns already inserted to the left, so each task moves
+                ' zsSpalten counts the subtotal columns already inserted to the left, so each task moves
                 ' right by one 50-pixel cell per subtotal. With one subtotal after task 1: task 0
                 ' is at 0, task 1 at 50, the subtotal at 100 and task 2 at 150.
-                ControlObject.Location = New System.Drawing.Point(ll * 50 + zzz * 50, 0)
+                ControlObject.Location = New System.Drawing.Point(ll * 50 + zsSpalten * 50, 0)
                 punkte.Controls.Add(ControlObject)
                 dyntextfeld(61, ll) = DirectCast(ControlObject, TextBox)
                 dyntextfeld(61, ll).Width = 50
@@ -287,7 +287,7 @@ Public Class NG_Punkteliste
 
                 ControlObject = New TextBox
                 ControlObject.Name = "TextBox62-" & ll & "#62"
-                ControlObject.Location = New System.Drawing.Point(ll * 50 + zzz * 50, 25)
+                ControlObject.Location = New System.Drawing.Point(ll * 50 + zsSpalten * 50, 25)
                 punkte.Controls.Add(ControlObject)
                 dyntextfeld(62, ll) = DirectCast(ControlObject, TextBox)
                 dyntextfeld(62, ll).Width = 50
@@ -316,7 +316,7 @@ Public Class NG_Punkteliste
                         If li.zspos(qq) = ll Then
                             ControlObject = New TextBox
                             ControlObject.Name = "TextBox61-" & qq + 140 & "#61"
-                            ControlObject.Location = New System.Drawing.Point((ll + 1) * 50 + zzz * 50, 0)
+                            ControlObject.Location = New System.Drawing.Point((ll + 1) * 50 + zsSpalten * 50, 0)
                             punkte.Controls.Add(ControlObject)
                             ' Only the title row gets editable subtotal boxes, stored in
                             ' dyntextfeld column 140 + qq. Tastendruck and check_top use 140 as
@@ -335,7 +335,7 @@ Public Class NG_Punkteliste
 
                             ControlObject = New Label
                             ControlObject.Name = "dyntext62-" & qq + 140 & "#62"
-                            ControlObject.Location = New System.Drawing.Point((ll + zzz + 1) * 50, 25)
+                            ControlObject.Location = New System.Drawing.Point((ll + zsSpalten + 1) * 50, 25)
                             punkte.Controls.Add(ControlObject)
                             ' Subtotal labels live in dyntext columns 10 and up (qq + 10), while
                             ' their names carry 140 + qq. They have to stay below column 50, which
@@ -348,7 +348,7 @@ Public Class NG_Punkteliste
                             dyntext(62, qq + 10).BorderStyle = BorderStyle.FixedSingle
                             dyntext(62, qq + 10).BackColor = AFarben(mw.farbTheme, 6)
                             dyntext(62, qq + 10).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-                            zzz = zzz + 1
+                            zsSpalten = zsSpalten + 1
                         End If
                     Next qq
                 End If
@@ -357,7 +357,7 @@ Public Class NG_Punkteliste
             ControlObject.Name = "dyntext61-2#61"
             ' The sum column follows all tasks and subtotals. The points column comes one cell
             ' later plus a 10-pixel gap, and the grade column two cells later plus 20.
-            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz) * 50, 0)
+            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten) * 50, 0)
             punkte.Controls.Add(ControlObject)
             dyntext(61, 2) = DirectCast(ControlObject, Label)
             dyntext(61, 2).Width = 60
@@ -369,7 +369,7 @@ Public Class NG_Punkteliste
             dyntext(61, 2).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             ControlObject = New Label
             ControlObject.Name = "dyntext62-2#62"
-            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz) * 50, 25)
+            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten) * 50, 25)
             punkte.Controls.Add(ControlObject)
             dyntext(62, 2) = DirectCast(ControlObject, Label)
             dyntext(62, 2).Width = 60
@@ -381,7 +381,7 @@ Public Class NG_Punkteliste
             dyntext(62, 2).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             ControlObject = New Label
             ControlObject.Name = "dyntext61-3#61"
-            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz + 1) * 50 + 10, 0)
+            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten + 1) * 50 + 10, 0)
             punkte.Controls.Add(ControlObject)
             dyntext(61, 3) = DirectCast(ControlObject, Label)
             dyntext(61, 3).Width = 60
@@ -393,7 +393,7 @@ Public Class NG_Punkteliste
             dyntext(61, 3).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             ControlObject = New Label
             ControlObject.Name = "dyntext62-3#62"
-            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz + 1) * 50 + 10, 25)
+            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten + 1) * 50 + 10, 25)
             punkte.Controls.Add(ControlObject)
             dyntext(62, 3) = DirectCast(ControlObject, Label)
             dyntext(62, 3).Width = 60
@@ -406,7 +406,7 @@ Public Class NG_Punkteliste
 
             ControlObject = New Label
             ControlObject.Name = "dyntext61-4#61"
-            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz + 2) * 50 + 20, 0)
+            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten + 2) * 50 + 20, 0)
             punkte.Controls.Add(ControlObject)
             dyntext(61, 4) = DirectCast(ControlObject, Label)
             dyntext(61, 4).Width = 60
@@ -420,7 +420,7 @@ Public Class NG_Punkteliste
             dyntext(61, 4).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             ControlObject = New Label
             ControlObject.Name = "dyntext62-4#62"
-            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz + 2) * 50 + 20, 25)
+            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten + 2) * 50 + 20, 25)
             punkte.Controls.Add(ControlObject)
             dyntext(62, 4) = DirectCast(ControlObject, Label)
             dyntext(62, 4).Width = 60
@@ -431,7 +431,7 @@ Public Class NG_Punkteliste
             dyntext(62, 4).BackColor = AFarben(mw.farbTheme, 4)
             dyntext(62, 4).Visible = False
             dyntext(62, 4).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Dim mm As Integer = 0
+            Dim farbwechsel As Integer = 0
 
             For ll = 0 To li.AnzSchueler - 1
                 mw.ToolStripProgressBar1.Value = (ll / li.AnzSchueler) * 100
@@ -445,7 +445,7 @@ Public Class NG_Punkteliste
                 dyntext(ll, 0).Text = (ll + 1).ToString
                 dyntext(ll, 0).Font = FONT_A11B
                 dyntext(ll, 0).BorderStyle = BorderStyle.FixedSingle
-                dyntext(ll, 0).BackColor = AFarben(mw.farbTheme, 2 + mm)
+                dyntext(ll, 0).BackColor = AFarben(mw.farbTheme, 2 + farbwechsel)
                 AddHandler dyntext(ll, 0).DoubleClick, AddressOf MausaufName
                 AddHandler dyntext(ll, 0).MouseDown, AddressOf Name_rechts
 
@@ -459,7 +459,7 @@ Public Class NG_Punkteliste
                 dyntext(ll, 1).Text = li.names(ll)
                 dyntext(ll, 1).Font = FONT_A11B
                 dyntext(ll, 1).BorderStyle = BorderStyle.FixedSingle
-                dyntext(ll, 1).BackColor = AFarben(mw.farbTheme, 2 + mm)
+                dyntext(ll, 1).BackColor = AFarben(mw.farbTheme, 2 + farbwechsel)
                 AddHandler dyntext(ll, 1).DoubleClick, AddressOf MausaufName
                 AddHandler dyntext(ll, 1).MouseDown, AddressOf Name_rechts
 
@@ -473,7 +473,7 @@ Public Class NG_Punkteliste
                 dyntext(ll, 50).Text = ""
                 dyntext(ll, 50).Font = FONT_A11B
                 dyntext(ll, 50).BorderStyle = BorderStyle.FixedSingle
-                dyntext(ll, 50).BackColor = AFarben(mw.farbTheme, 0 + mm)
+                dyntext(ll, 50).BackColor = AFarben(mw.farbTheme, 0 + farbwechsel)
                 dyntext(ll, 50).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
 
                 ControlObject = New Label
@@ -486,14 +486,14 @@ Public Class NG_Punkteliste
                 dyntext(ll, 51).Text = ""
                 dyntext(ll, 51).Font = FONT_A11B
                 dyntext(ll, 51).BorderStyle = BorderStyle.FixedSingle
-                dyntext(ll, 51).BackColor = AFarben(mw.farbTheme, 2 + mm)
+                dyntext(ll, 51).BackColor = AFarben(mw.farbTheme, 2 + farbwechsel)
                 dyntext(ll, 51).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
 
-                zzz = 0
+                zsSpalten = 0
                 For qq = 0 To li.aufgaben - 1
                     ControlObject = New TextBox
                     ControlObject.Name = "TextBox" & ll & "-" & qq & "#" & ll
-                    ControlObject.Location = New System.Drawing.Point(qq * 50 + zzz * 50, ll * 24)
+                    ControlObject.Location = New System.Drawing.Point(qq * 50 + zsSpalten * 50, ll * 24)
                     main.Controls.Add(ControlObject)
                     dyntextfeld(ll, qq) = DirectCast(ControlObject, TextBox)
                     dyntextfeld(ll, qq).Width = 50
@@ -508,7 +508,7 @@ Public Class NG_Punkteliste
                     End Select
                     dyntextfeld(ll, qq).Font = FONT_A11B
                     dyntextfeld(ll, qq).TextAlign = HorizontalAlignment.Center
-                    dyntextfeld(ll, qq).BackColor = AFarben(mw.farbTheme, 0 + mm)
+                    dyntextfeld(ll, qq).BackColor = AFarben(mw.farbTheme, 0 + farbwechsel)
                     dyntextfeld(ll, qq).BorderStyle = BorderStyle.FixedSingle
                     AddHandler dyntextfeld(ll, qq).Leave, AddressOf DynCtrl_Event
                     AddHandler dyntextfeld(ll, qq).PreviewKeyDown, AddressOf Tastendruck
@@ -519,7 +519,7 @@ Public Class NG_Punkteliste
                             If li.zspos(qq2) = qq Then
                                 ControlObject = New Label
                                 ControlObject.Name = "dyntext" & ll & "-" & qq2 + 140 & "#" & ll
-                                ControlObject.Location = New System.Drawing.Point((qq + zzz + 1) * 50, ll * 24)
+                                ControlObject.Location = New System.Drawing.Point((qq + zsSpalten + 1) * 50, ll * 24)
                                 main.Controls.Add(ControlObject)
                                 dyntext(ll, qq2 + 10) = DirectCast(ControlObject, Label)
                                 dyntext(ll, qq2 + 10).Width = 50
@@ -527,16 +527,16 @@ Public Class NG_Punkteliste
                                 dyntext(ll, qq2 + 10).Text = ""
                                 dyntext(ll, qq2 + 10).Font = FONT_A11B
                                 dyntext(ll, qq2 + 10).BorderStyle = BorderStyle.FixedSingle
-                                dyntext(ll, qq2 + 10).BackColor = AFarben(mw.farbTheme, 0 + mm)
+                                dyntext(ll, qq2 + 10).BackColor = AFarben(mw.farbTheme, 0 + farbwechsel)
                                 dyntext(ll, qq2 + 10).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-                                zzz = zzz + 1
+                                zsSpalten = zsSpalten + 1
                             End If
                         Next qq2
                     End If
                 Next qq
                 ControlObject = New Label
                 ControlObject.Name = "dyntext" & ll & "-2#" + ll.ToString
-                ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz) * 50, ll * 24)
+                ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten) * 50, ll * 24)
                 main.Controls.Add(ControlObject)
                 dyntext(ll, 2) = DirectCast(ControlObject, Label)
                 dyntext(ll, 2).Width = 60
@@ -544,12 +544,12 @@ Public Class NG_Punkteliste
                 dyntext(ll, 2).Text = ""
                 dyntext(ll, 2).Font = FONT_A11B
                 dyntext(ll, 2).BorderStyle = BorderStyle.FixedSingle
-                dyntext(ll, 2).BackColor = AFarben(mw.farbTheme, 0 + mm)
+                dyntext(ll, 2).BackColor = AFarben(mw.farbTheme, 0 + farbwechsel)
                 dyntext(ll, 2).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
 
                 ControlObject = New Label
                 ControlObject.Name = "dyntext" & ll & "-3#" + ll.ToString
-                ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz + 1) * 50 + 10, 24 * ll)
+                ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten + 1) * 50 + 10, 24 * ll)
                 main.Controls.Add(ControlObject)
                 dyntext(ll, 3) = DirectCast(ControlObject, Label)
                 dyntext(ll, 3).Width = 60
@@ -557,11 +557,11 @@ Public Class NG_Punkteliste
                 dyntext(ll, 3).Text = ""
                 dyntext(ll, 3).Font = FONT_A11B
                 dyntext(ll, 3).BorderStyle = BorderStyle.FixedSingle
-                dyntext(ll, 3).BackColor = AFarben(mw.farbTheme, 2 + mm)
+                dyntext(ll, 3).BackColor = AFarben(mw.farbTheme, 2 + farbwechsel)
                 dyntext(ll, 3).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
                 ControlObject = New Label
                 ControlObject.Name = "dyntext" & ll & "-4#" + ll.ToString
-                ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz + 2) * 50 + 20, 24 * ll)
+                ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten + 2) * 50 + 20, 24 * ll)
                 main.Controls.Add(ControlObject)
                 dyntext(ll, 4) = DirectCast(ControlObject, Label)
                 dyntext(ll, 4).Width = 60
@@ -569,15 +569,15 @@ Public Class NG_Punkteliste
                 dyntext(ll, 4).Text = ""
                 dyntext(ll, 4).Font = FONT_A11B
                 dyntext(ll, 4).BorderStyle = BorderStyle.FixedSingle
-                dyntext(ll, 4).BackColor = AFarben(mw.farbTheme, 2 + mm)
+                dyntext(ll, 4).BackColor = AFarben(mw.farbTheme, 2 + farbwechsel)
                 dyntext(ll, 4).Visible = False
                 dyntext(ll, 4).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-                ' mm alternates between 0 and 1 so neighbouring pupils differ in colour. Entry
+                ' farbwechsel alternates between 0 and 1 so neighbouring pupils differ in colour. Entry
                 ' cells use theme colours 0/1, and name and result cells use 2/3.
-                If mm = 0 Then
-                    mm = 1
+                If farbwechsel = 0 Then
+                    farbwechsel = 1
                 Else
-                    mm = 0
+                    farbwechsel = 0
                 End If
             Next ll
             'Darstellung der Statistikleiste 
@@ -595,11 +595,11 @@ Public Class NG_Punkteliste
             dyntext(63, 0).BackColor = AFarben(mw.farbTheme, 6)
             dyntext(63, 0).Text = "Prozent richtig"
             dyntext(63, 0).Visible = statAn
-            zzz = 0
+            zsSpalten = 0
             For qq = 0 To li.aufgaben - 1
                 ControlObject = New TextBox
                 ControlObject.Name = "TextBox63-" & qq & "#63"
-                ControlObject.Location = New System.Drawing.Point(qq * 50 + zzz * 50, ll * 24)
+                ControlObject.Location = New System.Drawing.Point(qq * 50 + zsSpalten * 50, ll * 24)
                 main.Controls.Add(ControlObject)
                 dyntextfeld(63, qq) = DirectCast(ControlObject, TextBox)
                 dyntextfeld(63, qq).Width = 50
@@ -615,7 +615,7 @@ Public Class NG_Punkteliste
                         If li.zspos(qq2) = qq Then
                             ControlObject = New Label
                             ControlObject.Name = "dyntext63-" & qq2 + 140 & "#63"
-                            ControlObject.Location = New System.Drawing.Point((qq + zzz + 1) * 50, ll * 24)
+                            ControlObject.Location = New System.Drawing.Point((qq + zsSpalten + 1) * 50, ll * 24)
                             main.Controls.Add(ControlObject)
                             dyntext(63, qq2 + 10) = DirectCast(ControlObject, Label)
                             dyntext(63, qq2 + 10).Width = 50
@@ -626,14 +626,14 @@ Public Class NG_Punkteliste
                             dyntext(63, qq2 + 10).BackColor = AFarben(mw.farbTheme, 6)
                             dyntext(63, qq2 + 10).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
                             dyntext(63, qq2 + 10).Visible = statAn
-                            zzz = zzz + 1
+                            zsSpalten = zsSpalten + 1
                         End If
                     Next qq2
                 End If
             Next qq
             ControlObject = New Label
             ControlObject.Name = "dyntext63-2#63"
-            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zzz) * 50, ll * 24)
+            ControlObject.Location = New System.Drawing.Point((li.aufgaben + zsSpalten) * 50, ll * 24)
             main.Controls.Add(ControlObject)
             dyntext(63, 2) = DirectCast(ControlObject, Label)
             dyntext(63, 2).Width = 60
@@ -738,7 +738,7 @@ Public Class NG_Punkteliste
                 dynblock(ll, 2).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
 
             Next ll
-            zzz = 0
+            zsSpalten = 0
             ControlObject = New Label
             ControlObject.Name = "dynblock0-4#0"
             ControlObject.Location = New System.Drawing.Point(0, 60)
@@ -1081,7 +1081,7 @@ Public Class NG_Punkteliste
         Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
         Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         Dim sunst As Integer
-        Dim sout As Integer
+        Dim farbwechsel As Integer
         ' ev blocks reentry while a value is stored and redrawn. It also stops ActivateTab and
         ' focusEnter from reloading the grid in the middle of an edit.
         If Not ev Then
@@ -1104,17 +1104,17 @@ Public Class NG_Punkteliste
         End If
         If zahl1 < 61 Then
             ' Restores the alternating row colour. The Nr label holds row + 1, so row 0 gives (1 +
-            ' 1) Mod 2 = 0, which matches mm = 0 used for the first pupil in CreateForm.
-            sout = (CInt(dyntext(zahl1, 0).Text) + 1) Mod 2
-            dyntext(zahl1, 1).BackColor = AFarben(mw.farbTheme, sout + 2)
+            ' 1) Mod 2 = 0, which matches farbwechsel = 0 used for the first pupil in CreateForm.
+            farbwechsel = (CInt(dyntext(zahl1, 0).Text) + 1) Mod 2
+            dyntext(zahl1, 1).BackColor = AFarben(mw.farbTheme, farbwechsel + 2)
             For sunst = 0 To li.aufgaben - 1
-                dyntextfeld(zahl1, sunst).BackColor = AFarben(mw.farbTheme, sout)
+                dyntextfeld(zahl1, sunst).BackColor = AFarben(mw.farbTheme, farbwechsel)
             Next sunst
             For sunst = 0 To li.zws - 1
-                dyntext(zahl1, sunst + 10).BackColor = AFarben(mw.farbTheme, sout)
+                dyntext(zahl1, sunst + 10).BackColor = AFarben(mw.farbTheme, farbwechsel)
             Next sunst
-            dyntext(zahl1, 2).BackColor = AFarben(mw.farbTheme, sout)
-            dyntext(zahl1, 3).BackColor = AFarben(mw.farbTheme, sout + 2)
+            dyntext(zahl1, 2).BackColor = AFarben(mw.farbTheme, farbwechsel)
+            dyntext(zahl1, 3).BackColor = AFarben(mw.farbTheme, farbwechsel + 2)
             ' The column title was marked red on Enter and gets its normal colour back here.
             dyntextfeld(61, zahl2).BackColor = AFarben(mw.farbTheme, 6)
         End If
