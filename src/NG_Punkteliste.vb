@@ -1078,8 +1078,8 @@ Public Class NG_Punkteliste
         ' handlers recover row and column from that name, so renaming a control breaks editing and
         ' navigation. Example: in "TextBox12-3#12" the "-" is at position 10, so Mid(name, 8, 2)
         ' gives row 12, and the text between "-" and "#" gives column 3.
-        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
-        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
+        Dim zeile As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        Dim spalte As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         Dim sunst As Integer
         Dim farbwechsel As Integer
         ' ev blocks reentry while a value is stored and redrawn. It also stops ActivateTab and
@@ -1089,68 +1089,68 @@ Public Class NG_Punkteliste
             ' Row 62 holds the maximum points per task, so a change there affects every pupil and
             ' needs a full refresh. Row 61 holds only titles. Rows 0 to 60 are pupils, where only
             ' that pupil's line and the statistics change.
-            Select Case zahl1
+            Select Case zeile
                 Case 62
-                    check_max(zahl2)
+                    check_max(spalte)
                     aktualisieren()
                 Case 61
-                    check_top(zahl2)
+                    check_top(spalte)
                 Case 0 To 60
-                    check_wert(zahl1, zahl2)
-                    getline(zahl1)
+                    check_wert(zeile, spalte)
+                    getline(zeile)
                     statistik()
             End Select
             ev = False
         End If
-        If zahl1 < 61 Then
+        If zeile < 61 Then
             ' Restores the alternating row colour. The Nr label holds row + 1, so row 0 gives (1 +
             ' 1) Mod 2 = 0, which matches farbwechsel = 0 used for the first pupil in CreateForm.
-            farbwechsel = (CInt(dyntext(zahl1, 0).Text) + 1) Mod 2
-            dyntext(zahl1, 1).BackColor = AFarben(mw.farbTheme, farbwechsel + 2)
+            farbwechsel = (CInt(dyntext(zeile, 0).Text) + 1) Mod 2
+            dyntext(zeile, 1).BackColor = AFarben(mw.farbTheme, farbwechsel + 2)
             For sunst = 0 To li.aufgaben - 1
-                dyntextfeld(zahl1, sunst).BackColor = AFarben(mw.farbTheme, farbwechsel)
+                dyntextfeld(zeile, sunst).BackColor = AFarben(mw.farbTheme, farbwechsel)
             Next sunst
             For sunst = 0 To li.zws - 1
-                dyntext(zahl1, sunst + 10).BackColor = AFarben(mw.farbTheme, farbwechsel)
+                dyntext(zeile, sunst + 10).BackColor = AFarben(mw.farbTheme, farbwechsel)
             Next sunst
-            dyntext(zahl1, 2).BackColor = AFarben(mw.farbTheme, farbwechsel)
-            dyntext(zahl1, 3).BackColor = AFarben(mw.farbTheme, farbwechsel + 2)
+            dyntext(zeile, 2).BackColor = AFarben(mw.farbTheme, farbwechsel)
+            dyntext(zeile, 3).BackColor = AFarben(mw.farbTheme, farbwechsel + 2)
             ' The column title was marked red on Enter and gets its normal colour back here.
-            dyntextfeld(61, zahl2).BackColor = AFarben(mw.farbTheme, 6)
+            dyntextfeld(61, spalte).BackColor = AFarben(mw.farbTheme, 6)
         End If
     End Sub
     Private Sub MausaufAufgabe(ByVal sender As Object, ByVal e As EventArgs)
-        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
-        ALP_SpalteEinstellenDLG.einrichten(li.habstand(zahl2), li.etitel(zahl2))
+        Dim spalte As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
+        ALP_SpalteEinstellenDLG.einrichten(li.habstand(spalte), li.etitel(spalte))
         If ALP_SpalteEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            If ALP_SpalteEinstellenDLG.RadioButton1.Checked Then li.habstand(zahl2) = -1
+            If ALP_SpalteEinstellenDLG.RadioButton1.Checked Then li.habstand(spalte) = -1
             ' Option 2 stores the entered number times four, and options 1 and 3 store -1 and -2.
             ' CDbl raises InvalidCastException when the box does not hold a number.
-            If ALP_SpalteEinstellenDLG.RadioButton2.Checked Then li.habstand(zahl2) = CDbl(ALP_SpalteEinstellenDLG.TextBox1.Text) * 4
-            If ALP_SpalteEinstellenDLG.RadioButton3.Checked Then li.habstand(zahl2) = -2
+            If ALP_SpalteEinstellenDLG.RadioButton2.Checked Then li.habstand(spalte) = CDbl(ALP_SpalteEinstellenDLG.TextBox1.Text) * 4
+            If ALP_SpalteEinstellenDLG.RadioButton3.Checked Then li.habstand(spalte) = -2
             mw.ischanged = True
         End If
     End Sub
     Private Sub MausaufName(ByVal sender As Object, ByVal e As EventArgs)
-        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
-        ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl1), li.names(zahl1))
+        Dim zeile As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zeile), li.names(zeile))
         If ALP_ZeileEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If ALP_ZeileEinstellenDLG.RadioButton1.Checked Then
-                li.vabstand(zahl1) = -1
+                li.vabstand(zeile) = -1
             End If
             If ALP_ZeileEinstellenDLG.RadioButton2.Checked Then
-                li.vabstand(zahl1) = CDbl(ALP_ZeileEinstellenDLG.TextBox1.Text) * 4
+                li.vabstand(zeile) = CDbl(ALP_ZeileEinstellenDLG.TextBox1.Text) * 4
             End If
-            If ALP_ZeileEinstellenDLG.RadioButton3.Checked Then li.vabstand(zahl1) = -2
+            If ALP_ZeileEinstellenDLG.RadioButton3.Checked Then li.vabstand(zeile) = -2
             mw.ischanged = True
         End If
     End Sub
 
     Private Sub Feldenter(ByVal sender As Object, ByVal e As EventArgs)
-        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
-        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
+        Dim zeile As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        Dim spalte As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         Dim sunst As Integer
-        If zahl1 < 61 Then
+        If zeile < 61 Then
             ' Body cells scroll main. The name column and the header strip are moved to the same
             ' offset so rows and columns stay lined up.
             main.ScrollControlIntoView(sender)
@@ -1167,36 +1167,36 @@ Public Class NG_Punkteliste
             punkte.sox(main.DisplayRectangle.X)
 
         End If
-        If zahl1 < 61 Then
+        If zeile < 61 Then
             ' The current row turns orange, and the cell, the name and the column title turn red.
             ' DynCtrl_Event puts the normal colours back when the box is left.
-            dyntext(zahl1, 1).BackColor = Color.Red
-            dyntextfeld(61, zahl2).BackColor = Color.Red
+            dyntext(zeile, 1).BackColor = Color.Red
+            dyntextfeld(61, spalte).BackColor = Color.Red
             For sunst = 0 To li.aufgaben - 1
-                dyntextfeld(zahl1, sunst).BackColor = Color.Orange
+                dyntextfeld(zeile, sunst).BackColor = Color.Orange
             Next sunst
-            dyntextfeld(zahl1, zahl2).BackColor = Color.Red
+            dyntextfeld(zeile, spalte).BackColor = Color.Red
             For sunst = 0 To li.zws - 1
-                dyntext(zahl1, sunst + 10).BackColor = Color.Orange
+                dyntext(zeile, sunst + 10).BackColor = Color.Orange
             Next sunst
-            dyntext(zahl1, 2).BackColor = Color.Orange
-            dyntext(zahl1, 3).BackColor = Color.Orange
+            dyntext(zeile, 2).BackColor = Color.Orange
+            dyntext(zeile, 3).BackColor = Color.Orange
         End If
 
     End Sub
     Private Sub FeldEingabe(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
-        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
+        Dim zeile As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        Dim spalte As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         ' Typing "v" fills the cell with the column's maximum points. Clearing KeyChar keeps the
         ' letter itself out of the box. The value is stored only when the box is left.
         If e.KeyChar = "v" Then
-            dyntextfeld(zahl1, zahl2).Text = dyntextfeld(62, zahl2).Text
+            dyntextfeld(zeile, spalte).Text = dyntextfeld(62, spalte).Text
             e.KeyChar = ""
         End If
     End Sub
     Private Sub Tastendruck(ByVal sender As Object, ByVal e As PreviewKeyDownEventArgs)
-        Dim zahl1 As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
-        Dim zahl2 As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
+        Dim zeile As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+        Dim spalte As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
         Dim nx As Integer
         Dim ny As Integer
         Dim di As Integer
@@ -1214,8 +1214,8 @@ Public Class NG_Punkteliste
                 ' Left from a task goes to the previous task and wraps from task 0 to the last
                 ' one. Subtotal boxes exist only in row 61, so only there does Left stop on the
                 ' last subtotal that follows the target task.
-                If zahl2 < 140 Then
-                    nx = zahl2 - 1
+                If spalte < 140 Then
+                    nx = spalte - 1
                     If nx = -1 Then nx = li.aufgaben - 1
                     di = -1
                     If li.zws > 0 Then
@@ -1225,59 +1225,59 @@ Public Class NG_Punkteliste
                             di = di - 1
                         Loop
                     End If
-                    ny = zahl1
-                    If (Not (di = -1)) And (zahl1 = 61) Then nx = 140 + di
+                    ny = zeile
+                    If (Not (di = -1)) And (zeile = 61) Then nx = 140 + di
 
                 Else
                     ' From a subtotal box, Left goes to an earlier subtotal after the same task
-                    ' (index zahl2 - 141, counting down). If there is none, it goes to that task
+                    ' (index spalte - 141, counting down). If there is none, it goes to that task
                     ' itself.
-                    nx = li.zspos(zahl2 - 140)
-                    di = zahl2 - 141
+                    nx = li.zspos(spalte - 140)
+                    di = spalte - 141
                     Do While di > -1
                         If li.zspos(di) = nx Then Exit Do
                         di = di - 1
                     Loop
                     If di > -1 Then nx = 140 + di
-                    ny = zahl1
+                    ny = zeile
                 End If
                 dyntextfeld(ny, nx).Focus()
                 dyntextfeld(ny, nx).SelectAll()
             Case Keys.Home
                 nx = 0
-                ny = zahl1
+                ny = zeile
                 dyntextfeld(ny, nx).Focus()
                 dyntextfeld(ny, nx).SelectAll()
             Case Keys.End
                 nx = li.aufgaben - 1
-                ny = zahl1
+                ny = zeile
                 dyntextfeld(ny, nx).Focus()
                 dyntextfeld(ny, nx).SelectAll()
             Case Keys.Right
                 ' Right from a task goes to the first subtotal that follows it, but only in the
                 ' title row. Otherwise it goes to the next task and wraps after the last one.
-                If zahl2 < 140 Then
+                If spalte < 140 Then
                     di = -1
                     If li.zws > 0 Then
                         di = 0
                         Do While di < li.zws
-                            If li.zspos(di) = zahl2 Then Exit Do
+                            If li.zspos(di) = spalte Then Exit Do
                             di = di + 1
                         Loop
                         If di = li.zws Then
                             di = -1
                         End If
                     End If
-                    ny = zahl1
-                    nx = zahl2 + 1
+                    ny = zeile
+                    nx = spalte + 1
                     If nx = li.aufgaben Then nx = 0
-                    If (Not (di = -1)) And (zahl1 = 61) Then nx = 140 + di
+                    If (Not (di = -1)) And (zeile = 61) Then nx = 140 + di
 
                 Else
-                    nx = li.zspos(zahl2 - 140)
-                    ' zahl2 - 139 is the index of the next subtotal. Another subtotal after the
+                    nx = li.zspos(spalte - 140)
+                    ' spalte - 139 is the index of the next subtotal. Another subtotal after the
                     ' same task is visited before moving on to the next task.
-                    di = zahl2 - 139
+                    di = spalte - 139
                     Do While di < li.zws
                         If li.zspos(di) = nx Then Exit Do
                         di = di + 1
@@ -1287,7 +1287,7 @@ Public Class NG_Punkteliste
                     Else
                         nx = 140 + di
                     End If
-                    ny = zahl1
+                    ny = zeile
                 End If
                 dyntextfeld(ny, nx).Focus()
                 dyntextfeld(ny, nx).SelectAll()
@@ -1295,8 +1295,8 @@ Public Class NG_Punkteliste
                 ' Tab jumps forward to the next task that has a subtotal after it, or to the last
                 ' task if none does. From the last task it wraps to task 0. Example: with one
                 ' subtotal after task 3, Tab from task 0 lands on task 3.
-                If zahl2 < li.aufgaben - 1 Then
-                    di = zahl2 + 1
+                If spalte < li.aufgaben - 1 Then
+                    di = spalte + 1
                     Do While di < li.aufgaben - 1
                         For nx = 0 To li.zws - 1
                             If li.zspos(nx) = di Then GoTo tab_aus
@@ -1305,10 +1305,10 @@ Public Class NG_Punkteliste
                     Loop
 tab_aus:
                     nx = di
-                    ny = zahl1
+                    ny = zeile
                 Else
                     nx = 0
-                    ny = zahl1
+                    ny = zeile
                 End If
                 dyntextfeld(ny, nx).Focus()
                 dyntextfeld(ny, nx).SelectAll()
@@ -1316,34 +1316,34 @@ tab_aus:
                 ' Down and Return cycle through the pupils, then the title row 61, then the
                 ' maximum row 62, then back to pupil 0. Subtotal boxes are left out because they
                 ' exist only in row 61.
-                If zahl2 < 140 Then
-                    If zahl1 = li.AnzSchueler - 1 Then
+                If spalte < 140 Then
+                    If zeile = li.AnzSchueler - 1 Then
                         ny = 61
                     Else
-                        If zahl1 = 62 Then
+                        If zeile = 62 Then
                             ny = 0
                         Else
-                            ny = zahl1 + 1
+                            ny = zeile + 1
                         End If
                     End If
-                    nx = zahl2
+                    nx = spalte
                     dyntextfeld(ny, nx).Focus()
                     dyntextfeld(ny, nx).SelectAll()
                 End If
             Case Keys.Up
-                If zahl2 < 140 Then
+                If spalte < 140 Then
                     ' Up runs the same cycle backwards: pupil 0 goes to row 62, row 62 to row 61,
                     ' and row 61 to the last pupil.
-                    If zahl1 = 0 Then
+                    If zeile = 0 Then
                         ny = 62
                     Else
-                        If zahl1 = 61 Then
+                        If zeile = 61 Then
                             ny = li.AnzSchueler - 1
                         Else
-                            ny = zahl1 - 1
+                            ny = zeile - 1
                         End If
                     End If
-                    nx = zahl2
+                    nx = spalte
                     dyntextfeld(ny, nx).Focus()
                     dyntextfeld(ny, nx).SelectAll()
                 End If
@@ -1514,7 +1514,7 @@ tab_aus:
 
     End Sub
     Private Sub Name_rechts(sender As Object, e As EventArgs)
-        Dim zahl1, zahl3, posx, posy As Integer
+        Dim zeile, spalte, posx, posy As Integer
         ev = True
         Dim ev3 As MouseEventArgs
         ev3 = DirectCast(e, MouseEventArgs)
@@ -1528,13 +1528,13 @@ tab_aus:
             s = s.Parent
         Loop
         If ev3.Button = MouseButtons.Right Then
-            zahl1 = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
-            zahl3 = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
+            zeile = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+            spalte = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
             ' Menu item handlers receive no cell, so the clicked row and column are kept in
             ' cm_zeile and cm_spalte.
-            cm_zeile = zahl1
-            cm_spalte = zahl3
-            cms_vorb(zahl1)
+            cm_zeile = zeile
+            cm_spalte = spalte
+            cms_vorb(zeile)
             cms.Show(posx, posy)
         End If
         ev = False
@@ -1548,18 +1548,18 @@ tab_aus:
         cms.Items.Add("Zeilen Einstellungen", Nothing, AddressOf ZeilenEinstellen)
     End Sub
     Private Sub ZeilenEinstellen(sender As Object, e As EventArgs)
-        Dim zahl As Integer
-        zahl = cm_zeile
+        Dim zeile As Integer
+        zeile = cm_zeile
 
-        ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zahl), li.names(zahl))
+        ALP_ZeileEinstellenDLG.einrichten(li.vabstand(zeile), li.names(zeile))
         If ALP_ZeileEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If ALP_ZeileEinstellenDLG.RadioButton1.Checked Then
-                li.vabstand(zahl) = -1
+                li.vabstand(zeile) = -1
             End If
             If ALP_ZeileEinstellenDLG.RadioButton2.Checked Then
-                li.vabstand(zahl) = CDbl(ALP_ZeileEinstellenDLG.TextBox1.Text) * 4
+                li.vabstand(zeile) = CDbl(ALP_ZeileEinstellenDLG.TextBox1.Text) * 4
             End If
-            If ALP_ZeileEinstellenDLG.RadioButton3.Checked Then li.vabstand(zahl) = -2
+            If ALP_ZeileEinstellenDLG.RadioButton3.Checked Then li.vabstand(zeile) = -2
             mw.ischanged = True
         End If
     End Sub
@@ -1570,7 +1570,7 @@ tab_aus:
         cms_2.Items.Add("Spalten Einstellungen", Nothing, AddressOf SpalteEinstellen)
     End Sub
     Private Sub Aufgabe_rechts(sender As Object, e As EventArgs)
-        Dim zahl1, zahl2, posx, posy As Integer
+        Dim zeile, spalte, posx, posy As Integer
         ev = True
         Dim ev3 As MouseEventArgs
         ev3 = DirectCast(e, MouseEventArgs)
@@ -1582,29 +1582,29 @@ tab_aus:
             s = s.Parent
         Loop
         If ev3.Button = MouseButtons.Right Then
-            zahl1 = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
-            zahl2 = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
-            cm_zeile = zahl1
+            zeile = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
+            spalte = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
+            cm_zeile = zeile
             ' Row and column of the clicked header box are kept for SpalteEinstellen. Only task
             ' columns carry this handler, so cm_spalte is always below 140.
-            cm_spalte = zahl2
-            cms2_vorb(zahl1)
+            cm_spalte = spalte
+            cms2_vorb(zeile)
             cms_2.Show(posx, posy)
         End If
         ev = False
     End Sub
     Private Sub SpalteEinstellen(sender As Object, e As EventArgs)
-        Dim sp As Integer
-        sp = cm_spalte
-        ALP_SpalteEinstellenDLG.einrichten(li.habstand(sp), li.etitel(sp))
+        Dim spalte As Integer
+        spalte = cm_spalte
+        ALP_SpalteEinstellenDLG.einrichten(li.habstand(spalte), li.etitel(spalte))
         If ALP_SpalteEinstellenDLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If ALP_SpalteEinstellenDLG.RadioButton1.Checked Then
-                li.habstand(sp) = -1
+                li.habstand(spalte) = -1
             End If
             If ALP_SpalteEinstellenDLG.RadioButton2.Checked Then
-                li.habstand(sp) = CDbl(ALP_SpalteEinstellenDLG.TextBox1.Text) * 4
+                li.habstand(spalte) = CDbl(ALP_SpalteEinstellenDLG.TextBox1.Text) * 4
             End If
-            If ALP_SpalteEinstellenDLG.RadioButton3.Checked Then li.habstand(sp) = -2
+            If ALP_SpalteEinstellenDLG.RadioButton3.Checked Then li.habstand(spalte) = -2
             mw.ischanged = True
         End If
     End Sub
