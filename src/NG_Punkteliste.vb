@@ -854,41 +854,41 @@ Public Class NG_Punkteliste
     End Sub
     Private Sub statist_Paint(sender As Object, e As PaintEventArgs)
         Dim ll As Integer
-        Dim statst(16) As Integer
-        Dim statst3(7) As Integer
+        Dim anzpunkt(16) As Integer
+        Dim anznote(7) As Integer
         If fdone Then
             For ll = 0 To 15
                 ' Reads the counts back from the labels that statistik filled. "-" and empty
                 ' labels count as zero.
-                If IsNumeric(dynblock(ll, 2).Text) Then statst(ll) = dynblock(ll, 2).Text Else statst(ll) = 0
+                If IsNumeric(dynblock(ll, 2).Text) Then anzpunkt(ll) = dynblock(ll, 2).Text Else anzpunkt(ll) = 0
             Next ll
             ' Groups the 16 point values into the six grade bands. The largest band count goes to
             ' Paint_Graph together with the 16 single counts.
-            statst3(1) = statst(15) + statst(14) + statst(13)
-            statst3(2) = statst(12) + statst(11) + statst(10)
-            statst3(3) = statst(7) + statst(8) + statst(9)
-            statst3(4) = statst(6) + statst(5) + statst(4)
-            statst3(5) = statst(1) + statst(2) + statst(3)
-            statst3(6) = statst(0)
+            anznote(1) = anzpunkt(15) + anzpunkt(14) + anzpunkt(13)
+            anznote(2) = anzpunkt(12) + anzpunkt(11) + anzpunkt(10)
+            anznote(3) = anzpunkt(7) + anzpunkt(8) + anzpunkt(9)
+            anznote(4) = anzpunkt(6) + anzpunkt(5) + anzpunkt(4)
+            anznote(5) = anzpunkt(1) + anzpunkt(2) + anzpunkt(3)
+            anznote(6) = anzpunkt(0)
 
             Dim maxwert As Integer = 0
             For ll = 1 To 6
-                If maxwert < statst3(ll) Then maxwert = statst3(ll)
+                If maxwert < anznote(ll) Then maxwert = anznote(ll)
             Next ll
-            mw.Paint_Graph(e, maxwert, 130, 70, statst)
+            mw.Paint_Graph(e, maxwert, 130, 70, anzpunkt)
         End If
     End Sub
     Private Sub Statline(sender As Object, e As EventArgs)
-        Dim sunst As Integer
+        Dim i As Integer
         statAn = Not (statAn)
         dyntext(63, 0).Visible = statAn
         dyntext(63, 2).Visible = statAn
-        For sunst = 0 To li.zws - 1
-            dyntext(63, 10 + sunst).Visible = statAn
-        Next sunst
-        For sunst = 0 To li.aufgaben - 1
-            dyntextfeld(63, sunst).Visible = statAn
-        Next sunst
+        For i = 0 To li.zws - 1
+            dyntext(63, 10 + i).Visible = statAn
+        Next i
+        For i = 0 To li.aufgaben - 1
+            dyntextfeld(63, i).Visible = statAn
+        Next i
         DirectCast(sender, ToolStripMenuItem).Checked = statAn
     End Sub
     Private Sub ToggleGewicht(sender As Object, e As EventArgs)
@@ -936,7 +936,7 @@ Public Class NG_Punkteliste
         fdone = True
     End Sub
     Private Sub gettopline()
-        Dim ll, aa3 As Integer
+        Dim ll, zs As Integer
         If fdone Then
             'Aufsammeln der Aufgabengewichte
             For ll = 0 To li.aufgaben - 1
@@ -948,9 +948,9 @@ Public Class NG_Punkteliste
             dyntext(62, 2).Text = li.SummeStr(-1)
             dyntext(62, 50).Text = li.SummeStr(-1)
             If (li.zws > 0) Then
-                For aa3 = 0 To li.zws - 1
-                    dyntext(62, aa3 + 10).Text = li.ZWSummeStr(-1, aa3)
-                Next aa3
+                For zs = 0 To li.zws - 1
+                    dyntext(62, zs + 10).Text = li.ZWSummeStr(-1, zs)
+                Next zs
             End If
         End If
     End Sub
@@ -972,7 +972,7 @@ Public Class NG_Punkteliste
         Next
     End Sub
     Private Sub getline(ByVal ll As Integer)
-        Dim j, aa3 As Integer
+        Dim j, zs As Integer
         If fdone Then
             For j = 0 To li.aufgaben - 1
                 dyntextfeld(ll, j).Text = li.eintragstr(ll, j, False, False)
@@ -984,9 +984,9 @@ Public Class NG_Punkteliste
             dyntext(ll, 3).Text = li.ergebnisStr(ll)
             dyntext(ll, 51).Text = li.ergebnisStr(ll)
             If (li.zws > 0) Then
-                For aa3 = 0 To li.zws - 1
-                    dyntext(ll, aa3 + 10).Text = li.ZWSummeStr(ll, aa3)
-                Next aa3
+                For zs = 0 To li.zws - 1
+                    dyntext(ll, zs + 10).Text = li.ZWSummeStr(ll, zs)
+                Next zs
             End If
         End If
     End Sub
@@ -1080,7 +1080,7 @@ Public Class NG_Punkteliste
         ' gives row 12, and the text between "-" and "#" gives column 3.
         Dim zeile As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
         Dim spalte As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
-        Dim sunst As Integer
+        Dim i As Integer
         Dim farbwechsel As Integer
         ' ev blocks reentry while a value is stored and redrawn. It also stops ActivateTab and
         ' focusEnter from reloading the grid in the middle of an edit.
@@ -1107,12 +1107,12 @@ Public Class NG_Punkteliste
             ' 1) Mod 2 = 0, which matches farbwechsel = 0 used for the first pupil in CreateForm.
             farbwechsel = (CInt(dyntext(zeile, 0).Text) + 1) Mod 2
             dyntext(zeile, 1).BackColor = AFarben(mw.farbTheme, farbwechsel + 2)
-            For sunst = 0 To li.aufgaben - 1
-                dyntextfeld(zeile, sunst).BackColor = AFarben(mw.farbTheme, farbwechsel)
-            Next sunst
-            For sunst = 0 To li.zws - 1
-                dyntext(zeile, sunst + 10).BackColor = AFarben(mw.farbTheme, farbwechsel)
-            Next sunst
+            For i = 0 To li.aufgaben - 1
+                dyntextfeld(zeile, i).BackColor = AFarben(mw.farbTheme, farbwechsel)
+            Next i
+            For i = 0 To li.zws - 1
+                dyntext(zeile, i + 10).BackColor = AFarben(mw.farbTheme, farbwechsel)
+            Next i
             dyntext(zeile, 2).BackColor = AFarben(mw.farbTheme, farbwechsel)
             dyntext(zeile, 3).BackColor = AFarben(mw.farbTheme, farbwechsel + 2)
             ' The column title was marked red on Enter and gets its normal colour back here.
@@ -1149,7 +1149,7 @@ Public Class NG_Punkteliste
     Private Sub Feldenter(ByVal sender As Object, ByVal e As EventArgs)
         Dim zeile As Integer = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
         Dim spalte As Integer = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
-        Dim sunst As Integer
+        Dim i As Integer
         If zeile < 61 Then
             ' Body cells scroll main. The name column and the header strip are moved to the same
             ' offset so rows and columns stay lined up.
@@ -1172,13 +1172,13 @@ Public Class NG_Punkteliste
             ' DynCtrl_Event puts the normal colours back when the box is left.
             dyntext(zeile, 1).BackColor = Color.Red
             dyntextfeld(61, spalte).BackColor = Color.Red
-            For sunst = 0 To li.aufgaben - 1
-                dyntextfeld(zeile, sunst).BackColor = Color.Orange
-            Next sunst
+            For i = 0 To li.aufgaben - 1
+                dyntextfeld(zeile, i).BackColor = Color.Orange
+            Next i
             dyntextfeld(zeile, spalte).BackColor = Color.Red
-            For sunst = 0 To li.zws - 1
-                dyntext(zeile, sunst + 10).BackColor = Color.Orange
-            Next sunst
+            For i = 0 To li.zws - 1
+                dyntext(zeile, i + 10).BackColor = Color.Orange
+            Next i
             dyntext(zeile, 2).BackColor = Color.Orange
             dyntext(zeile, 3).BackColor = Color.Orange
         End If
@@ -1403,12 +1403,12 @@ tab_aus:
         namen.soy(main.DisplayRectangle.Y)
     End Sub
     Private Sub skalaaendern()
-        Dim i As Integer
+        Dim maxsumme As Integer
         ' The dialog gets the current maximum sum from row 62, or -1 when that cell shows no
         ' number.
-        If IsNumeric(dyntext(62, 2).Text) Then i = dyntext(62, 2).Text Else i = -1
+        If IsNumeric(dyntext(62, 2).Text) Then maxsumme = dyntext(62, 2).Text Else maxsumme = -1
         ' max and li have to be set before ShowDialog, because the dialog works on them.
-        NG_DLG_AL_SkalierungAendern.max = i
+        NG_DLG_AL_SkalierungAendern.max = maxsumme
         NG_DLG_AL_SkalierungAendern.li = li
         NG_DLG_AL_SkalierungAendern.ShowDialog()
         ' A new key changes every grade, so the scale name, the results and the statistics are all
@@ -1478,7 +1478,7 @@ tab_aus:
             fdone = False
             NG_PunktelisteEinrichten.li = li
             If NG_PunktelisteEinrichten.ShowDialog = DialogResult.OK Then
-                Dim neui As New NG_Punkteliste(li)
+                Dim neuerTab As New NG_Punkteliste(li)
                 schließen()
             Else
                 fdone = True
@@ -1516,8 +1516,8 @@ tab_aus:
     Private Sub Name_rechts(sender As Object, e As EventArgs)
         Dim zeile, spalte, posx, posy As Integer
         ev = True
-        Dim ev3 As MouseEventArgs
-        ev3 = DirectCast(e, MouseEventArgs)
+        Dim maus As MouseEventArgs
+        maus = DirectCast(e, MouseEventArgs)
         Dim s As Control
         s = DirectCast(sender, Control)
         ' Adds up the locations along the parent chain to place the menu. ContextMenuStrip.Show(x,
@@ -1527,7 +1527,7 @@ tab_aus:
             posy = posy + s.Location.Y
             s = s.Parent
         Loop
-        If ev3.Button = MouseButtons.Right Then
+        If maus.Button = MouseButtons.Right Then
             zeile = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
             spalte = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
             ' Menu item handlers receive no cell, so the clicked row and column are kept in
@@ -1572,8 +1572,8 @@ tab_aus:
     Private Sub Aufgabe_rechts(sender As Object, e As EventArgs)
         Dim zeile, spalte, posx, posy As Integer
         ev = True
-        Dim ev3 As MouseEventArgs
-        ev3 = DirectCast(e, MouseEventArgs)
+        Dim maus As MouseEventArgs
+        maus = DirectCast(e, MouseEventArgs)
         Dim s As Control
         s = DirectCast(sender, Control)
         Do While Not (s Is Nothing)
@@ -1581,7 +1581,7 @@ tab_aus:
             posy = posy + s.Location.Y
             s = s.Parent
         Loop
-        If ev3.Button = MouseButtons.Right Then
+        If maus.Button = MouseButtons.Right Then
             zeile = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
             spalte = Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1)
             cm_zeile = zeile
