@@ -697,7 +697,7 @@ Public Class NG_Arbeitliste
             If value = "" Then
                 temp = -0.25
             ElseIf IsNumeric(value) Then
-                temp = CDbl(value)
+                temp = value
             Else
                 temp = -0.75
             End If
@@ -763,7 +763,7 @@ Public Class NG_Arbeitliste
             If value = "" Then
                 temp = -0.25
             ElseIf IsNumeric(value) Then
-                temp = CDbl(value)
+                temp = value
             Else
                 temp = -0.75
             End If
