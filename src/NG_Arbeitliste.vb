@@ -324,7 +324,7 @@ Public Class NG_Arbeitliste
     ''' empty, so old values cannot reappear.
     ''' </summary>
     Sub New(ByVal file As StringSave, ByVal fv As Integer, ByVal fa As FData)
-        Dim i As Integer, j As Integer, tt As String, t(2) As Char
+        Dim i As Integer, j As Integer, zeile As String, t(2) As Char
         alp_fach = fa
         touch = 0
         L_Name = file.readline()
@@ -395,17 +395,17 @@ Public Class NG_Arbeitliste
         Next
         ' Each record is a student ID line followed by teilaufgaben point values, up to the
         ' closing tag.
-        tt = file.readline
+        zeile = file.readline
         i = 0
-        Do While tt <> "</Arbeitliste>"
-            L_Schueler(i) = tt
+        Do While zeile <> "</Arbeitliste>"
+            L_Schueler(i) = zeile
             For j = 0 To teilaufgaben - 1
                 al_eintrag(i, j) = file.readline
             Next
             For j = teilaufgaben To 139
                 al_eintrag(i, j) = -0.25
             Next
-            tt = file.readline()
+            zeile = file.readline()
             i = i + 1
             ' More than 51 records stop the load with a message.
             If i > 50 Then
@@ -1152,18 +1152,18 @@ Public Class NG_Arbeitliste
             breite(n) = sb
         Next
         h_seiten = 0
-        Dim z1 As Integer
+        Dim zsSpalten As Integer
         Dim i As Integer = 0
 
         If aufgaben > 0 Then breite(h_seiten) = breite(h_seiten) - intro * printmult
         Do Until i = aufgaben
             If i > 0 Then
-                z1 = zs_spalten(i - 1, i - 1)
-                If breite(h_seiten) < z1 * 40 * printmult Then
+                zsSpalten = zs_spalten(i - 1, i - 1)
+                If breite(h_seiten) < zsSpalten * 40 * printmult Then
                     h_seiten = h_seiten + 1
-                    breite(h_seiten) = breite(h_seiten) - (intro + z1 * 40) * printmult
+                    breite(h_seiten) = breite(h_seiten) - (intro + zsSpalten * 40) * printmult
                 Else
-                    breite(h_seiten) = breite(h_seiten) - z1 * 40 * printmult
+                    breite(h_seiten) = breite(h_seiten) - zsSpalten * 40 * printmult
                 End If
             End If
             If habstand(i) >= 0 Then
@@ -1180,12 +1180,12 @@ Public Class NG_Arbeitliste
             End If
             i = i + 1
         Loop
-        z1 = zs_spalten(i - 1, i - 1)
-        If breite(h_seiten) < z1 * 40 * printmult Then
+        zsSpalten = zs_spalten(i - 1, i - 1)
+        If breite(h_seiten) < zsSpalten * 40 * printmult Then
             h_seiten = h_seiten + 1
-            breite(h_seiten) = breite(h_seiten) - (intro + z1 * 40) * printmult
+            breite(h_seiten) = breite(h_seiten) - (intro + zsSpalten * 40) * printmult
         Else
-            breite(h_seiten) = breite(h_seiten) - z1 * 40 * printmult
+            breite(h_seiten) = breite(h_seiten) - zsSpalten * 40 * printmult
         End If
         If breite(h_seiten) < extro * printmult Then
             h_seiten = h_seiten + 1
@@ -1364,8 +1364,8 @@ Public Class NG_Arbeitliste
     ''' Only the count changes. Values beyond it stay in the arrays, hidden by the getters, and show
     ''' again if the count grows.
     ''' </summary>
-    Public Sub setaufgaben(ByVal num As Integer)
-        teilaufgaben = num
+    Public Sub setaufgaben(ByVal anzahl As Integer)
+        teilaufgaben = anzahl
         mw.ischanged = True
     End Sub
     ''' <summary>
