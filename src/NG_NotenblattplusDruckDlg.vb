@@ -12,9 +12,9 @@ Public Class NG_NotenblattplusDruckDlg
     ' Position in the chosen students where the next page resumes.
     Private naechster As Integer = 0
 
-    Public Sub vorbereiten(ByVal liste As NG_Arbeitliste, ByVal md As KGData, ByVal fach As FData)
+    Public Sub vorbereiten(ByVal liste As NG_Arbeitliste, ByVal klasse As KGData, ByVal fach As FData)
         li = liste
-        kl = md
+        kl = klasse
         fa = fach
         naechster = 0
         Text = "Punktestreifen drucken: " & li.titel
