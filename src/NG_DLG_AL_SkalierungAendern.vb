@@ -59,7 +59,7 @@ Public Class NG_DLG_AL_SkalierungAendern
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         li.spkey(0) = 0
         For p = 1 To 15
-            If IsNumeric(prozent(p).Text) Then li.spkey(p) = CDbl(prozent(p).Text)
+            If IsNumeric(prozent(p).Text) Then li.spkey(p) = prozent(p).Text
         Next
         li.keyname = Trim(TextBox1.Text)
         mw.ischanged = True
