@@ -1498,7 +1498,7 @@ Public Class NG_Arbeitliste
         End If
     End Sub
 
-    Public Property PLS As Boolean
+    Public Property Querformat As Boolean
         Get
             Return landscape
         End Get
