@@ -5,7 +5,6 @@ Public Class TAB_Master
 
     Public TAB_isfree As Boolean
     Public TAB_Form As PForm
-    Dim ControlObject As Control 'tabcontrol
     Dim TAB_eb As TabControl
     Public TAB_tools As ToolStrip
     Public TAB_layer As Panel
@@ -105,9 +104,8 @@ Public Class TAB_Master
             TAB_Form.Icon = mw.Icon
 
             'Neue Controllerinstanz anlegen
-            ControlObject = New TabControl With {.Name = "Tabs", .Dock = DockStyle.Fill}
-            TAB_Form.Controls.Add(ControlObject)
-            TAB_eb = ControlObject
+            TAB_eb = New TabControl With {.Name = "Tabs", .Dock = DockStyle.Fill}
+            TAB_Form.Controls.Add(TAB_eb)
             ' Focus leaves the page first, and the page leaves mw before it joins the window: Mono
             ' takes a page out of its new parent when the old tab control removes it, and leaves a
             ' removed page hidden.
