@@ -78,7 +78,7 @@ Public Partial Class NG_TAB_Hauptliste
     ''' </summary>
     Private Sub Panelscroll(ByVal sender As Object, ByVal e As ScrollEventArgs)
         Select Case e.ScrollOrientation
-            Case 0
+            Case ScrollOrientation.HorizontalScroll
                 Panel2.sox(-e.NewValue)
         End Select
     End Sub
