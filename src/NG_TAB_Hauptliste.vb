@@ -164,7 +164,7 @@ Public Partial Class NG_TAB_Hauptliste
             Dim x As Integer = CInt(sender.name)
             Dim neueGewichtung As Double
             If IsNumeric(kopftextfeld(x + 14).Text) Then
-                neueGewichtung = CDbl(CDbl(kopftextfeld(x + 14).Text))
+                neueGewichtung = CDbl(kopftextfeld(x + 14).Text)
 
             Else
                 kopftextfeld(x + 14).Text = pl.mg(x)
@@ -862,7 +862,7 @@ Public Partial Class NG_TAB_Hauptliste
     Private Sub fuellen()
         For f As Integer = 0 To 13
             kopftextfeld(f).Text = pl.ma(f)
-            kopftextfeld(f + 14).Text = CStr(pl.mg(f))
+            kopftextfeld(f + 14).Text = pl.mg(f)
         Next
         For zeile As Integer = 0 To zeilen - 1
             fuellen(zeile)
@@ -894,7 +894,7 @@ Public Partial Class NG_TAB_Hauptliste
 
         For x = 0 To 13
             dyntextfeld(zeile, 32 + x).Text = pl.MnStr(pl.SchuelerIndex(y), x)
-            dyntextfeld(zeile, 18 + x).Text = CStr(pl.meg(pl.SchuelerIndex(y), x))
+            dyntextfeld(zeile, 18 + x).Text = pl.meg(pl.SchuelerIndex(y), x)
             dyntextfeld(zeile, 4 + x).Text = pl.mnd(pl.SchuelerIndex(y), x)
         Next
         ' PeachPuff marks pupils with forced 1:1 weighting. Otherwise the result labels take back
@@ -1049,7 +1049,7 @@ Public Partial Class NG_TAB_Hauptliste
             kopftext(16) = NeuesLabel(Panel2, "JF", 1240, 0, 45, 77, FONT_A08B, kf)
             For h As Integer = 0 To 1
                 Dim bx As Integer = 200 + 520 * h
-                kopftext(2 + h) = NeuesLabel(Panel2, CStr(h + 1) & ". Halbjahr", bx, 0, 520, 17, FONT_A08B, kf)
+                kopftext(2 + h) = NeuesLabel(Panel2, (h + 1) & ". Halbjahr", bx, 0, 520, 17, FONT_A08B, kf)
                 kopftext(4 + h) = NeuesLabel(Panel2, If(pl.top.Schulaufgabenzahl > 0, "SA", ""), bx, 17, 70, 60, FONT_A08N, kf)
                 kopftext(6 + h) = NeuesLabel(Panel2, "Mündliche, sonstige Noten", bx + 70, 57, 280, 20, FONT_A08N, kf)
                 kopftext(8 + h) = NeuesLabel(Panel2, "gü", bx + 350, 17, 20, 60, FONT_A06N, kf)
@@ -1058,10 +1058,10 @@ Public Partial Class NG_TAB_Hauptliste
                 kopftext(14 + h) = NeuesLabel(Panel2, "HJE", bx + 480, 17, 40, 60, FONT_A08N, kf)
                 For k As Integer = 0 To 6
                     Dim f As Integer = 7 * h + k
-                    kopftextfeld(f) = NeueBox(Panel2, CStr(f), bx + 70 + 40 * k, 17)
+                    kopftextfeld(f) = NeueBox(Panel2, f, bx + 70 + 40 * k, 17)
                     AddHandler kopftextfeld(f).Leave, AddressOf ArtAendernEvent
                     AddHandler kopftextfeld(f).PreviewKeyDown, AddressOf AAETastendruck
-                    kopftextfeld(f + 14) = NeueBox(Panel2, CStr(f), bx + 70 + 40 * k, 37)
+                    kopftextfeld(f + 14) = NeueBox(Panel2, f, bx + 70 + 40 * k, 37)
                     AddHandler kopftextfeld(f + 14).Leave, AddressOf GewichtungAendernEvent
                     AddHandler kopftextfeld(f + 14).PreviewKeyDown, AddressOf GETastendruck
                 Next
@@ -1217,7 +1217,7 @@ Public Partial Class NG_TAB_Hauptliste
                     End If
                     If alaz Or xx Then
                         klassenfeld(j) = New Label
-                        klassenfeld(j).Name = "Klasse" & CStr(j)
+                        klassenfeld(j).Name = "Klasse" & j
                         ' Rows are 60 px high and each heading adds 40 via xpos. With 3 rows in
                         ' the first class, the second heading sits at 3 * 60 + 40 = 220 and its
                         ' first row at 260.
@@ -1258,12 +1258,12 @@ Public Partial Class NG_TAB_Hauptliste
     Private Sub ZeileAnlegen(ByVal i As Integer, ByVal y As Integer, ByVal zeile As Integer)
         Dim id As Integer = schuelerSort(i)
         Dim zf As Color = NG_Farben.AFarben(mw.farbTheme, zeile Mod 2)
-        dyntext(zeile, 0) = NeuesLabel(Panel1, CStr(zeile + 1), 0, y, 30, 60, FONT_A10B, zf)
+        dyntext(zeile, 0) = NeuesLabel(Panel1, zeile + 1, 0, y, 30, 60, FONT_A10B, zf)
         dyntext(zeile, 1) = NeuesLabel(Panel1, mw.hauptdaten.SchuelerName(id), 30, y, 170, 40, FONT_A10B, zf)
-        dyntext(zeile, 1).Name = CStr(zeile)
+        dyntext(zeile, 1).Name = zeile
         dyntext(zeile, 1).TextAlign = ContentAlignment.MiddleLeft
         AddHandler dyntext(zeile, 1).MouseClick, AddressOf NameClick
-        dyntext(zeile, 2) = NeuesLabel(Panel1, CStr(id), 30, y + 40, 170, 20, FONT_A06N, zf)
+        dyntext(zeile, 2) = NeuesLabel(Panel1, id, 30, y + 40, 170, 20, FONT_A06N, zf)
         dyntext(zeile, 2).TextAlign = ContentAlignment.MiddleRight
         dyntext(zeile, 9) = NeuesLabel(Panel1, "", 1240, y, 45, 60, FONT_A11B, zf)
         For h As Integer = 0 To 1
