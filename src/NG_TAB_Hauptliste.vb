@@ -306,12 +306,12 @@ Public Partial Class NG_TAB_Hauptliste
     End Sub
 
     Private Sub GFClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim becheck(3) As String
+        Dim splitstring(3) As String
         If Not dialog Then
             Dim Gueltigkeitsfeld As CheckBox = DirectCast(sender, CheckBox)
-            becheck = Split(sender.name, ";")
-            Dim x As Integer = CInt(becheck(0))
-            Dim f As Integer = CInt(becheck(1))
+            splitstring = Split(sender.name, ";")
+            Dim x As Integer = CInt(splitstring(0))
+            Dim f As Integer = CInt(splitstring(1))
             dialog = True ' In der  NG_Listen_ID  - Control
 
 
@@ -325,14 +325,14 @@ Public Partial Class NG_TAB_Hauptliste
     End Sub
 
     Private Sub SATastendruck(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
-        Dim becheck(3) As String
+        Dim splitstring(3) As String
 
         If Not dialog Then
 
             Dim Schulaufgabenfeld As TextBox = DirectCast(sender, TextBox)
-            becheck = Split(sender.name, ";")
-            Dim x As Integer = CInt(becheck(0))
-            Dim f As Integer = CInt(becheck(1))
+            splitstring = Split(sender.name, ";")
+            Dim x As Integer = CInt(splitstring(0))
+            Dim f As Integer = CInt(splitstring(1))
             ' Box names carry the exam index 0, 1, 3 or 4 used by get_SaStr. Subtracting one above
             ' 2 turns it into column 0 to 3, so name "5;4" means row 5, column 3.
             If f > 2 Then f -= 1
@@ -489,14 +489,14 @@ Public Partial Class NG_TAB_Hauptliste
     ''' block when there are no exams.
     ''' </summary>
     Private Sub MNTastendruck(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
-        Dim becheck(3) As String
+        Dim splitstring(3) As String
 
         If Not dialog Then
 
             Dim Modulnotenfeld As TextBox = DirectCast(sender, TextBox)
-            becheck = Split(sender.name, ";")
-            Dim x As Integer = CInt(becheck(0))
-            Dim f As Integer = CInt(becheck(1))
+            splitstring = Split(sender.name, ";")
+            Dim x As Integer = CInt(splitstring(0))
+            Dim f As Integer = CInt(splitstring(1))
 
             Select Case e.KeyCode
 
@@ -602,14 +602,14 @@ Public Partial Class NG_TAB_Hauptliste
     ''' Task text box at 4 + f. Left and Right wrap within columns 4 to 17.
     ''' </summary>
     Private Sub MATastendruck(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
-        Dim becheck(3) As String
+        Dim splitstring(3) As String
 
         If Not dialog Then
 
             Dim sat As TextBox = DirectCast(sender, TextBox)
-            becheck = Split(sender.name, ";")
-            Dim x As Integer = CInt(becheck(0))
-            Dim f As Integer = CInt(becheck(1))
+            splitstring = Split(sender.name, ";")
+            Dim x As Integer = CInt(splitstring(0))
+            Dim f As Integer = CInt(splitstring(1))
 
             Select Case e.KeyCode
                 Case Keys.Left
@@ -685,14 +685,14 @@ Public Partial Class NG_TAB_Hauptliste
     ''' the mark at 32 + f.
     ''' </summary>
     Private Sub MGTastendruck(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
-        Dim becheck(3) As String
+        Dim splitstring(3) As String
 
         If Not dialog Then
 
             Dim sat As TextBox = DirectCast(sender, TextBox)
-            becheck = Split(sender.name, ";")
-            Dim x As Integer = CInt(becheck(0))
-            Dim f As Integer = CInt(becheck(1))
+            splitstring = Split(sender.name, ";")
+            Dim x As Integer = CInt(splitstring(0))
+            Dim f As Integer = CInt(splitstring(1))
             Select Case e.KeyCode
 
                 Case Keys.Left
@@ -738,8 +738,8 @@ Public Partial Class NG_TAB_Hauptliste
     Private Sub NameClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         MenId = CInt(dyntext(sender.name, 2).Text)
-        Dim ac As Label
-        ac = DirectCast(sender, Label)
+        Dim namensfeld As Label
+        namensfeld = DirectCast(sender, Label)
         SUB_Menu = New ContextMenuStrip
         SUB_Menu.Items.Add("Gewichtung auf 1:1", Nothing, AddressOf Legast)
         DirectCast(SUB_Menu.Items(0), ToolStripMenuItem).Checked = pl.legastID(MenId)
@@ -749,7 +749,7 @@ Public Partial Class NG_TAB_Hauptliste
         Dim yy As Integer
         xx = e.X
         yy = e.Y
-        loc = ac
+        loc = namensfeld
         ' Adds each ancestor's Location to the mouse point, which is relative to the label, to get
         ' the position handed to Show.
         Do Until loc Is Nothing
@@ -768,18 +768,18 @@ Public Partial Class NG_TAB_Hauptliste
     ''' </summary>
     Private Sub Legast()
         If Not pl.legastID(MenId) And pl.top.Schulaufgabenzahl < 3 Then
-            Dim x As MsgBoxResult
+            Dim erg As MsgBoxResult
             If pl.top.Schulaufgabenzahl = 0 Then
-                x = MsgBox("Soll bei dem Schüler " & mw.hauptdaten.SchuelerName(MenId) _
+                erg = MsgBox("Soll bei dem Schüler " & mw.hauptdaten.SchuelerName(MenId) _
                            & " die Gewichtung 1:1 erzwungen werden?" & vbNewLine _
                            & "Es gibt keine Schulaufgaben in diesem Fach.", MsgBoxStyle.YesNo, My.Resources.progname)
             Else
-                x = MsgBox("Soll bei dem Schüler " & mw.hauptdaten.SchuelerName(MenId) _
+                erg = MsgBox("Soll bei dem Schüler " & mw.hauptdaten.SchuelerName(MenId) _
                             & " die Gewichtung 1:1 erzwungen werden?" & vbNewLine _
                             & "Dies ist ohnehin der Fall (weniger als 3 Schulaufgaben).", MsgBoxStyle.YesNo, My.Resources.progname)
             End If
 
-            If x = MsgBoxResult.Yes Then
+            If erg = MsgBoxResult.Yes Then
                 pl(pl.SchuelerIndex(MenId)) = True
                 fuellen()
             End If
@@ -800,25 +800,25 @@ Public Partial Class NG_TAB_Hauptliste
     ''' </summary>
     Private Sub CalcLine(ByVal zeile As Integer)
         If form_done Then
-            Dim SA As Integer
-            ' SA is the pupil id from column 2, passed straight to the getters.
-            SA = CInt(dyntext(zeile, 2).Text)
+            Dim id As Integer
+            ' id is the pupil id from column 2, passed straight to the getters.
+            id = CInt(dyntext(zeile, 2).Text)
 
-            dyntext(zeile, 3).Text = pl.SchnittSonstStr(SA, 0)
-            dyntext(zeile, 6).Text = pl.SchnittSonstStr(SA, 1)
+            dyntext(zeile, 3).Text = pl.SchnittSonstStr(id, 0)
+            dyntext(zeile, 6).Text = pl.SchnittSonstStr(id, 1)
 
-            dyntext(zeile, 4).Text = pl.SchnittHalbjahrStr(SA, 0)
-            dyntext(zeile, 7).Text = pl.SchnittHalbjahrStr(SA, 1)
-            dyntext(zeile, 5).Text = pl.HalbjahresErgebnisStr(SA, 0)
-            dyntext(zeile, 8).Text = pl.HalbjahresErgebnisStr(SA, 1)
-            dyntext(zeile, 9).Text = pl.JahresErgebnisStr(SA)
+            dyntext(zeile, 4).Text = pl.SchnittHalbjahrStr(id, 0)
+            dyntext(zeile, 7).Text = pl.SchnittHalbjahrStr(id, 1)
+            dyntext(zeile, 5).Text = pl.HalbjahresErgebnisStr(id, 0)
+            dyntext(zeile, 8).Text = pl.HalbjahresErgebnisStr(id, 1)
+            dyntext(zeile, 9).Text = pl.JahresErgebnisStr(id)
 
-            If pl.SchnittHalbjahr(SA, 0) >= 0 Then
-                If pl.SchnittHalbjahr(SA, 0) >= 3.5 Then
+            If pl.SchnittHalbjahr(id, 0) >= 0 Then
+                If pl.SchnittHalbjahr(id, 0) >= 3.5 Then
 
                     dyntext(zeile, 4).ForeColor = Color.Black
                     dyntext(zeile, 5).ForeColor = Color.Black
-                ElseIf pl.SchnittHalbjahr(SA, 0) >= 1 Then
+                ElseIf pl.SchnittHalbjahr(id, 0) >= 1 Then
 
                     dyntext(zeile, 4).ForeColor = Color.OrangeRed
                     dyntext(zeile, 5).ForeColor = Color.OrangeRed
@@ -828,11 +828,11 @@ Public Partial Class NG_TAB_Hauptliste
                     dyntext(zeile, 5).ForeColor = Color.Red
                 End If
             End If
-            If pl.SchnittHalbjahr(SA, 1) >= 0 Then
-                If pl.SchnittHalbjahr(SA, 1) >= 3.5 Then
+            If pl.SchnittHalbjahr(id, 1) >= 0 Then
+                If pl.SchnittHalbjahr(id, 1) >= 3.5 Then
                     dyntext(zeile, 7).ForeColor = Color.Black
                     dyntext(zeile, 8).ForeColor = Color.Black
-                ElseIf pl.SchnittHalbjahr(SA, 1) >= 1 Then
+                ElseIf pl.SchnittHalbjahr(id, 1) >= 1 Then
                     dyntext(zeile, 7).ForeColor = Color.OrangeRed
                     dyntext(zeile, 8).ForeColor = Color.OrangeRed
                 Else
@@ -842,10 +842,10 @@ Public Partial Class NG_TAB_Hauptliste
             End If
 
 
-            If pl.JahresErgebnis(SA) >= 0 Then
-                If pl.JahresErgebnis(SA) >= 3.5 Then
+            If pl.JahresErgebnis(id) >= 0 Then
+                If pl.JahresErgebnis(id) >= 3.5 Then
                     dyntext(zeile, 9).ForeColor = Color.Black
-                ElseIf pl.JahresErgebnis(SA) >= 1 Then
+                ElseIf pl.JahresErgebnis(id) >= 1 Then
                     dyntext(zeile, 9).ForeColor = Color.OrangeRed
                 Else
                     dyntext(zeile, 9).ForeColor = Color.Red
@@ -870,36 +870,36 @@ Public Partial Class NG_TAB_Hauptliste
     End Sub
 
     ''' <summary>
-    ''' Reloads one row from pl. y is the pupil id: the per-index getters receive
-    ''' SchuelerIndex(y), while Hj_gueltigID and legastID receive y itself.
+    ''' Reloads one row from pl. id is the pupil id: the per-index getters receive
+    ''' SchuelerIndex(id), while Hj_gueltigID and legastID receive id itself.
     ''' </summary>
     Private Sub fuellen(ByVal zeile As Integer)
         Dim x As Integer
-        Dim y As Integer
-        y = CInt(dyntext(zeile, 2).Text)
+        Dim id As Integer
+        id = CInt(dyntext(zeile, 2).Text)
         ' Exam boxes are written only for exams that exist: boxes 0 and 2 from one exam on, boxes
         ' 1 and 3 from three.
         If pl.top.Schulaufgabenzahl > 0 Then
-            dyntextfeld(zeile, 0).Text = pl.SaStr(pl.SchuelerIndex(y), 0)
-            dyntextfeld(zeile, 2).Text = pl.SaStr(pl.SchuelerIndex(y), 3)
+            dyntextfeld(zeile, 0).Text = pl.SaStr(pl.SchuelerIndex(id), 0)
+            dyntextfeld(zeile, 2).Text = pl.SaStr(pl.SchuelerIndex(id), 3)
         End If
 
         If pl.top.Schulaufgabenzahl > 2 Then
-            dyntextfeld(zeile, 1).Text = pl.SaStr(pl.SchuelerIndex(y), 1)
-            dyntextfeld(zeile, 3).Text = pl.SaStr(pl.SchuelerIndex(y), 4)
+            dyntextfeld(zeile, 1).Text = pl.SaStr(pl.SchuelerIndex(id), 1)
+            dyntextfeld(zeile, 3).Text = pl.SaStr(pl.SchuelerIndex(id), 4)
         End If
 
-        gueltigFeld(zeile, 0).Checked = pl.Hj_gueltigID(y, 0)
-        gueltigFeld(zeile, 1).Checked = pl.Hj_gueltigID(y, 1)
+        gueltigFeld(zeile, 0).Checked = pl.Hj_gueltigID(id, 0)
+        gueltigFeld(zeile, 1).Checked = pl.Hj_gueltigID(id, 1)
 
         For x = 0 To 13
-            dyntextfeld(zeile, 32 + x).Text = pl.MnStr(pl.SchuelerIndex(y), x)
-            dyntextfeld(zeile, 18 + x).Text = pl.meg(pl.SchuelerIndex(y), x)
-            dyntextfeld(zeile, 4 + x).Text = pl.mnd(pl.SchuelerIndex(y), x)
+            dyntextfeld(zeile, 32 + x).Text = pl.MnStr(pl.SchuelerIndex(id), x)
+            dyntextfeld(zeile, 18 + x).Text = pl.meg(pl.SchuelerIndex(id), x)
+            dyntextfeld(zeile, 4 + x).Text = pl.mnd(pl.SchuelerIndex(id), x)
         Next
         ' PeachPuff marks pupils with forced 1:1 weighting. Otherwise the result labels take back
         ' column 0's background.
-        If pl.legastID(y) = True Then
+        If pl.legastID(id) = True Then
             dyntext(zeile, 4).BackColor = Color.PeachPuff
             dyntext(zeile, 5).BackColor = Color.PeachPuff
 
@@ -1112,7 +1112,7 @@ Public Partial Class NG_TAB_Hauptliste
         Dim weiter As Boolean
         Dim tmp As Integer
         Dim tmps As String
-        Dim klappe(40) As String
+        Dim klassen(40) As String
         pl.SchuelerSync()
 
         For i = 0 To pl.AnzSchueler - 1
@@ -1160,14 +1160,14 @@ Public Partial Class NG_TAB_Hauptliste
                 Dim xx As Boolean
 
                 Dim zkl As Integer = 0
-                Dim xpos As Integer = 0
+                Dim versatz As Integer = 0
                 ' Collects the distinct classes. Pupils without a SchuelerVonId record get no
                 ' class, so in this mode they get no row.
                 For i = 0 To pl.AnzSchueler - 1
                     xx = True
                     For j = 0 To zkl - 1
                         If Not mw.hauptdaten.SchuelerVonId(schuelerSort(i)) Is Nothing Then
-                            If klappe(j) = mw.hauptdaten.SchuelerVonId(schuelerSort(i)).Klasse Then
+                            If klassen(j) = mw.hauptdaten.SchuelerVonId(schuelerSort(i)).Klasse Then
                                 xx = False
                                 Exit For
 
@@ -1176,7 +1176,7 @@ Public Partial Class NG_TAB_Hauptliste
                     Next
                     If xx Then
                         If Not mw.hauptdaten.SchuelerVonId(schuelerSort(i)) Is Nothing Then
-                            klappe(zkl) = mw.hauptdaten.SchuelerVonId(schuelerSort(i)).Klasse
+                            klassen(zkl) = mw.hauptdaten.SchuelerVonId(schuelerSort(i)).Klasse
                             zkl += 1
                         End If
                     End If
@@ -1187,10 +1187,10 @@ Public Partial Class NG_TAB_Hauptliste
                         weiter = False
                         For i = zkl - 1 To 1 Step -1
 
-                            If String.Compare(klappe(i), klappe(i - 1)) < 0 Then
-                                tmps = klappe(i)
-                                klappe(i) = klappe(i - 1)
-                                klappe(i - 1) = tmps
+                            If String.Compare(klassen(i), klassen(i - 1)) < 0 Then
+                                tmps = klassen(i)
+                                klassen(i) = klassen(i - 1)
+                                klassen(i - 1) = tmps
 
                                 tmp = -1
                                 weiter = True
@@ -1207,7 +1207,7 @@ Public Partial Class NG_TAB_Hauptliste
                     If Not alaz Then
                         For i = 0 To pl.AnzSchueler - 1
                             If Not mw.hauptdaten.SchuelerVonId(schuelerSort(i)) Is Nothing Then
-                                If mw.hauptdaten.SchuelerVonId(schuelerSort(i)).Klasse = klappe(j) _
+                                If mw.hauptdaten.SchuelerVonId(schuelerSort(i)).Klasse = klassen(j) _
                                          AndAlso pl.top.top.istschueler(schuelerSort(i)) Then
                                     xx = True
 
@@ -1218,25 +1218,25 @@ Public Partial Class NG_TAB_Hauptliste
                     If alaz Or xx Then
                         klassenfeld(j) = New Label
                         klassenfeld(j).Name = "Klasse" & j
-                        ' Rows are 60 px high and each heading adds 40 via xpos. With 3 rows in
+                        ' Rows are 60 px high and each heading adds 40 via versatz. With 3 rows in
                         ' the first class, the second heading sits at 3 * 60 + 40 = 220 and its
                         ' first row at 260.
-                        klassenfeld(j).Location = New Point(0, zeile * 60 + xpos)
+                        klassenfeld(j).Location = New Point(0, zeile * 60 + versatz)
                         Panel1.Controls.Add(klassenfeld(j))
                         klassenfeld(j).Width = 300
                         klassenfeld(j).Height = 40
-                        klassenfeld(j).Text = klappe(j)
+                        klassenfeld(j).Text = klassen(j)
 
                         klassenfeld(j).Font = FONT_A16B
                         klassenfeld(j).TextAlign = ContentAlignment.MiddleLeft
                         klassenfeld(j).BorderStyle = BorderStyle.None
                         klassenfeld(j).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
-                        xpos += 40
+                        versatz += 40
                         For i = 0 To pl.AnzSchueler - 1
                             If Not mw.hauptdaten.SchuelerVonId(schuelerSort(i)) Is Nothing Then
-                                If mw.hauptdaten.SchuelerVonId(schuelerSort(i)).Klasse = klappe(j) _
+                                If mw.hauptdaten.SchuelerVonId(schuelerSort(i)).Klasse = klassen(j) _
                                     AndAlso (pl.top.top.istschueler(schuelerSort(i)) Or alaz) Then
-                                    ZeileAnlegen(i, zeile * 60 + xpos, zeile)
+                                    ZeileAnlegen(i, zeile * 60 + versatz, zeile)
                                     zeile += 1
 
                                 End If
