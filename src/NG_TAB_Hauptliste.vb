@@ -117,7 +117,6 @@ Public Partial Class NG_TAB_Hauptliste
     Private Sub ArtAendernEvent(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not dialog Then
             dialog = True
-            Dim xfld As TextBox = DirectCast(sender, TextBox)
             Dim x As Integer = CInt(sender.name)
             ' Read before the dialog opens, so the typed text is what gets stored.
             Dim neuerText As String = kopftextfeld(x).Text
@@ -160,7 +159,6 @@ Public Partial Class NG_TAB_Hauptliste
     Private Sub GewichtungAendernEvent(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not dialog Then
             dialog = True
-            Dim xfld As TextBox = DirectCast(sender, TextBox)
             Dim x As Integer = CInt(sender.name)
             Dim neueGewichtung As Double
             If IsNumeric(kopftextfeld(x + 14).Text) Then
@@ -214,7 +212,6 @@ Public Partial Class NG_TAB_Hauptliste
     ''' </summary>
     Private Sub AAETastendruck(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
         If Not dialog Then
-            Dim xfld As TextBox = DirectCast(sender, TextBox)
             Dim x As Integer = CInt(sender.name)
             Select Case e.KeyCode
                 Case Keys.Return, Keys.Down
@@ -248,7 +245,6 @@ Public Partial Class NG_TAB_Hauptliste
     ''' </summary>
     Private Sub GETastendruck(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
         If Not dialog Then
-            Dim xfld As TextBox = DirectCast(sender, TextBox)
             Dim x As Integer = CInt(sender.name)
             Select Case e.KeyCode
                 Case Keys.Return, Keys.Down
@@ -329,7 +325,6 @@ Public Partial Class NG_TAB_Hauptliste
 
         If Not dialog Then
 
-            Dim Schulaufgabenfeld As TextBox = DirectCast(sender, TextBox)
             splitstring = Split(sender.name, ";")
             Dim x As Integer = CInt(splitstring(0))
             Dim f As Integer = CInt(splitstring(1))
@@ -493,7 +488,6 @@ Public Partial Class NG_TAB_Hauptliste
 
         If Not dialog Then
 
-            Dim Modulnotenfeld As TextBox = DirectCast(sender, TextBox)
             splitstring = Split(sender.name, ";")
             Dim x As Integer = CInt(splitstring(0))
             Dim f As Integer = CInt(splitstring(1))
@@ -606,7 +600,6 @@ Public Partial Class NG_TAB_Hauptliste
 
         If Not dialog Then
 
-            Dim sat As TextBox = DirectCast(sender, TextBox)
             splitstring = Split(sender.name, ";")
             Dim x As Integer = CInt(splitstring(0))
             Dim f As Integer = CInt(splitstring(1))
@@ -689,7 +682,6 @@ Public Partial Class NG_TAB_Hauptliste
 
         If Not dialog Then
 
-            Dim sat As TextBox = DirectCast(sender, TextBox)
             splitstring = Split(sender.name, ";")
             Dim x As Integer = CInt(splitstring(0))
             Dim f As Integer = CInt(splitstring(1))
