@@ -77,7 +77,6 @@ Public Class NG_TAB_Pruefungsliste
     End Sub
 
     Private Sub L1Aendern(sender As Object, e As EventArgs)
-        Dim werte(3) As String
         ' While dialog is True every handler of this class returns without acting. So text changes
         ' and key events that occur while pl is written and the row is refreshed do not start a
         ' second write. It is cleared again at the end.
@@ -105,7 +104,6 @@ Public Class NG_TAB_Pruefungsliste
     ''' pl.EinbringenHj. The statistics are refreshed after the change.
     ''' </summary>
     Private Sub GFClick(sender As Object, e As EventArgs)
-        Dim werte(3) As String
         If Not dialog Then
             Dim schuelerId As Integer
             Dim zeile, hj As Integer
@@ -129,12 +127,9 @@ Public Class NG_TAB_Pruefungsliste
     ''' column 0. Rows wrap at both ends as in SPTastendruck.
     ''' </summary>
     Private Sub L1Tastendruck(sender As Object, e As PreviewKeyDownEventArgs)
-        Dim werte(3) As String
-        Dim obj As TextBox
-        Dim zeile, schuelerId, feld As Integer
+        Dim zeile, feld As Integer
         Dim Str() As String
         If Not dialog Then
-            obj = CType(sender, TextBox)
             Str = Split(sender.name, ";")
             zeile = CInt(Str(0))
             feld = CInt(Str(1))
@@ -188,15 +183,13 @@ Public Class NG_TAB_Pruefungsliste
     End Sub
 
     Private Sub SPAendern(sender As Object, e As EventArgs)
-        Dim werte(3) As String
         If Not dialog Then
             dialog = True
             Dim myTB As TextBox = CType(sender, TextBox)
             Dim Str() As String
-            Dim zeile, feld, schuelerId As Integer
+            Dim zeile, schuelerId As Integer
             Str = Split(sender.name, ";")
             zeile = CInt(Str(0))
-            feld = CInt(Str(1))
             schuelerId = CInt(dyntext(zeile, 0).Name)
             pl.SPruefByIdStr(schuelerId, wbub, False) = myTB.Text
             fuellen(zeile)
@@ -210,15 +203,11 @@ Public Class NG_TAB_Pruefungsliste
     ''' 1, and Down or Return from the last row wraps to row 0.
     ''' </summary>
     Private Sub SPTastendruck(sender As Object, e As PreviewKeyDownEventArgs)
-        Dim werte(3) As String
-        Dim obj As TextBox
-        Dim zeile, feld As Integer
+        Dim zeile As Integer
         Dim Str() As String
         If Not dialog Then
-            obj = CType(sender, TextBox)
             Str = Split(sender.name, ";")
             zeile = CInt(Str(0))
-            feld = CInt(Str(1))
 
             Select Case e.KeyCode
                 Case Keys.Left
@@ -263,16 +252,14 @@ Public Class NG_TAB_Pruefungsliste
     End Sub
 
     Private Sub MPAendern(sender As Object, e As EventArgs)
-        Dim werte(3) As String
         If Not dialog Then
             dialog = True
             Dim myTB As TextBox = CType(sender, TextBox)
 
             Dim Str() As String
-            Dim zeile, feld, schuelerId As Integer
+            Dim zeile, schuelerId As Integer
             Str = Split(sender.name, ";")
             zeile = CInt(Str(0))
-            feld = CInt(Str(1))
             schuelerId = CInt(dyntext(zeile, 0).Name)
             pl.MPruefByIdStr(schuelerId, wbub, False) = myTB.Text
             fuellen(zeile)
@@ -286,16 +273,12 @@ Public Class NG_TAB_Pruefungsliste
     ''' False below always runs.
     ''' </summary>
     Private Sub MPTastendruck(sender As Object, e As PreviewKeyDownEventArgs)
-        Dim werte(3) As String
-        Dim obj As TextBox
-        Dim zeile, feld As Integer
+        Dim zeile As Integer
         Dim Str() As String
         If Not dialog Then
-            obj = CType(sender, TextBox)
 
             Str = Split(sender.name, ";")
             zeile = CInt(Str(0))
-            feld = CInt(Str(1))
 
 
             Select Case e.KeyCode
@@ -476,12 +459,10 @@ Public Class NG_TAB_Pruefungsliste
     ''' other handlers while the message box is open.
     ''' </summary>
     Private Sub debKlick(sender As Object, e As EventArgs)
-        Dim werte(3) As String
         Dim Str() As String
         Dim schuelerId, zeile As Integer
         If Not dialog Then
             dialog = True
-            Dim l1 As Label = CType(sender, Label)
             Str = Split(sender.name, ";")
             zeile = CInt(Str(0))
             schuelerId = CInt(dyntext(zeile, 0).Name)
@@ -622,7 +603,6 @@ Public Class NG_TAB_Pruefungsliste
         'ANfang CreateForm
 
         If (form_done = False) Then
-            Dim i, feld As Integer
             Panel1.SuspendLayout()
             ' The first student with a record decides the layout. JS = 12 shows the 11/2 column
             ' with labels 12/1 and 12/2; any other value hides 11/2 and uses 13/1 and 13/2. If no
@@ -963,7 +943,6 @@ Public Class NG_TAB_Pruefungsliste
             statext(3, 17).TextAlign = ContentAlignment.MiddleCenter
             statext(3, 17).BorderStyle = BorderStyle.FixedSingle
             statext(3, 17).BackColor = NG_Farben.AFarben(mw.farbTheme, 0)
-            ControlObject = New Label
 
             L_Info.ResumeLayout()
             ' form_done is set only here. It keeps CalcLine, ActivateTab and focusEnter from
