@@ -339,7 +339,7 @@ Public Class NG_TAB_Pruefungsliste
             schuelerId = CInt(dyntext(zeile, 0).Name)
 
 
-            mw.I_Schueler.Text = CStr(schuelerId)
+            mw.I_Schueler.Text = schuelerId
             ' A half-year that pl does not count as valid is shown as "-" instead of a result.
             If pl.Hj_gueltigID(schuelerId, 0) Then
                 dyntext(zeile, 2).Text = pl.HalbjahresErgebnisStr(schuelerId, 0, False)
@@ -416,8 +416,8 @@ Public Class NG_TAB_Pruefungsliste
                                                 .TextAlign = ContentAlignment.MiddleCenter, .BorderStyle = BorderStyle.FixedSingle, .BackColor = zf}
             Panel1.Controls.Add(dyntext(zeile, s))
         Next
-        dyntext(zeile, 0).Name = CStr(id)
-        dyntext(zeile, 0).Text = CStr(zeile + 1)
+        dyntext(zeile, 0).Name = id
+        dyntext(zeile, 0).Text = zeile + 1
         dyntext(zeile, 1).Name = zeile & ";1"
         dyntext(zeile, 1).Text = mw.hauptdaten.SchuelerName(id)
         dyntext(zeile, 1).TextAlign = ContentAlignment.MiddleLeft
@@ -466,7 +466,7 @@ Public Class NG_TAB_Pruefungsliste
             Str = Split(sender.name, ";")
             zeile = CInt(Str(0))
             schuelerId = CInt(dyntext(zeile, 0).Name)
-            MsgBox("id:" & CStr(schuelerId) & vbCrLf & "Schnitt:" & pl.SchnittAllerHalbjahrebyID(schuelerId))
+            MsgBox("id:" & schuelerId & vbCrLf & "Schnitt:" & pl.SchnittAllerHalbjahrebyID(schuelerId))
 
             dialog = False
         End If
@@ -852,7 +852,7 @@ Public Class NG_TAB_Pruefungsliste
             ' holds the entry for jTel points.
             For jTel As Integer = 0 To 15
                 ControlObject = New Label
-                ControlObject.Name = "stat0" & CStr(jTel)
+                ControlObject.Name = "stat0" & jTel
                 ControlObject.Location = New Point(130 + (15 - jTel) * 25, 10)
                 L_Info.Controls.Add(ControlObject)
                 statext(0, jTel + 1) = ControlObject
@@ -865,7 +865,7 @@ Public Class NG_TAB_Pruefungsliste
                 statext(0, jTel + 1).BackColor = NG_Farben.AFarben(mw.farbTheme, 1)
 
                 ControlObject = New Label
-                ControlObject.Name = "stat1" & CStr(jTel)
+                ControlObject.Name = "stat1" & jTel
                 ControlObject.Location = New Point(130 + (15 - jTel) * 25, 35)
                 L_Info.Controls.Add(ControlObject)
                 statext(1, jTel + 1) = ControlObject
@@ -880,7 +880,7 @@ Public Class NG_TAB_Pruefungsliste
                 statext(1, jTel + 1).BackColor = NG_Farben.AFarben(mw.farbTheme, 0)
 
                 ControlObject = New Label
-                ControlObject.Name = "stat2" & CStr(jTel)
+                ControlObject.Name = "stat2" & jTel
                 ControlObject.Location = New Point(130 + (15 - jTel) * 25, 60)
                 L_Info.Controls.Add(ControlObject)
                 statext(2, jTel + 1) = ControlObject
@@ -892,7 +892,7 @@ Public Class NG_TAB_Pruefungsliste
                 statext(2, jTel + 1).BorderStyle = BorderStyle.FixedSingle
                 statext(2, jTel + 1).BackColor = NG_Farben.AFarben(mw.farbTheme, 1)
                 ControlObject = New Label
-                ControlObject.Name = "stat3" & CStr(jTel)
+                ControlObject.Name = "stat3" & jTel
                 ControlObject.Location = New Point(130 + (15 - jTel) * 25, 85)
                 L_Info.Controls.Add(ControlObject)
                 statext(3, jTel + 1) = ControlObject
@@ -1067,7 +1067,7 @@ Public Class NG_TAB_Pruefungsliste
 
                     If alaz = True Or change = True Then
                         klassenfeld(i) = New Label
-                        klassenfeld(i).Name = "Klasse" & CStr(i)
+                        klassenfeld(i).Name = "Klasse" & i
                         ' klgrenze adds 40 for each header already shown. For the first class the
                         ' header sits at y 0 and its rows at 40, 70 and so on.
                         klassenfeld(i).Location = New Point(0, sortCount * 30 + klgrenze)
