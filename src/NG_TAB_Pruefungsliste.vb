@@ -108,10 +108,10 @@ Public Class NG_TAB_Pruefungsliste
             Dim schuelerId As Integer
             Dim zeile, hj As Integer
             Dim myCB As CheckBox = CType(sender, CheckBox)
-            Dim Str() As String
-            Str = Split(sender.name, ";")
-            zeile = CInt(Str(0))
-            hj = CInt(Str(1))
+            Dim splitstring() As String
+            splitstring = Split(sender.name, ";")
+            zeile = CInt(splitstring(0))
+            hj = CInt(splitstring(1))
             dialog = True
             schuelerId = CInt(dyntext(zeile, 0).Name)
             pl.EinbringenHj(schuelerId, hj) = myCB.Checked
@@ -128,11 +128,11 @@ Public Class NG_TAB_Pruefungsliste
     ''' </summary>
     Private Sub L1Tastendruck(sender As Object, e As PreviewKeyDownEventArgs)
         Dim zeile, feld As Integer
-        Dim Str() As String
+        Dim splitstring() As String
         If Not dialog Then
-            Str = Split(sender.name, ";")
-            zeile = CInt(Str(0))
-            feld = CInt(Str(1))
+            splitstring = Split(sender.name, ";")
+            zeile = CInt(splitstring(0))
+            feld = CInt(splitstring(1))
             ' Column numbers above 2 taken from the control name are lowered by one before use as
             ' a dyntextf column. A name "3;3" sends Down or Return to dyntextf(4, 2). Numbers 0 to
             ' 2 are used as they are.
@@ -186,10 +186,10 @@ Public Class NG_TAB_Pruefungsliste
         If Not dialog Then
             dialog = True
             Dim myTB As TextBox = CType(sender, TextBox)
-            Dim Str() As String
+            Dim splitstring() As String
             Dim zeile, schuelerId As Integer
-            Str = Split(sender.name, ";")
-            zeile = CInt(Str(0))
+            splitstring = Split(sender.name, ";")
+            zeile = CInt(splitstring(0))
             schuelerId = CInt(dyntext(zeile, 0).Name)
             pl.SPruefByIdStr(schuelerId, wbub, False) = myTB.Text
             fuellen(zeile)
@@ -204,10 +204,10 @@ Public Class NG_TAB_Pruefungsliste
     ''' </summary>
     Private Sub SPTastendruck(sender As Object, e As PreviewKeyDownEventArgs)
         Dim zeile As Integer
-        Dim Str() As String
+        Dim splitstring() As String
         If Not dialog Then
-            Str = Split(sender.name, ";")
-            zeile = CInt(Str(0))
+            splitstring = Split(sender.name, ";")
+            zeile = CInt(splitstring(0))
 
             Select Case e.KeyCode
                 Case Keys.Left
@@ -256,10 +256,10 @@ Public Class NG_TAB_Pruefungsliste
             dialog = True
             Dim myTB As TextBox = CType(sender, TextBox)
 
-            Dim Str() As String
+            Dim splitstring() As String
             Dim zeile, schuelerId As Integer
-            Str = Split(sender.name, ";")
-            zeile = CInt(Str(0))
+            splitstring = Split(sender.name, ";")
+            zeile = CInt(splitstring(0))
             schuelerId = CInt(dyntext(zeile, 0).Name)
             pl.MPruefByIdStr(schuelerId, wbub, False) = myTB.Text
             fuellen(zeile)
@@ -274,11 +274,11 @@ Public Class NG_TAB_Pruefungsliste
     ''' </summary>
     Private Sub MPTastendruck(sender As Object, e As PreviewKeyDownEventArgs)
         Dim zeile As Integer
-        Dim Str() As String
+        Dim splitstring() As String
         If Not dialog Then
 
-            Str = Split(sender.name, ";")
-            zeile = CInt(Str(0))
+            splitstring = Split(sender.name, ";")
+            zeile = CInt(splitstring(0))
 
 
             Select Case e.KeyCode
@@ -459,12 +459,12 @@ Public Class NG_TAB_Pruefungsliste
     ''' other handlers while the message box is open.
     ''' </summary>
     Private Sub debKlick(sender As Object, e As EventArgs)
-        Dim Str() As String
+        Dim splitstring() As String
         Dim schuelerId, zeile As Integer
         If Not dialog Then
             dialog = True
-            Str = Split(sender.name, ";")
-            zeile = CInt(Str(0))
+            splitstring = Split(sender.name, ";")
+            zeile = CInt(splitstring(0))
             schuelerId = CInt(dyntext(zeile, 0).Name)
             MsgBox("id:" & schuelerId & vbCrLf & "Schnitt:" & pl.SchnittAllerHalbjahrebyID(schuelerId))
 
@@ -960,7 +960,7 @@ Public Class NG_TAB_Pruefungsliste
     ''' </summary>
     Private Sub BuildList()
         Dim sortCount As Integer
-        Dim onofflag(40) As String
+        Dim klassen(40) As String
         Dim swap, change As Boolean
         Dim dum As Integer
         Dim newklass As String
@@ -1005,22 +1005,22 @@ Public Class NG_TAB_Pruefungsliste
             Case 1
                 Dim anzKl As Integer = 0
                 Dim klgrenze As Integer = 0
-                ' Collects each distinct Klasse once, in order of first appearance. onofflag holds
+                ' Collects each distinct Klasse once, in order of first appearance. klassen holds
                 ' up to 41 names.
                 For cis As Integer = 0 To pl.AnzSchueler - 1
                     change = True
                     For czk As Integer = 0 To anzKl - 1
-                        If mw.hauptdaten.SchuelerVonId(schuelerSort(cis)) IsNot Nothing AndAlso onofflag(czk) = mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse Then
+                        If mw.hauptdaten.SchuelerVonId(schuelerSort(cis)) IsNot Nothing AndAlso klassen(czk) = mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse Then
                             change = False
                             Exit For
                         End If
                     Next
                     If change = True Then
                         If mw.hauptdaten.SchuelerVonId(schuelerSort(cis)) IsNot Nothing Then
-                            onofflag(anzKl) = mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse
+                            klassen(anzKl) = mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse
                         Else
                             ' A student without a record is listed under "Gelöscht".
-                            onofflag(anzKl) = "Gelöscht"
+                            klassen(anzKl) = "Gelöscht"
                         End If
                         anzKl += 1
 
@@ -1033,10 +1033,10 @@ Public Class NG_TAB_Pruefungsliste
                         swap = False
                         For zaehler As Integer = anzKl - 1 To 1 Step -1
 
-                            If String.Compare(onofflag(zaehler), onofflag(zaehler - 1)) < 0 Then
-                                newklass = onofflag(zaehler)
-                                onofflag(zaehler) = onofflag(zaehler - 1)
-                                onofflag(zaehler - 1) = newklass
+                            If String.Compare(klassen(zaehler), klassen(zaehler - 1)) < 0 Then
+                                newklass = klassen(zaehler)
+                                klassen(zaehler) = klassen(zaehler - 1)
+                                klassen(zaehler - 1) = newklass
                                 dum = -1
                                 swap = True
                             End If
@@ -1054,7 +1054,7 @@ Public Class NG_TAB_Pruefungsliste
                             If Not mw.hauptdaten.SchuelerVonId(schuelerSort(cis)) Is Nothing Then
 
 
-                                If mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse = onofflag(i) Then
+                                If mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse = klassen(i) Then
                                     If pl.top.top.istschueler(schuelerSort(cis)) Then
                                         change = True
                                     End If
@@ -1074,7 +1074,7 @@ Public Class NG_TAB_Pruefungsliste
                         Panel1.Controls.Add(klassenfeld(i))
                         klassenfeld(i).Width = 300
                         klassenfeld(i).Height = 40
-                        klassenfeld(i).Text = onofflag(i)
+                        klassenfeld(i).Text = klassen(i)
                         klassenfeld(i).Font = FONT_A16B
                         klassenfeld(i).TextAlign = ContentAlignment.MiddleLeft
                         klassenfeld(i).BorderStyle = BorderStyle.None
@@ -1087,7 +1087,7 @@ Public Class NG_TAB_Pruefungsliste
                             ' this grouping.
                             If Not mw.hauptdaten.SchuelerVonId(schuelerSort(cis)) Is Nothing Then
 
-                                If mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse = onofflag(i) Then
+                                If mw.hauptdaten.SchuelerVonId(schuelerSort(cis)).Klasse = klassen(i) Then
                                     If pl.top.top.istschueler(schuelerSort(cis)) Or alaz Then
                                         ZeileAnlegen(cis, sortCount * 30 + klgrenze, sortCount)
                                         sortCount += 1
@@ -1113,12 +1113,12 @@ Public Class NG_TAB_Pruefungsliste
     ''' statistics panel from pl. Row titles and point captions stay as CreateForm set them.
     ''' </summary>
     Private Sub statistik()
-        For bloeche As Integer = 0 To 2
-            For sloeche As Integer = 0 To 15
+        For zeile As Integer = 0 To 2
+            For punkte As Integer = 0 To 15
 
-                statext(bloeche + 1, sloeche + 1).Text = pl.AnzahlPunktePrStr(sloeche, bloeche)
+                statext(zeile + 1, punkte + 1).Text = pl.AnzahlPunktePrStr(punkte, zeile)
             Next
-            statext(1 + bloeche, 17).Text = "Schnitt:" & pl.NotenSchnittPrStr(bloeche) & " (" & pl.PunkteSchnittPrStr(bloeche) & " Punkte)"
+            statext(1 + zeile, 17).Text = "Schnitt:" & pl.NotenSchnittPrStr(zeile) & " (" & pl.PunkteSchnittPrStr(zeile) & " Punkte)"
         Next
     End Sub
 
