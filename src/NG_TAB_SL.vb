@@ -462,19 +462,19 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     ''' </summary>
     Private Sub DynCtrl_Event(sender As System.Object, e As EventArgs)
         Dim Text4 As TextBox = CType(sender, TextBox)
-        Dim doit As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-        Dim lope As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+        Dim zeile As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
+        Dim teil As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
         Dim spalte As Integer = CInt(Mid(sender.name, InStr(sender.name, "#") + 1))
         If ev = False Then
             ev = True
-            Select Case doit
+            Select Case zeile
                 Case 61
                     ' A non-numeric weight is ignored, and the box falls back to the stored
                     ' weight. warnGe is passed through to the list.
-                    If IsNumeric(dyntextfeld(doit, lope).Text) = True Then
-                        Me.li.tgewicht(lope, warnGe) = CDbl(Me.dyntextfeld(doit, lope).Text)
+                    If IsNumeric(dyntextfeld(zeile, teil).Text) = True Then
+                        Me.li.tgewicht(teil, warnGe) = CDbl(Me.dyntextfeld(zeile, teil).Text)
                     End If
-                    dyntextfeld(doit, lope).Text = li.tgewicht(lope, True)
+                    dyntextfeld(zeile, teil).Text = li.tgewicht(teil, True)
                     ' ev must be cleared before aktualisieren, which does nothing while ev is
                     ' True; otherwise the other rows would not show the new averages.
                     ev = False
@@ -483,16 +483,16 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     ' The title is written, and the change flag set, only when the text differs
                     ' from the stored title, so merely leaving the box does not mark the file as
                     ' changed.
-                    If dyntextfeld(doit, lope).Text <> Me.li.teiltitel(lope) Then
-                        Me.li.teiltitel(lope) = dyntextfeld(doit, lope).Text
+                    If dyntextfeld(zeile, teil).Text <> Me.li.teiltitel(teil) Then
+                        Me.li.teiltitel(teil) = dyntextfeld(zeile, teil).Text
                         mw.ischanged = True
                     End If
-                    dyntextfeld(doit, lope).Text = Me.li.teiltitel(lope)
+                    dyntextfeld(zeile, teil).Text = Me.li.teiltitel(teil)
                 Case 0 To 60
                     ' The typed text goes to the list unchecked, together with warnUb. calcLine
                     ' then shows whatever the list accepted.
-                    Me.li.eintragstr(doit, lope, warnUb) = dyntextfeld(doit, lope).Text
-                    calcLine(doit)
+                    Me.li.eintragstr(zeile, teil, warnUb) = dyntextfeld(zeile, teil).Text
+                    calcLine(zeile)
                     stat.Refresh()
             End Select
             ev = False
@@ -500,23 +500,23 @@ Public Class NG_TAB_SL : Inherits TAB_Master
         End If
         ' This replaces the red marking set in Feldenter. The name label takes the stripe colour
         ' of its number label, and the title box takes colour 6 as at its creation.
-        If doit < 61 Then
-            dyntext(doit, 1).BackColor = dyntext(doit, 0).BackColor
-            dyntextfeld(62, lope).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
+        If zeile < 61 Then
+            dyntext(zeile, 1).BackColor = dyntext(zeile, 0).BackColor
+            dyntextfeld(62, teil).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
         End If
 
     End Sub
     Private Sub Feldenter(sender As System.Object, e As EventArgs)
-        Dim doit As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-        Dim lope As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+        Dim zeile As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
+        Dim teil As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
         ' Only student rows live in the scrolling data panel. Weight and title boxes are in topban
         ' and need no scrolling.
-        If doit < 61 Then
+        If zeile < 61 Then
             data.ScrollControlIntoView(DirectCast(sender, Control))
         End If
-        If doit < 61 Then
-            dyntext(doit, 1).BackColor = Color.Red
-            dyntextfeld(62, lope).BackColor = Color.Red
+        If zeile < 61 Then
+            dyntext(zeile, 1).BackColor = Color.Red
+            dyntextfeld(62, teil).BackColor = Color.Red
         End If
     End Sub
     ''' <summary>
@@ -526,10 +526,10 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     ''' value.
     ''' </summary>
     Private Sub Tastendruck(sender As System.Object, e As System.Windows.Forms.PreviewKeyDownEventArgs)
-        Dim doit As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
-        Dim lope As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
+        Dim zeile As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
+        Dim teil As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
         Dim spalte As Integer = CInt(Mid(sender.name, InStr(sender.name, "#") + 1))
-        Dim newtol As Integer = 0
+        Dim newteil As Integer = 0
         Dim newz As Integer = 0
 
 
@@ -537,56 +537,56 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             Case Keys.Up
                 ' Up from student 0 goes to the title row, and Up from the weight row goes to the
                 ' last student.
-                If doit = 0 Then
+                If zeile = 0 Then
                     newz = 62
-                ElseIf doit = 61 Then
+                ElseIf zeile = 61 Then
                     newz = li.AnzSchueler - 1
                 Else
-                    newz = doit - 1
+                    newz = zeile - 1
                 End If
-                newtol = lope
+                newteil = teil
 
-                dyntextfeld(newz, newtol).Focus()
-                dyntextfeld(newz, newtol).SelectAll()
+                dyntextfeld(newz, newteil).Focus()
+                dyntextfeld(newz, newteil).SelectAll()
             Case Keys.Return, Keys.Down
                 ' This check must come before the row-62 check, so the last student moves on to
                 ' the weight row.
-                If doit = li.AnzSchueler - 1 Then
+                If zeile = li.AnzSchueler - 1 Then
                     newz = 61
-                ElseIf doit = 62 Then
+                ElseIf zeile = 62 Then
                     newz = 0
                 Else
-                    newz = doit + 1
+                    newz = zeile + 1
                 End If
-                newtol = lope
-                dyntextfeld(newz, newtol).Focus()
-                dyntextfeld(newz, newtol).SelectAll()
+                newteil = teil
+                dyntextfeld(newz, newteil).Focus()
+                dyntextfeld(newz, newteil).SelectAll()
             Case Keys.Right
-                newz = doit
-                newtol = lope + 1
-                If newtol = Me.li.steile Then
-                    newtol = 0
+                newz = zeile
+                newteil = teil + 1
+                If newteil = Me.li.steile Then
+                    newteil = 0
                 End If
-                dyntextfeld(newz, newtol).Focus()
-                dyntextfeld(newz, newtol).SelectAll()
+                dyntextfeld(newz, newteil).Focus()
+                dyntextfeld(newz, newteil).SelectAll()
             Case Keys.Left
-                newtol = lope - 1
-                If newtol = -1 Then
-                    newtol = Me.li.steile - 1
+                newteil = teil - 1
+                If newteil = -1 Then
+                    newteil = Me.li.steile - 1
                 End If
-                newz = doit
-                dyntextfeld(newz, newtol).Focus()
-                dyntextfeld(newz, newtol).SelectAll()
+                newz = zeile
+                dyntextfeld(newz, newteil).Focus()
+                dyntextfeld(newz, newteil).SelectAll()
             Case Keys.Home
-                newtol = 0
-                newz = doit
-                dyntextfeld(newz, newtol).Focus()
-                dyntextfeld(newz, newtol).SelectAll()
+                newteil = 0
+                newz = zeile
+                dyntextfeld(newz, newteil).Focus()
+                dyntextfeld(newz, newteil).SelectAll()
             Case Keys.End
-                newtol = Me.li.steile - 1
-                newz = doit
-                dyntextfeld(newz, newtol).Focus()
-                dyntextfeld(newz, newtol).SelectAll()
+                newteil = Me.li.steile - 1
+                newz = zeile
+                dyntextfeld(newz, newteil).Focus()
+                dyntextfeld(newz, newteil).SelectAll()
             ' F11 toggles only the panel's visibility. Unlike Infofenster, it leaves Info_anz and
             ' li.L_Unsichtbar unchanged, so the data panel height and the stored setting stay as
             ' they were.
