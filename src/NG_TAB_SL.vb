@@ -292,8 +292,6 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     ''' percentage fields, and a stacked bar chart with one bar per grade.
     ''' </summary>
     Private Sub stat_Paint(sender As Object, e As PaintEventArgs)
-        Dim numszeile As Integer() = New Integer(16) {}
-        Dim numspalte As Integer() = New Integer(7) {}
         Dim az As Integer
         Dim sp As Integer
         'Schriftfarbe der Überschriften = fuellfarben(5)
@@ -461,10 +459,8 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     ''' and focusEnter) while the list is being updated.
     ''' </summary>
     Private Sub DynCtrl_Event(sender As System.Object, e As EventArgs)
-        Dim Text4 As TextBox = CType(sender, TextBox)
         Dim zeile As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
         Dim teil As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
-        Dim spalte As Integer = CInt(Mid(sender.name, InStr(sender.name, "#") + 1))
         If ev = False Then
             ev = True
             Select Case zeile
@@ -528,7 +524,6 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     Private Sub Tastendruck(sender As System.Object, e As System.Windows.Forms.PreviewKeyDownEventArgs)
         Dim zeile As Integer = CInt(Mid(sender.name, 8, InStr(sender.name, "-") - 8))
         Dim teil As Integer = CInt(Mid(sender.name, InStr(sender.name, "-") + 1, InStr(sender.name, "#") - InStr(sender.name, "-") - 1))
-        Dim spalte As Integer = CInt(Mid(sender.name, InStr(sender.name, "#") + 1))
         Dim newteil As Integer = 0
         Dim newz As Integer = 0
 
