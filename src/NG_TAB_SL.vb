@@ -78,8 +78,8 @@ Public Class NG_TAB_SL : Inherits TAB_Master
     ''' li.AnzSchueler. The fdone guard makes this run only once per tab.
     ''' </summary>
     Private Sub CreateForm()
-        Dim az As Integer
         Dim sp As Integer
+        Dim z As Integer
         Dim ik As Integer
         If fdone = False Then
             mw.ToolStripProgressBar1.Value = 0
@@ -110,47 +110,47 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             topban.BackColor = Color.Transparent
             topban.BringToFront()
             AddHandler topban.Paint, AddressOf Me.topban_Paint
-            ' Weight boxes sit at y 71 and title boxes at y 90, with column x = 203 + az * 40,
+            ' Weight boxes sit at y 71 and title boxes at y 90, with column x = 203 + sp * 40,
             ' matching the frames and captions drawn in topban_Paint.
-            For az = 0 To li.steile - 1
+            For sp = 0 To li.steile - 1
                 ' The handlers parse this name: the row starts at character 8 (after the seven
                 ' letters of "TextBox"), the column lies between '-' and '#', and a row number
                 ' follows '#'. "TextBox61-3#61" gives row 61, column 3. Changing the prefix or
                 ' separators breaks DynCtrl_Event, Feldenter and Tastendruck.
                 ControlObject = New TextBox() With {
-                    .Name = String.Concat({"TextBox61-", az, "#61"}),
-                    .Location = New Point(203 + az * 40, 71)
+                    .Name = String.Concat({"TextBox61-", sp, "#61"}),
+                    .Location = New Point(203 + sp * 40, 71)
                 }
 
                 topban.Controls.Add(Me.ControlObject)
-                Me.dyntextfeld(61, az) = CType(Me.ControlObject, TextBox)
-                Me.dyntextfeld(61, az).Width = 40
-                Me.dyntextfeld(61, az).Height = 19
-                Me.dyntextfeld(61, az).Text = li.tgewicht(az, True)
-                Me.dyntextfeld(61, az).Font = Fonts_global.FONT_A08N
-                Me.dyntextfeld(61, az).TextAlign = HorizontalAlignment.Center
-                Me.dyntextfeld(61, az).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
-                Me.dyntextfeld(61, az).BorderStyle = BorderStyle.FixedSingle
-                AddHandler Me.dyntextfeld(61, az).Leave, AddressOf Me.DynCtrl_Event
-                AddHandler Me.dyntextfeld(61, az).PreviewKeyDown, AddressOf Me.Tastendruck
-                AddHandler Me.dyntextfeld(61, az).Enter, AddressOf Me.Feldenter
+                Me.dyntextfeld(61, sp) = CType(Me.ControlObject, TextBox)
+                Me.dyntextfeld(61, sp).Width = 40
+                Me.dyntextfeld(61, sp).Height = 19
+                Me.dyntextfeld(61, sp).Text = li.tgewicht(sp, True)
+                Me.dyntextfeld(61, sp).Font = Fonts_global.FONT_A08N
+                Me.dyntextfeld(61, sp).TextAlign = HorizontalAlignment.Center
+                Me.dyntextfeld(61, sp).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
+                Me.dyntextfeld(61, sp).BorderStyle = BorderStyle.FixedSingle
+                AddHandler Me.dyntextfeld(61, sp).Leave, AddressOf Me.DynCtrl_Event
+                AddHandler Me.dyntextfeld(61, sp).PreviewKeyDown, AddressOf Me.Tastendruck
+                AddHandler Me.dyntextfeld(61, sp).Enter, AddressOf Me.Feldenter
 
                 ControlObject = New TextBox() With {
-                    .Name = String.Concat({"TextBox62-", az, "#62"}),
-                    .Location = New Point(203 + az * 40, 90)
+                    .Name = String.Concat({"TextBox62-", sp, "#62"}),
+                    .Location = New Point(203 + sp * 40, 90)
                 }
                 topban.Controls.Add(Me.ControlObject)
-                Me.dyntextfeld(62, az) = CType(Me.ControlObject, TextBox)
-                Me.dyntextfeld(62, az).Width = 40
-                Me.dyntextfeld(62, az).Height = 19
-                Me.dyntextfeld(62, az).Text = li.teiltitel(az)
-                Me.dyntextfeld(62, az).Font = Fonts_global.FONT_A08N
-                Me.dyntextfeld(62, az).TextAlign = HorizontalAlignment.Center
-                Me.dyntextfeld(62, az).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
-                Me.dyntextfeld(62, az).BorderStyle = BorderStyle.FixedSingle
-                AddHandler Me.dyntextfeld(62, az).Leave, AddressOf Me.DynCtrl_Event
-                AddHandler Me.dyntextfeld(62, az).PreviewKeyDown, AddressOf Me.Tastendruck
-                AddHandler Me.dyntextfeld(62, az).Enter, AddressOf Me.Feldenter
+                Me.dyntextfeld(62, sp) = CType(Me.ControlObject, TextBox)
+                Me.dyntextfeld(62, sp).Width = 40
+                Me.dyntextfeld(62, sp).Height = 19
+                Me.dyntextfeld(62, sp).Text = li.teiltitel(sp)
+                Me.dyntextfeld(62, sp).Font = Fonts_global.FONT_A08N
+                Me.dyntextfeld(62, sp).TextAlign = HorizontalAlignment.Center
+                Me.dyntextfeld(62, sp).BackColor = NG_Farben.AFarben(mw.farbTheme, 6)
+                Me.dyntextfeld(62, sp).BorderStyle = BorderStyle.FixedSingle
+                AddHandler Me.dyntextfeld(62, sp).Leave, AddressOf Me.DynCtrl_Event
+                AddHandler Me.dyntextfeld(62, sp).PreviewKeyDown, AddressOf Me.Tastendruck
+                AddHandler Me.dyntextfeld(62, sp).Enter, AddressOf Me.Feldenter
 
 
             Next
@@ -176,87 +176,87 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             ' ik alternates 0 and 1 per student to stripe the rows. Input boxes use colour index
             ' ik (0 or 1), and labels use ik + 2 (2 or 3).
             ik = 0
-            For sp = 0 To li.AnzSchueler - 1
+            For z = 0 To li.AnzSchueler - 1
                 ControlObject = New Label() With {
-                    .Name = String.Concat({"dyntext", sp, "-0#", sp}),
-                    .Location = New Point(3, 19 * sp)
+                    .Name = String.Concat({"dyntext", z, "-0#", z}),
+                    .Location = New Point(3, 19 * z)
                 }
                 data.Controls.Add(Me.ControlObject)
-                Me.dyntext(sp, 0) = CType(Me.ControlObject, Label)
-                Me.dyntext(sp, 0).Width = 21
-                Me.dyntext(sp, 0).Height = 20
-                Me.dyntext(sp, 0).Text = sp + 1
-                Me.dyntext(sp, 0).Font = Fonts_global.FONT_A08N
-                Me.dyntext(sp, 0).BorderStyle = BorderStyle.FixedSingle
-                Me.dyntext(sp, 0).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
+                Me.dyntext(z, 0) = CType(Me.ControlObject, Label)
+                Me.dyntext(z, 0).Width = 21
+                Me.dyntext(z, 0).Height = 20
+                Me.dyntext(z, 0).Text = z + 1
+                Me.dyntext(z, 0).Font = Fonts_global.FONT_A08N
+                Me.dyntext(z, 0).BorderStyle = BorderStyle.FixedSingle
+                Me.dyntext(z, 0).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
                 ControlObject = New Label() With {
-                    .Name = String.Concat({"dyntext", sp, "-1#", sp}),
-                    .Location = New Point(23, 19 * sp)
+                    .Name = String.Concat({"dyntext", z, "-1#", z}),
+                    .Location = New Point(23, 19 * z)
                 }
                 data.Controls.Add(Me.ControlObject)
-                Me.dyntext(sp, 1) = CType(Me.ControlObject, Label)
-                Me.dyntext(sp, 1).Width = 181
-                Me.dyntext(sp, 1).Height = 20
-                Me.dyntext(sp, 1).Text = li.names(sp)
-                Me.dyntext(sp, 1).Font = Fonts_global.FONT_A08N
-                Me.dyntext(sp, 1).BorderStyle = BorderStyle.FixedSingle
-                Me.dyntext(sp, 1).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
-                For az = 0 To li.steile - 1
+                Me.dyntext(z, 1) = CType(Me.ControlObject, Label)
+                Me.dyntext(z, 1).Width = 181
+                Me.dyntext(z, 1).Height = 20
+                Me.dyntext(z, 1).Text = li.names(z)
+                Me.dyntext(z, 1).Font = Fonts_global.FONT_A08N
+                Me.dyntext(z, 1).BorderStyle = BorderStyle.FixedSingle
+                Me.dyntext(z, 1).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
+                For sp = 0 To li.steile - 1
 
                     ControlObject = New TextBox() With {
-                        .Name = String.Concat({"TextBox", sp, "-", az, "#", sp}),
-                        .Location = New Point(203 + az * 40, 19 * sp)
+                        .Name = String.Concat({"TextBox", z, "-", sp, "#", z}),
+                        .Location = New Point(203 + sp * 40, 19 * z)
                     }
                     data.Controls.Add(Me.ControlObject)
-                    Me.dyntextfeld(sp, az) = CType(Me.ControlObject, TextBox)
-                    Me.dyntextfeld(sp, az).Width = 40
-                    Me.dyntextfeld(sp, az).Height = 19
-                    Me.dyntextfeld(sp, az).Text = li.eintragstr(sp, az, True)
-                    Me.dyntextfeld(sp, az).Font = Fonts_global.FONT_A08N
-                    Me.dyntextfeld(sp, az).TextAlign = HorizontalAlignment.Center
-                    Me.dyntextfeld(sp, az).BackColor = NG_Farben.AFarben(mw.farbTheme, ik)
-                    Me.dyntextfeld(sp, az).BorderStyle = BorderStyle.FixedSingle
-                    AddHandler Me.dyntextfeld(sp, az).Leave, AddressOf Me.DynCtrl_Event
-                    AddHandler Me.dyntextfeld(sp, az).PreviewKeyDown, AddressOf Me.Tastendruck
-                    AddHandler Me.dyntextfeld(sp, az).Enter, AddressOf Me.Feldenter
+                    Me.dyntextfeld(z, sp) = CType(Me.ControlObject, TextBox)
+                    Me.dyntextfeld(z, sp).Width = 40
+                    Me.dyntextfeld(z, sp).Height = 19
+                    Me.dyntextfeld(z, sp).Text = li.eintragstr(z, sp, True)
+                    Me.dyntextfeld(z, sp).Font = Fonts_global.FONT_A08N
+                    Me.dyntextfeld(z, sp).TextAlign = HorizontalAlignment.Center
+                    Me.dyntextfeld(z, sp).BackColor = NG_Farben.AFarben(mw.farbTheme, ik)
+                    Me.dyntextfeld(z, sp).BorderStyle = BorderStyle.FixedSingle
+                    AddHandler Me.dyntextfeld(z, sp).Leave, AddressOf Me.DynCtrl_Event
+                    AddHandler Me.dyntextfeld(z, sp).PreviewKeyDown, AddressOf Me.Tastendruck
+                    AddHandler Me.dyntextfeld(z, sp).Enter, AddressOf Me.Feldenter
                 Next
-                ' dyntext(sp, 2) holds get_ergebnisStr and sits in the right column under "Erg."
-                ' (x = 243 + steile * 40). dyntext(sp, 3) holds get_DergebnisStr in the column
+                ' dyntext(z, 2) holds get_ergebnisStr and sits in the right column under "Erg."
+                ' (x = 243 + steile * 40). dyntext(z, 3) holds get_DergebnisStr in the column
                 ' before it, under "Schnitt" (x = 203 + steile * 40).
                 ControlObject = New Label() With {
-                    .Name = String.Concat({"dyntext", sp, "-2#", sp}),
-                    .Location = New Point(243 + li.steile * 40, 19 * sp)
+                    .Name = String.Concat({"dyntext", z, "-2#", z}),
+                    .Location = New Point(243 + li.steile * 40, 19 * z)
                 }
                 data.Controls.Add(Me.ControlObject)
-                Me.dyntext(sp, 2) = CType(Me.ControlObject, Label)
-                Me.dyntext(sp, 2).Width = 41
-                Me.dyntext(sp, 2).Height = 20
-                Me.dyntext(sp, 2).Text = li.ergebnisStr(sp)
-                Me.dyntext(sp, 2).Font = Fonts_global.FONT_A08N
-                Me.dyntext(sp, 2).TextAlign = ContentAlignment.TopCenter
-                Me.dyntext(sp, 2).BorderStyle = BorderStyle.FixedSingle
-                Me.dyntext(sp, 2).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
+                Me.dyntext(z, 2) = CType(Me.ControlObject, Label)
+                Me.dyntext(z, 2).Width = 41
+                Me.dyntext(z, 2).Height = 20
+                Me.dyntext(z, 2).Text = li.ergebnisStr(z)
+                Me.dyntext(z, 2).Font = Fonts_global.FONT_A08N
+                Me.dyntext(z, 2).TextAlign = ContentAlignment.TopCenter
+                Me.dyntext(z, 2).BorderStyle = BorderStyle.FixedSingle
+                Me.dyntext(z, 2).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
                 ControlObject = New Label() With {
-                    .Name = String.Concat({"dyntext", sp, "-3#", sp}),
-                    .Location = New Point(203 + li.steile * 40, 19 * sp)
+                    .Name = String.Concat({"dyntext", z, "-3#", z}),
+                    .Location = New Point(203 + li.steile * 40, 19 * z)
                 }
                 data.Controls.Add(Me.ControlObject)
-                Me.dyntext(sp, 3) = CType(Me.ControlObject, Label)
-                Me.dyntext(sp, 3).Width = 41
-                Me.dyntext(sp, 3).Height = 20
-                Me.dyntext(sp, 3).Text = Me.li.DergebnisStr(sp)
-                Me.dyntext(sp, 3).Font = Fonts_global.FONT_A08N
-                Me.dyntext(sp, 3).TextAlign = ContentAlignment.TopCenter
-                Me.dyntext(sp, 3).BorderStyle = BorderStyle.FixedSingle
-                Me.dyntext(sp, 3).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
+                Me.dyntext(z, 3) = CType(Me.ControlObject, Label)
+                Me.dyntext(z, 3).Width = 41
+                Me.dyntext(z, 3).Height = 20
+                Me.dyntext(z, 3).Text = Me.li.DergebnisStr(z)
+                Me.dyntext(z, 3).Font = Fonts_global.FONT_A08N
+                Me.dyntext(z, 3).TextAlign = ContentAlignment.TopCenter
+                Me.dyntext(z, 3).BorderStyle = BorderStyle.FixedSingle
+                Me.dyntext(z, 3).BackColor = NG_Farben.AFarben(mw.farbTheme, ik + 2)
 
                 ik += 1
                 If ik = 2 Then
                     ik = 0
                 End If
-                ' (sp + 2) counts the header step plus the rows built so far. For sp = AnzSchueler
+                ' (z + 2) counts the header step plus the rows built so far. For z = AnzSchueler
                 ' - 1 the value is exactly 100.
-                mw.ToolStripProgressBar1.Value = 100 / (li.AnzSchueler + 1) * (sp + 2)
+                mw.ToolStripProgressBar1.Value = 100 / (li.AnzSchueler + 1) * (z + 2)
             Next
             data.Refresh()
             aktualisieren()
