@@ -89,7 +89,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 .Location = New Point(0, Me.TAB_layer.Height - 171)
             }
             Me.TAB_layer.Controls.Add(ControlObject)
-            stat = CType(ControlObject, Panel)
+            stat = ControlObject
             stat.Width = Me.TAB_layer.Width
             stat.Height = 160
             stat.BorderStyle = BorderStyle.None
@@ -103,7 +103,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 .Location = New Point(0, 25)
             }
             Me.TAB_layer.Controls.Add(ControlObject)
-            topban = CType(ControlObject, Panel)
+            topban = ControlObject
             topban.Width = Me.Width
             topban.Height = 135
             topban.BorderStyle = BorderStyle.None
@@ -123,7 +123,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 }
 
                 topban.Controls.Add(Me.ControlObject)
-                Me.dyntextfeld(61, sp) = CType(Me.ControlObject, TextBox)
+                Me.dyntextfeld(61, sp) = Me.ControlObject
                 Me.dyntextfeld(61, sp).Width = 40
                 Me.dyntextfeld(61, sp).Height = 19
                 Me.dyntextfeld(61, sp).Text = li.tgewicht(sp, True)
@@ -140,7 +140,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     .Location = New Point(203 + sp * 40, 90)
                 }
                 topban.Controls.Add(Me.ControlObject)
-                Me.dyntextfeld(62, sp) = CType(Me.ControlObject, TextBox)
+                Me.dyntextfeld(62, sp) = Me.ControlObject
                 Me.dyntextfeld(62, sp).Width = 40
                 Me.dyntextfeld(62, sp).Height = 19
                 Me.dyntextfeld(62, sp).Text = li.teiltitel(sp)
@@ -164,7 +164,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 .Location = New Point(0, 135)
             }
             Me.Controls.Add(ControlObject)
-            data = CType(ControlObject, Panel)
+            data = ControlObject
             data.Width = Me.Width
             data.Height = Me.Height - 171
             data.BorderStyle = BorderStyle.None
@@ -182,7 +182,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     .Location = New Point(3, 19 * z)
                 }
                 data.Controls.Add(Me.ControlObject)
-                Me.dyntext(z, 0) = CType(Me.ControlObject, Label)
+                Me.dyntext(z, 0) = Me.ControlObject
                 Me.dyntext(z, 0).Width = 21
                 Me.dyntext(z, 0).Height = 20
                 Me.dyntext(z, 0).Text = z + 1
@@ -194,7 +194,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     .Location = New Point(23, 19 * z)
                 }
                 data.Controls.Add(Me.ControlObject)
-                Me.dyntext(z, 1) = CType(Me.ControlObject, Label)
+                Me.dyntext(z, 1) = Me.ControlObject
                 Me.dyntext(z, 1).Width = 181
                 Me.dyntext(z, 1).Height = 20
                 Me.dyntext(z, 1).Text = li.names(z)
@@ -208,7 +208,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                         .Location = New Point(203 + sp * 40, 19 * z)
                     }
                     data.Controls.Add(Me.ControlObject)
-                    Me.dyntextfeld(z, sp) = CType(Me.ControlObject, TextBox)
+                    Me.dyntextfeld(z, sp) = Me.ControlObject
                     Me.dyntextfeld(z, sp).Width = 40
                     Me.dyntextfeld(z, sp).Height = 19
                     Me.dyntextfeld(z, sp).Text = li.eintragstr(z, sp, True)
@@ -228,7 +228,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     .Location = New Point(243 + li.steile * 40, 19 * z)
                 }
                 data.Controls.Add(Me.ControlObject)
-                Me.dyntext(z, 2) = CType(Me.ControlObject, Label)
+                Me.dyntext(z, 2) = Me.ControlObject
                 Me.dyntext(z, 2).Width = 41
                 Me.dyntext(z, 2).Height = 20
                 Me.dyntext(z, 2).Text = li.ergebnisStr(z)
@@ -241,7 +241,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     .Location = New Point(203 + li.steile * 40, 19 * z)
                 }
                 data.Controls.Add(Me.ControlObject)
-                Me.dyntext(z, 3) = CType(Me.ControlObject, Label)
+                Me.dyntext(z, 3) = Me.ControlObject
                 Me.dyntext(z, 3).Width = 41
                 Me.dyntext(z, 3).Height = 20
                 Me.dyntext(z, 3).Text = Me.li.DergebnisStr(z)
@@ -283,8 +283,8 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             e.Graphics.DrawString("Nr", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 5.0!, 92.0!)
             e.Graphics.DrawString("Name", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 25.0!, 92.0!)
             e.Graphics.DrawString("Teil", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 199.0! - e.Graphics.MeasureString("Teil", Fonts_global.FONT_A08N).Width, 92.0!)
-            e.Graphics.DrawString("Schnitt", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl((Me.li.steile * 40 + 203) + 20)) - e.Graphics.MeasureString("Schnitt", Fonts_global.FONT_A08N).Width / 2.0!), 92.0!)
-            e.Graphics.DrawString("Erg.", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl((Me.li.steile * 40 + 243) + 20)) - e.Graphics.MeasureString("Erg.", Fonts_global.FONT_A08N).Width / 2.0!), 92.0!)
+            e.Graphics.DrawString("Schnitt", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), Me.li.steile * 40 + 203 + 20 - e.Graphics.MeasureString("Schnitt", Fonts_global.FONT_A08N).Width / 2.0!, 92.0!)
+            e.Graphics.DrawString("Erg.", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), Me.li.steile * 40 + 243 + 20 - e.Graphics.MeasureString("Erg.", Fonts_global.FONT_A08N).Width / 2.0!, 92.0!)
         End If
     End Sub
     ''' <summary>
@@ -309,20 +309,20 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             For sp = 0 To 2
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(mw.farbTheme, 5), 3, 39 + (19 * sp), 200, 19)
             Next
-            e.Graphics.DrawString("Punkte", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(53.0!) - e.Graphics.MeasureString("Punkte", Fonts_global.FONT_A08N).Width / 2.0!)), 3.0!)
-            e.Graphics.DrawString("Anzahl", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(53.0!) - e.Graphics.MeasureString("Anzahl", Fonts_global.FONT_A08N).Width / 2.0!)), 21.0!)
-            e.Graphics.DrawString(Me.li.teilnehmerstr + " Teilnehmer", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(103.0!) - e.Graphics.MeasureString(Me.li.teilnehmerstr + " Teilnehmer", Fonts_global.FONT_A08N).Width / 2.0!)), 41.0!)
-            e.Graphics.DrawString("Schnitt: " + Me.li.noschnittstr, Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(103.0!) - e.Graphics.MeasureString("Schnitt: " + Me.li.noschnittstr, Fonts_global.FONT_A08N).Width / 2.0!)), 60.0!)
-            e.Graphics.DrawString("Punkteschnitt: " + Me.li.puschnittstr, Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(103.0!) - e.Graphics.MeasureString("Punkteschnitt: " + Me.li.puschnittstr, Fonts_global.FONT_A08N).Width / 2.0!)), 79.0!)
+            e.Graphics.DrawString("Punkte", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 53.0! - e.Graphics.MeasureString("Punkte", Fonts_global.FONT_A08N).Width / 2.0!, 3.0!)
+            e.Graphics.DrawString("Anzahl", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 53.0! - e.Graphics.MeasureString("Anzahl", Fonts_global.FONT_A08N).Width / 2.0!, 21.0!)
+            e.Graphics.DrawString(Me.li.teilnehmerstr + " Teilnehmer", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 103.0! - e.Graphics.MeasureString(Me.li.teilnehmerstr + " Teilnehmer", Fonts_global.FONT_A08N).Width / 2.0!, 41.0!)
+            e.Graphics.DrawString("Schnitt: " + Me.li.noschnittstr, Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 103.0! - e.Graphics.MeasureString("Schnitt: " + Me.li.noschnittstr, Fonts_global.FONT_A08N).Width / 2.0!, 60.0!)
+            e.Graphics.DrawString("Punkteschnitt: " + Me.li.puschnittstr, Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 103.0! - e.Graphics.MeasureString("Punkteschnitt: " + Me.li.puschnittstr, Fonts_global.FONT_A08N).Width / 2.0!, 79.0!)
 
 
             ' Column sp shows point value 15 - sp, so the highest score is leftmost. Its text is
             ' centred on x = 123 + 40 * sp.
             For sp = 0 To 15
-                e.Graphics.DrawString(CStr(15 - sp), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(123.0!) - e.Graphics.MeasureString(CStr(15 - sp), Fonts_global.FONT_A08N).Width / 2.0!) + (40 * sp)), 3.0!)
-                e.Graphics.DrawString(Me.li.anzpunktstr(15 - sp), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(123.0!) - e.Graphics.MeasureString(Me.li.anzpunktstr(15 - sp), Fonts_global.FONT_A08N).Width / 2.0!) + (40 * sp)), 21.0!)
+                e.Graphics.DrawString(CStr(15 - sp), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng(123.0 - e.Graphics.MeasureString(CStr(15 - sp), Fonts_global.FONT_A08N).Width / 2.0! + 40 * sp), 3.0!)
+                e.Graphics.DrawString(Me.li.anzpunktstr(15 - sp), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng(123.0 - e.Graphics.MeasureString(Me.li.anzpunktstr(15 - sp), Fonts_global.FONT_A08N).Width / 2.0! + 40 * sp), 21.0!)
             Next
-            e.Graphics.DrawString(Me.li.prozent56str, Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), CSng((CDbl(663.0!) - e.Graphics.MeasureString(Me.li.prozent56str, Fonts_global.FONT_A08N).Width / 2.0!)), 41.0!)
+            e.Graphics.DrawString(Me.li.prozent56str, Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 663.0! - e.Graphics.MeasureString(Me.li.prozent56str, Fonts_global.FONT_A08N).Width / 2.0!, 41.0!)
             e.Graphics.DrawLine(New Pen(Color.Black), 230, 45, 230, 140)
             e.Graphics.DrawLine(New Pen(Color.Black), 230, 140, 420, 140)
             ' ma is the largest per-grade count from get_anznote (grades 1 to 6). All bar heights
