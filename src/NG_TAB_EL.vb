@@ -667,7 +667,7 @@ Partial Public Class NG_TAB_EL
         If NG_EListeinstellen.ShowDialog = DialogResult.OK Then
             ' The new tab is built on the same list before this one closes, so touch goes up by
             ' one and then down by one. It never drops below the count of open windows in between.
-            Dim it As New NG_TAB_EL(pl)
+            Dim neuerTab As New NG_TAB_EL(pl)
             schließen()
 
         Else

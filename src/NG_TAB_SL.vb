@@ -675,7 +675,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                 ' The new tab is built before this one closes, so touch is 2 during its
                 ' constructor and the setup dialog is not shown a second time. Closing this tab
                 ' then brings touch back to 1.
-                Dim er As New NG_TAB_SL(li)
+                Dim neuerTab As New NG_TAB_SL(li)
                 Me.schließen()
             Else
                 fdone = True
