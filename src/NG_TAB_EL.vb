@@ -381,12 +381,12 @@ Partial Public Class NG_TAB_EL
         Dim line As Integer
         Dim anz As Integer
         Dim punz(15) As Integer
-        Dim dan As Integer 'number of students with grades 0 - 3
+        Dim anz56 As Integer 'number of students with grades 0 - 3
         Dim sum As Integer 'number of students
         Dim numt As Double 'number of points
         Dim schnot As Double
         sum = 0
-        dan = 0
+        anz56 = 0
         numt = 0
         For punkte As Integer = 0 To 15 Step 1
             anz = 0
@@ -405,7 +405,7 @@ Partial Public Class NG_TAB_EL
             sum = sum + anz
             ' Points 0–3 are grades 5 and 6; this count drives the failure rate shown in
             ' dynblock(3, 0).
-            If punkte < 4 Then dan = dan + anz
+            If punkte < 4 Then anz56 = anz56 + anz
         Next
         If sum > 0 Then
             ' Points map to grades as 0 → 6, 1–3 → 5, 4–6 → 4, 7–9 → 3, 10–12 → 2 and 13–15 → 1.
@@ -418,7 +418,7 @@ Partial Public Class NG_TAB_EL
 
             ' Rounded to two decimals. With 1 failure out of 3, 10000 / 3 = 3333.33, CInt gives
             ' 3333, and dividing by 100 gives "33.33%".
-            dynblock(3, 0).Text = CInt(dan * 10000 / sum) / 100 & "%"
+            dynblock(3, 0).Text = CInt(anz56 * 10000 / sum) / 100 & "%"
             dynblock(3, 6).Text = CInt(numt * 100 / sum) / 100 & " Punkte"
             dynblock(3, 4).Text = CInt(schnot * 100) / 100
         Else
@@ -489,12 +489,12 @@ Partial Public Class NG_TAB_EL
         dialog = True
         Dim pnum As Integer
         Dim line As Integer
-        Dim fen As TextBox = sender
+        Dim feld As TextBox = sender
         checkwert(sender) ' check if the numbers are correct
         line = Mid(sender.name, 8, InStr(sender.name, "-") - 8)
         ' After checkwert the text is either an integer from 0 to 15 or empty; empty is stored as
         ' -1.
-        If IsNumeric(fen.Text) Then pnum = fen.Text Else pnum = -1
+        If IsNumeric(feld.Text) Then pnum = feld.Text Else pnum = -1
         If pl.punktzahl(line) <> pnum Then
             ' The question is asked only when a score is already stored and warnings are on.
             ' Entering a first score, or any change with warnings off, is written without asking.
@@ -531,7 +531,7 @@ Partial Public Class NG_TAB_EL
 
     Private Sub Panel5_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
         Dim punz(16) As Integer
-        Dim komp(7) As Integer
+        Dim anznote(7) As Integer
         Dim skal As Integer = 0
 
         If Not form_done Then Exit Sub
@@ -548,15 +548,15 @@ Partial Public Class NG_TAB_EL
                 punz(i) = 0
             End If
         Next i
-        komp(1) = punz(15) + punz(14) + punz(13)
-        komp(2) = punz(12) + punz(11) + punz(10)
-        komp(3) = punz(7) + punz(8) + punz(9)
-        komp(4) = punz(6) + punz(5) + punz(4)
-        komp(5) = punz(1) + punz(2) + punz(3)
-        komp(6) = punz(0)
+        anznote(1) = punz(15) + punz(14) + punz(13)
+        anznote(2) = punz(12) + punz(11) + punz(10)
+        anznote(3) = punz(7) + punz(8) + punz(9)
+        anznote(4) = punz(6) + punz(5) + punz(4)
+        anznote(5) = punz(1) + punz(2) + punz(3)
+        anznote(6) = punz(0)
         skal = 0
         For i = 1 To 6
-            If komp(i) > skal Then skal = komp(i)
+            If anznote(i) > skal Then skal = anznote(i)
         Next
         ' With no scores entered, skal stays 0 and only the axes are drawn; this also avoids
         ' dividing by zero.
