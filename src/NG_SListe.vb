@@ -536,7 +536,7 @@ Public Class NG_SListe
     Public Sub New(file As StringSave, fv As Integer, fa As FData)
         L_FData = fa
         touch = 0
-        Dim temp As String
+        Dim inline As String
         L_Name = file.readline
         landscape = file.readline
         datum = file.readline
@@ -576,18 +576,18 @@ Public Class NG_SListe
         For i = 0 To 89
             L_Schueler(i) = 0
         Next
-        temp = file.readline
+        inline = file.readline
         Dim z As Integer = 0
         ' Each row is an ID line followed by 11 part lines. Reading stops at the closing tag. More
         ' than 90 rows ends loading with a message.
-        Do While temp <> "</SListe>"
-            L_Schueler(z) = temp
+        Do While inline <> "</SListe>"
+            L_Schueler(z) = inline
             For j = 0 To 10
                 teile(z, j) = file.readline
             Next
-            temp = file.readline
+            inline = file.readline
             z = z + 1
-            If z > 89 And temp <> "</SListe>" Then
+            If z > 89 And inline <> "</SListe>" Then
                 MsgBox("Fehler beim Laden von " & titel)
                 Finalize()
                 Exit Sub
