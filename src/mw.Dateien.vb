@@ -7,10 +7,7 @@ Partial Public Class mw
 
     Private Function HauptdatenLaden(ByRef filename As String, ByRef daten As MData) As Boolean
         Dim rd As StreamReader = My.Computer.FileSystem.OpenTextFileReader(filename)
-        Dim vorzustream As String = rd.ReadToEnd
-        Dim sstream As StringSave
-        Dim wa As StreamWriter = Nothing
-        sstream = New StringSave(vorzustream, wa)
+        Dim sstream As New StringSave(rd.ReadToEnd, Nothing)
         rd.Close()
         ' A plain file starts with the 15-character "<Punktemanager>" tag. Anything else is
         ' treated as encrypted and needs a name and code to read.
@@ -452,9 +449,7 @@ Nicht_geladen:
                     End If
                     ' With no writer, the result is taken from sstream.Text and written
                     ' afterwards.
-                    Dim sstream As StringSave
-                    Dim wa As StreamWriter = Nothing
-                    sstream = New StringSave("", wa)
+                    Dim sstream As New StringSave("", Nothing)
                     If CryptDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                         hauptdaten.speichern(sstream)
                         ng_Username = CryptDlg.Namebox.Text
@@ -477,9 +472,7 @@ Nicht_geladen:
                 NG_Dateiname = NG_Dateiname & ".pdmx"
             End If
             If hauptdaten.Lehrer <> "" Then
-                Dim ssave As StringSave
-                Dim wf1 As StreamWriter = Nothing
-                ssave = New StringSave("", wf1)
+                Dim ssave As New StringSave("", Nothing)
                 ' Asks for credentials only when none are known from loading or an earlier save.
                 ' If the dialog leaves the code empty, saveAs asks for a file and credentials
                 ' again.
@@ -518,8 +511,7 @@ Nicht_geladen:
     End Sub
 
     Private Sub HalbJahreszeugnisseToolStripMenuItem_Click_1(sender As Object, e As EventArgs) Handles HalbJahreszeugnisseToolStripMenuItem.Click
-        Dim daten1(500) As String
-        Dim lvs(5) As String
+        Dim daten1() As String
         On Error GoTo Beyond
         Using client As New WebClient With {.Proxy = Nothing}
             ' Any error here, such as no connection or too few lines or parts, jumps to Beyond,
@@ -533,7 +525,6 @@ Nicht_geladen:
             End If
         End Using
 Beyond:
-        Dim zd As String = Now.Day & "." & Now.Month & "." & Now.Year
         ' Counts days as year*372 + month*31 + day, so every month counts as 31 days and a year as
         ' 12*31. The limit of 62 is two such months: 15.3. is 62 ahead of 15.1. and so still
         ' passes.
