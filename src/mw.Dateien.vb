@@ -195,7 +195,7 @@ Nicht_geladen:
                                         ' (exam) and 1, the nodes are 0, 1 (Prüfungsliste) and 2.
                                         hauptdaten(i).Fach(f)(k).Node = k + fa
                                         If hauptdaten(i).Fach(f)(k).typenr = 11 Then
-                                            If CType(hauptdaten(i).Fach(f)(k), NG_Hauptliste).top.IsPrFach Then
+                                            If hauptdaten(i).Fach(f)(k).top.IsPrFach Then
                                                 TreeView1.Nodes(nklasse).Nodes(nfach).Nodes.Add("Prüfungsliste")
                                                 fa += 1
                                             End If
