@@ -27,7 +27,7 @@ Partial Public Class mw
                                     If My_Tabs(index).TAB_isfree Then
                                         My_Tabs(index).TAB_Form.BringToFront()
                                     Else
-                                        TabAnsichten.SelectTab(CType(My_Tabs(index), TabPage))
+                                        TabAnsichten.SelectTab(My_Tabs(index))
                                     End If
                                     Exit Sub
                                 End If
@@ -41,7 +41,7 @@ Partial Public Class mw
                                     If My_Tabs(index).TAB_isfree Then
                                         My_Tabs(index).TAB_Form.BringToFront()
                                     Else
-                                        TabAnsichten.SelectTab(CType(My_Tabs(index), TabPage))
+                                        TabAnsichten.SelectTab(My_Tabs(index))
                                     End If
                                     Exit Sub
                                 End If
@@ -66,7 +66,7 @@ Partial Public Class mw
                             If My_Tabs(index).TAB_isfree Then
                                 My_Tabs(index).TAB_Form.BringToFront()
                             Else
-                                TabAnsichten.SelectTab(CType(My_Tabs(index), TabPage))
+                                TabAnsichten.SelectTab(My_Tabs(index))
                             End If
                             Exit Sub
                         End If
@@ -83,7 +83,7 @@ Partial Public Class mw
                             If My_Tabs(index).TAB_isfree Then
                                 My_Tabs(index).TAB_Form.BringToFront()
                             Else
-                                TabAnsichten.SelectTab(CType(My_Tabs(index), TabPage))
+                                TabAnsichten.SelectTab(My_Tabs(index))
                             End If
                             Exit Sub
                         End If
@@ -100,7 +100,7 @@ Partial Public Class mw
                             If My_Tabs(index).TAB_isfree Then
                                 My_Tabs(index).TAB_Form.BringToFront()
                             Else
-                                TabAnsichten.SelectTab(CType(My_Tabs(index), TabPage))
+                                TabAnsichten.SelectTab(My_Tabs(index))
                             End If
                             Exit Sub
                         End If
