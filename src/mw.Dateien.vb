@@ -150,7 +150,7 @@ Nicht_geladen:
     End Sub
 
     Private Sub treeViewfuellen()
-        Dim fa As Integer
+        Dim versatz As Integer
         Dim nbezeichner As String = ""
         Dim nfach As Integer
         If hauptdaten IsNot Nothing Then
@@ -175,7 +175,7 @@ Nicht_geladen:
                                 If Not hauptdaten(i).Fach(f).UnSichtbar Or showAll Then
                                     TreeView1.Nodes(nklasse).Nodes.Add(hauptdaten(i).Fach(f).Fach)
                                     hauptdaten(i).Fach(f).Node = nfach
-                                    fa = 0
+                                    versatz = 0
                                     For k = 0 To hauptdaten(i).Fach(f).listenzahl - 1
                                         Select Case hauptdaten(i).Fach(f)(k).typenr
                                             Case 10
@@ -191,13 +191,13 @@ Nicht_geladen:
                                         End Select
                                         TreeView1.Nodes(nklasse).Nodes(nfach).Nodes.Add(nbezeichner)
                                         ' Each exam main list gets an extra "Prüfungsliste" node
-                                        ' after it, so later lists shift by fa. With lists 0
+                                        ' after it, so later lists shift by versatz. With lists 0
                                         ' (exam) and 1, the nodes are 0, 1 (Prüfungsliste) and 2.
-                                        hauptdaten(i).Fach(f)(k).Node = k + fa
+                                        hauptdaten(i).Fach(f)(k).Node = k + versatz
                                         If hauptdaten(i).Fach(f)(k).typenr = 11 Then
                                             If hauptdaten(i).Fach(f)(k).top.IsPrFach Then
                                                 TreeView1.Nodes(nklasse).Nodes(nfach).Nodes.Add("Prüfungsliste")
-                                                fa += 1
+                                                versatz += 1
                                             End If
                                         End If
                                     Next
@@ -232,19 +232,19 @@ Nicht_geladen:
     ''' expanded classes.
     ''' </summary>
     Private Sub oldtreevwstate()
-        Dim newnode As TreeNode = TreeView1.Nodes.Item(0)
-        Do While newnode IsNot Nothing
-            If hauptdaten.GfromNode(newnode.Index) IsNot Nothing Then
-                hauptdaten.GfromNode(newnode.Index).Ausgeklappt = newnode.IsExpanded
-                If newnode.IsExpanded Then
-                    Dim newsnode As TreeNode = newnode.FirstNode
-                    Do While newsnode IsNot Nothing
-                        If hauptdaten.GfromNode(newnode.Index).FfromNode(newsnode.Index) IsNot Nothing Then hauptdaten.GfromNode(newnode.Index).FfromNode(newsnode.Index).exp = newsnode.IsExpanded
-                        newsnode = newsnode.NextNode
+        Dim klassenknoten As TreeNode = TreeView1.Nodes.Item(0)
+        Do While klassenknoten IsNot Nothing
+            If hauptdaten.GfromNode(klassenknoten.Index) IsNot Nothing Then
+                hauptdaten.GfromNode(klassenknoten.Index).Ausgeklappt = klassenknoten.IsExpanded
+                If klassenknoten.IsExpanded Then
+                    Dim fachknoten As TreeNode = klassenknoten.FirstNode
+                    Do While fachknoten IsNot Nothing
+                        If hauptdaten.GfromNode(klassenknoten.Index).FfromNode(fachknoten.Index) IsNot Nothing Then hauptdaten.GfromNode(klassenknoten.Index).FfromNode(fachknoten.Index).exp = fachknoten.IsExpanded
+                        fachknoten = fachknoten.NextNode
                     Loop
                 End If
             End If
-            newnode = newnode.NextNode
+            klassenknoten = klassenknoten.NextNode
         Loop
     End Sub
 
@@ -297,19 +297,19 @@ Nicht_geladen:
 
     Private Sub open()
         If ischanged Then
-            Dim resgerner As MsgBoxResult
+            Dim antwort As MsgBoxResult
             ' Yes saves in the current mode, No discards the changes, and Cancel keeps everything
             ' open.
-            resgerner = MsgBox("Es liegen ungespeicherte Änderungen vor." & vbCrLf & "Jetzt speichern?", _
+            antwort = MsgBox("Es liegen ungespeicherte Änderungen vor." & vbCrLf & "Jetzt speichern?", _
                 MsgBoxStyle.YesNoCancel, "Punkteprogramm")
-            If resgerner = MsgBoxResult.Yes Then
+            If antwort = MsgBoxResult.Yes Then
                 If VerschlüsselnToolStripMenuItem.Checked Then
                     save()
                 Else
                     saveU()
                 End If
             End If
-            If resgerner = MsgBoxResult.Cancel Then Exit Sub
+            If antwort = MsgBoxResult.Cancel Then Exit Sub
         End If
 
         ' Closes all open tabs before the data they show is released.
@@ -456,9 +456,9 @@ Nicht_geladen:
                         ng_Passwort = CryptDlg.Codebox.Text
                         sstream.cryptstring(CryptDlg.Namebox.Text, CryptDlg.Codebox.Text)
                         DoBackup(SaveFileDialog1.FileName)
-                        Dim mm As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(SaveFileDialog1.FileName, False)
-                        mm.Write(sstream.Text)
-                        mm.Close()
+                        Dim writestream As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(SaveFileDialog1.FileName, False)
+                        writestream.Write(sstream.Text)
+                        writestream.Close()
                         NG_Dateiname = SaveFileDialog1.FileName
                     End If
                 End If
@@ -488,9 +488,9 @@ Nicht_geladen:
                     hauptdaten.speichern(ssave)
                     ssave.cryptstring(ng_Username, ng_Passwort)
                     DoBackup(NG_Dateiname)
-                    Dim mle As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(NG_Dateiname, False)
-                    mle.Write(ssave.Text)
-                    mle.Close()
+                    Dim writestream As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(NG_Dateiname, False)
+                    writestream.Write(ssave.Text)
+                    writestream.Close()
                 Else
                     saveAs()
                 End If
@@ -511,14 +511,14 @@ Nicht_geladen:
     End Sub
 
     Private Sub HalbJahreszeugnisseToolStripMenuItem_Click_1(sender As Object, e As EventArgs) Handles HalbJahreszeugnisseToolStripMenuItem.Click
-        Dim daten1() As String
+        Dim zeilen() As String
         On Error GoTo Beyond
         Using client As New WebClient With {.Proxy = Nothing}
             ' Any error here, such as no connection or too few lines or parts, jumps to Beyond,
             ' and the export goes ahead without a version check.
-            daten1 = Split(client.DownloadString("https://www.update-server.example/version.txt"), vbLf)
-            If daten1(0) = "Punkteprogramm" Then
-                If CDbl(Split(daten1(1), ".")(3)) > My.Application.Info.Version.MinorRevision Then
+            zeilen = Split(client.DownloadString("https://www.update-server.example/version.txt"), vbLf)
+            If zeilen(0) = "Punkteprogramm" Then
+                If CDbl(Split(zeilen(1), ".")(3)) > My.Application.Info.Version.MinorRevision Then
                     MsgBox("Export nicht möglich!" & vbLf & vbCr & "Sie nutzen nicht die aktuelle Version des Punkteprogramms!", MsgBoxStyle.Critical, My.Resources.progname)
                     Exit Sub
                 End If
