@@ -324,9 +324,9 @@ Nicht_geladen:
 
         ' hauptdaten is Nothing here, so this only clears the tree.
         treeViewfuellen()
-        Dim res_open As MsgBoxResult
+        Dim res_open As DialogResult
         res_open = OpenFileDialog1.ShowDialog()
-        If OpenFileDialog1.FileName <> "" And res_open = MsgBoxResult.Ok Then
+        If OpenFileDialog1.FileName <> "" And res_open = Windows.Forms.DialogResult.OK Then
             If HauptdatenLaden(OpenFileDialog1.FileName, hauptdaten) Then
                 NG_Dateiname = OpenFileDialog1.FileName
                 SLLehrer.Text = hauptdaten.Lehrer
