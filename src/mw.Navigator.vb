@@ -108,7 +108,7 @@ Partial Public Class mw
         ' Eigentlich werden nur die Schüler in die Datenbank übernommen, deren IDs im Schild
         ' sich geändert haben oder die noch nich vorhanden sind.
         Dim prnFile As StreamReader
-        Dim satz(8) As String
+        Dim satz() As String
         Dim angelegt, konvertiert, geloescht As Integer
         Dim meldung As Integer
         Dim fehler As Boolean = False
@@ -533,11 +533,8 @@ Fehlerbehandlung:
         NG_DLG_GruppenMitgliederBearbeiten.Show()
     End Sub
     Private Sub KlasseUnsichtbarToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles KlasseUnsichtbarToolStripMenuItem.Click
-        Dim aktNode As Integer
-
         If aktivNode IsNot Nothing Then
             If hauptdaten.GfromNode(aktivNode.Index) IsNot Nothing Then
-                aktNode = aktivNode.Index
                 hauptdaten.GfromNode(aktivNode.Index).UnSichtbar = Not hauptdaten.GfromNode(aktivNode.Index).UnSichtbar
                 Call treeViewfuellen()
                 ' treeViewfuellen rebuilds the nodes, so the stored node would be stale.
