@@ -110,13 +110,13 @@ Partial Public Class mw
         Dim prnFile As StreamReader
         Dim satz() As String
         Dim angelegt, konvertiert, geloescht As Integer
-        Dim meldung As Integer
+        Dim dateistempel As Integer
         Dim fehler As Boolean = False
         If My.Computer.FileSystem.FileExists(My.Computer.FileSystem.CombinePath(My.Computer.FileSystem.CurrentDirectory, datei)) Then
-            meldung = FileDStamp(datei)
+            dateistempel = FileDStamp(datei)
             ' The user is asked only when the stored student data are newer than the file's date.
             ' Otherwise the import runs without a prompt.
-            If (hauptdaten.Sdaten_Zeit > meldung) AndAlso (MsgBox("Die Schülerdaten sind neuer als die in der Datei!" + vbCr + "Sollen sie trotzdem aktualisiert werden?", _
+            If (hauptdaten.Sdaten_Zeit > dateistempel) AndAlso (MsgBox("Die Schülerdaten sind neuer als die in der Datei!" + vbCr + "Sollen sie trotzdem aktualisiert werden?", _
                                                               MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.No) Then
                 Exit Sub
             End If
@@ -170,7 +170,7 @@ Partial Public Class mw
                 ischanged = True
                 ' The file's date stamp is stored only when at least one student was created or
                 ' updated, so the next import compares against it.
-                hauptdaten.Sdaten_Zeit = meldung
+                hauptdaten.Sdaten_Zeit = dateistempel
             End If
             ' Set on success so that falling through the Fehlerbehandlung label shows no error.
             ' Only a jump there with fehler still False shows the message.
@@ -207,7 +207,7 @@ Fehlerbehandlung:
 
     Private Sub TreeView1_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseDoubleClick
         Dim aktNode As TreeNode = CType(sender, TreeView).SelectedNode
-        Dim LehrerS As FData
+        Dim FachS As FData
         Dim KlassenS As KGData
         Dim Liste As NG_Unterliste
 
@@ -218,9 +218,9 @@ Fehlerbehandlung:
                 ' as hauptdaten.
                 KlassenS = hauptdaten.GfromNode(aktNode.Parent.Parent.Index)
                 If KlassenS IsNot Nothing Then
-                    LehrerS = KlassenS.FfromNode(aktNode.Parent.Index)
-                    If LehrerS IsNot Nothing Then
-                        Liste = LehrerS.LfromNode(aktNode.Index)
+                    FachS = KlassenS.FfromNode(aktNode.Parent.Index)
+                    If FachS IsNot Nothing Then
+                        Liste = FachS.LfromNode(aktNode.Index)
                         If Liste IsNot Nothing Then
                             Call NG_ListeOeffnen(Liste, aktNode.Index)
                         End If
@@ -230,7 +230,7 @@ Fehlerbehandlung:
             If aktNode.Level = 1 Then
                 KlassenS = hauptdaten.GfromNode(aktNode.Parent.Index)
                 If KlassenS IsNot Nothing Then
-                    LehrerS = KlassenS.FfromNode(aktNode.Index)
+                    FachS = KlassenS.FfromNode(aktNode.Index)
                 End If
             End If
         End If
