@@ -444,15 +444,13 @@ Fehlerbehandlung:
 
     Private Sub SchülerdatenEinlesenaktualisierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SchülerdatenEinlesenaktualisierenToolStripMenuItem.Click
         ' Ich definier' mir mal ein paar lokale Variablen...
-        Dim meldung As MsgBoxResult
+        Dim ergebnis As DialogResult
 
         If hauptdaten Is Nothing Then Exit Sub
         ' The empty placeholder dataset has no teacher and accepts no student import.
         If hauptdaten.Lehrer = "" Then Exit Sub
-        ' ShowDialog returns a DialogResult. It is compared with MsgBoxResult.Ok because both have
-        ' the value 1.
-        meldung = SchuelerEinlesenDlg.ShowDialog
-        If (SchuelerEinlesenDlg.FileName <> "") And (meldung = MsgBoxResult.Ok) Then
+        ergebnis = SchuelerEinlesenDlg.ShowDialog
+        If (SchuelerEinlesenDlg.FileName <> "") And (ergebnis = Windows.Forms.DialogResult.OK) Then
             SchuelerEinlesen(SchuelerEinlesenDlg.FileName)
         End If
     End Sub
