@@ -14,7 +14,6 @@ Partial Public Class mw
     ''' Tree levels: 0 is a class, 1 a subject, 2 a list. This entry works only on a class node.
     ''' </summary>
     Private Sub KlasseItem3b_Click(sender As Object, e As EventArgs) Handles GruppenlisteMenuItem.Click
-        Dim tr = TreeView1
         Dim kl As KGData
         Dim nod = aktivNode
         If nod Is Nothing Then Exit Sub
@@ -120,7 +119,6 @@ Partial Public Class mw
 #Region "Fächer"
 #Region "Listen anzeigen"
     Private Sub ListeItem1_Click(sender As Object, e As EventArgs) Handles ListeItem1.Click
-        Dim tr = TreeView1
         Dim kl As KGData
         Dim fa As FData
         Dim li As NG_Unterliste
@@ -376,7 +374,6 @@ Partial Public Class mw
     End Sub
 
     Private Sub ListeItem2_Click(sender As Object, e As EventArgs) Handles ListeItem2.Click
-        Dim tr = TreeView1
         Dim kl As KGData
         Dim fa As FData
         Dim pl As NG_Arbeitliste
@@ -487,7 +484,6 @@ Partial Public Class mw
     End Sub
 
     Private Sub ListeItem4_Click(sender As Object, e As EventArgs) Handles ListeItem4.Click
-        Dim tr = TreeView1
         Dim kl As KGData
         Dim fa As FData
         Dim li As NG_Unterliste
@@ -573,10 +569,8 @@ Partial Public Class mw
     Private Sub DatenImportieren(fn As String)
         ' The whole file is read first and the reader closed before any password is asked for.
         Dim dsr As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(fn)
-        Dim bo As String
         Dim st As StringSave
-        bo = dsr.ReadToEnd
-        st = New StringSave(bo, Nothing)
+        st = New StringSave(dsr.ReadToEnd, Nothing)
         Dim pw As String
         dsr.Close()
         ' An unencrypted export begins with the "<KGData>" tag and is imported as is, without
@@ -670,12 +664,10 @@ BeginAgain:
         If antw <> MsgBoxResult.Yes Then
             GoTo BeginAgain
         End If
-        Dim bo1 As String
         Dim st As StringSave
         Dim dsw As IO.StreamWriter
 
-        bo1 = ""
-        st = New StringSave(bo1, Nothing)
+        st = New StringSave("", Nothing)
         ' The export starts with an empty text and is filled from GROUP; Fach is Nothing for a
         ' whole-class export.
         GROUP.Exportieren(st, My.Resources.FileVersion, Fach)
