@@ -633,17 +633,13 @@ Partial Public Class mw
         If GROUP Is Nothing Then
             Exit Sub
         End If
-        antw = NG_DLG_Export.ShowDialog()
-        ' ShowDialog returns a DialogResult. DialogResult.OK and MsgBoxResult.Ok both have the
-        ' value 1, so this comparison works; the same holds for the folder dialog below.
-        If antw <> MsgBoxResult.Ok Then
+        If NG_DLG_Export.ShowDialog() <> Windows.Forms.DialogResult.OK Then
             Exit Sub
         End If
 ' Declining to overwrite an existing file jumps back here and shows the folder dialog again.
 ' Cancelling that dialog is the only way out of the loop without writing.
 BeginAgain:
-        antw = ExportZielDLG.ShowDialog()
-        If antw <> MsgBoxResult.Ok Then
+        If ExportZielDLG.ShowDialog() <> Windows.Forms.DialogResult.OK Then
             Exit Sub
         End If
         ' File name example: class "5a" with subjects "M" and "D" gives "5a_M_D.pge" for the whole
