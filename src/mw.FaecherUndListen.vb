@@ -520,16 +520,16 @@ Partial Public Class mw
         If hauptdaten.Lehrer = "" Then
             Exit Sub
         End If
-        Dim a As String
-        a = stringdialog.getstring("Name des Lehrers:", "Lehrername ändern", hauptdaten.Lehrer)
+        Dim neuerName As String
+        neuerName = stringdialog.getstring("Name des Lehrers:", "Lehrername ändern", hauptdaten.Lehrer)
         ' An empty input (or cancel) leaves all names unchanged. A new name is also written as
         ' subject teacher into every subject of every group, even subjects that had another
         ' teacher.
-        If a <> "" Then
-            hauptdaten.Lehrer = a
+        If neuerName <> "" Then
+            hauptdaten.Lehrer = neuerName
             For i As Integer = 0 To hauptdaten.Gruppenzahl - 1
                 For j As Integer = 0 To hauptdaten(i).Faecherzahl - 1
-                    hauptdaten(i).Fach(j).Fachlehrer = a
+                    hauptdaten(i).Fach(j).Fachlehrer = neuerName
                 Next
             Next
         End If
