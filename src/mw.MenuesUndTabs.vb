@@ -54,12 +54,12 @@ Partial Public Class mw
 
     Private Sub ImportierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImportierenToolStripMenuItem.Click
 
-        Dim result As MsgBoxResult
+        Dim result As DialogResult
 
         result = OpenFileDialog2.ShowDialog
 
         ' Import runs only when the dialog returned OK and a file name is set.
-        If OpenFileDialog2.FileName <> "" And result = MsgBoxResult.Ok Then DatenImportieren(OpenFileDialog2.FileName)
+        If OpenFileDialog2.FileName <> "" And result = Windows.Forms.DialogResult.OK Then DatenImportieren(OpenFileDialog2.FileName)
 
     End Sub
 
