@@ -190,16 +190,16 @@ Partial Public Class mw
     End Sub
 
     Public Sub Tab_entfernen(ByRef tp As TabPage)
-        Dim enabled As Boolean
+        Dim gefunden As Boolean
 
-        enabled = False
+        gefunden = False
 
         ' From the matching reference on, each entry moves down one place and the last slot is
         ' cleared. If no entry matches, the array and count stay unchanged.
         For i As Integer = 0 To My_Tabs_count - 1
-            If My_Tabs(i) Is tp Then enabled = True
+            If My_Tabs(i) Is tp Then gefunden = True
 
-            If enabled Then
+            If gefunden Then
                 If i < My_Tabs_count - 1 Then
                     My_Tabs(i) = My_Tabs(i + 1)
                 Else
@@ -208,7 +208,7 @@ Partial Public Class mw
             End If
         Next
 
-        If enabled Then My_Tabs_count -= 1
+        If gefunden Then My_Tabs_count -= 1
 
 
     End Sub
