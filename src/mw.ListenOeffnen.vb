@@ -163,7 +163,6 @@ Partial Public Class mw
 
         ' The dash pattern gives a fine dotted line, used for fill-in and signature lines.
         Dim kadarstrich As New System.Drawing.Pen(Drawing.Color.Black) : kadarstrich.DashPattern = New Single() {1, 1, 1}
-        Dim dickbl As New System.Drawing.Pen(Drawing.Color.Black, 2)
 
         Dim i As Integer
 
@@ -178,7 +177,6 @@ Partial Public Class mw
         x_start = e.MarginBounds.Left
         ' This is the printable width, not the right edge. The right edge is x_rechts.
         x_ende = e.MarginBounds.Right - e.MarginBounds.Left
-        Dim y_ende As Integer = e.MarginBounds.Bottom - e.MarginBounds.Top
 
         ' The whole sheet is drawn on one page. HasMorePages is never set, so the job ends here.
         e.PageSettings.Landscape = False
@@ -364,7 +362,6 @@ Partial Public Class mw
         e.Graphics.DrawString(My.Resources.printtext1 & " Version " & My.Application.Info.Version.ToString(), FONT_A06I, Brushes.Black,
                         e.PageBounds.Left + 35, e.PageBounds.Height - 61)
         kadarstrich.Dispose()
-        dickbl.Dispose()
 
     End Sub
 
