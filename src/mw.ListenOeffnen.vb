@@ -155,18 +155,18 @@ Partial Public Class mw
 
         Dim y_start As Integer    'Position des oberen Randes'
         Dim x_start As Integer    'Position des linken Randes'
-        Dim x_ende As Integer    'Breite des druckbaren Bereiches'
+        Dim x_breite As Integer    'Breite des druckbaren Bereiches'
         Dim x_mitte As Integer    'Mitte des druckbaren Bereiches'
         Dim w As Integer    'Breite eines Strings'
         Dim s As String
-        Dim punktgrenzen As Integer()
+        Dim anzahlJeNote As Integer()
 
         ' The dash pattern gives a fine dotted line, used for fill-in and signature lines.
         Dim kadarstrich As New System.Drawing.Pen(Drawing.Color.Black) : kadarstrich.DashPattern = New Single() {1, 1, 1}
 
         Dim i As Integer
 
-        punktgrenzen = New Integer(6) {}
+        anzahlJeNote = New Integer(6) {}
 
         ' With Display units a printer draws in hundredths of an inch, the same unit as
         ' MarginBounds, so all fixed offsets below are hundredths of an inch from the margin
@@ -176,48 +176,48 @@ Partial Public Class mw
         y_start = e.MarginBounds.Top
         x_start = e.MarginBounds.Left
         ' This is the printable width, not the right edge. The right edge is x_rechts.
-        x_ende = e.MarginBounds.Right - e.MarginBounds.Left
+        x_breite = e.MarginBounds.Right - e.MarginBounds.Left
 
         ' The whole sheet is drawn on one page. HasMorePages is never set, so the job ends here.
         e.PageSettings.Landscape = False
 
-        Dim x_rechts As Integer = x_start + x_ende    'Position des rechten Randes'
+        Dim x_rechts As Integer = x_start + x_breite    'Position des rechten Randes'
         ' The division gives a Double that is rounded back to Integer with banker's rounding. For
         ' example, x_start 100 and width 627 give 413.5, which becomes 414.
-        x_mitte = x_start + x_ende / 2
+        x_mitte = x_start + x_breite / 2
 
         ' Grey band 60 high behind the three header lines at offsets 1, 16 and 37.
-        e.Graphics.FillRectangle(Brushes.WhiteSmoke, x_start, y_start, x_ende, 60)
+        e.Graphics.FillRectangle(Brushes.WhiteSmoke, x_start, y_start, x_breite, 60)
         'Ueberschrift des Programms'
         w = e.Graphics.MeasureString(config.Schule, FONT_A11B).Width
-        e.Graphics.DrawString(config.Schule, FONT_A11B, Brushes.Black, x_start + ((x_ende - w) / 2), y_start + 1)
+        e.Graphics.DrawString(config.Schule, FONT_A11B, Brushes.Black, x_start + ((x_breite - w) / 2), y_start + 1)
         If nggr.IstKlasse Then
             e.Graphics.DrawString("Klasse : " & nggr.Klasse, FONT_A11B, Brushes.Black, x_start + 1, y_start + 16)
         Else
             e.Graphics.DrawString("Gruppe : " & nggr.Klasse, FONT_A11B, Brushes.Black, x_start + 1, y_start + 16)
         End If
         w = e.Graphics.MeasureString("Fach : " & (ngfa.Fach), FONT_A11B).Width
-        e.Graphics.DrawString("Fach : " & (ngfa.Fach), FONT_A11B, Brushes.Black, x_start + ((x_ende - w) / 2), y_start + 16)
+        e.Graphics.DrawString("Fach : " & (ngfa.Fach), FONT_A11B, Brushes.Black, x_start + ((x_breite - w) / 2), y_start + 16)
         w = e.Graphics.MeasureString("Stand : " & (ngul.datum), FONT_A11B).Width
         ' Right-aligned, 2 units inside the right margin.
-        e.Graphics.DrawString("Stand : " & (ngul.datum), FONT_A11B, Brushes.Black, x_start - 2 + x_ende - w, y_start + 16)
+        e.Graphics.DrawString("Stand : " & (ngul.datum), FONT_A11B, Brushes.Black, x_start - 2 + x_breite - w, y_start + 16)
 
         e.Graphics.DrawString(ngul.titel, FONT_A11B, Brushes.Black, x_start + 1, y_start + 37)
-        e.Graphics.DrawString("Schuljahr " & hauptdaten.Schuljahr, FONT_A11B, Brushes.Black, x_start + ((x_ende - e.Graphics.MeasureString("Schuljahr " & hauptdaten.Schuljahr, FONT_A11B).Width) / 2), y_start + 37)
+        e.Graphics.DrawString("Schuljahr " & hauptdaten.Schuljahr, FONT_A11B, Brushes.Black, x_start + ((x_breite - e.Graphics.MeasureString("Schuljahr " & hauptdaten.Schuljahr, FONT_A11B).Width) / 2), y_start + 37)
         w = e.Graphics.MeasureString("Lehrer : " & (ngfa.Fachlehrer), FONT_A11B).Width
-        e.Graphics.DrawString("Lehrer : " & ngfa.Fachlehrer, FONT_A11B, Brushes.Black, x_start - 1 + x_ende - w, y_start + 37)
+        e.Graphics.DrawString("Lehrer : " & ngfa.Fachlehrer, FONT_A11B, Brushes.Black, x_start - 1 + x_breite - w, y_start + 37)
         'ENDE Kopfzeile'
         w = e.Graphics.MeasureString(config.Schule, FONT_A14B).Width
-        e.Graphics.DrawString(config.Schule, FONT_A14B, Brushes.Black, x_start + ((x_ende - w) / 2), y_start + 80)
+        e.Graphics.DrawString(config.Schule, FONT_A14B, Brushes.Black, x_start + ((x_breite - w) / 2), y_start + 80)
         w = e.Graphics.MeasureString("Respizienz der", FONT_A14B).Width
-        e.Graphics.DrawString("Respizienz der", FONT_A14B, Brushes.Black, x_start + ((x_ende - w) / 2), y_start + 120)
+        e.Graphics.DrawString("Respizienz der", FONT_A14B, Brushes.Black, x_start + ((x_breite - w) / 2), y_start + 120)
         If nggr.IstKlasse Then
             s = ngul.titel & " im Fach " & (ngfa.Fach) & ", Klasse " & nggr.Klasse
         Else
             s = ngul.titel & " im Fach " & (ngfa.Fach) & ", Gruppe " & nggr.Klasse
         End If
         w = e.Graphics.MeasureString(s, FONT_A16B).Width
-        e.Graphics.DrawString(s, FONT_A16B, Brushes.Black, x_start + ((x_ende - w) / 2), y_start + 160)
+        e.Graphics.DrawString(s, FONT_A16B, Brushes.Black, x_start + ((x_breite - w) / 2), y_start + 160)
         'Ueberschrift
 
         'Datumszeile'
@@ -260,15 +260,15 @@ Partial Public Class mw
         ' Each grade band sums the counts of its three point values, so grade 1 is 15, 14 and 13
         ' points down to grade 5 at 3, 2 and 1. Index 0 of the array is never used, and grade 6
         ' holds only the count for 0 points.
-        punktgrenzen(1) = ngul.anzpunkt(15) + ngul.anzpunkt(14) + ngul.anzpunkt(13)
-        punktgrenzen(2) = ngul.anzpunkt(12) + ngul.anzpunkt(11) + ngul.anzpunkt(10)
-        punktgrenzen(3) = ngul.anzpunkt(9) + ngul.anzpunkt(8) + ngul.anzpunkt(7)
-        punktgrenzen(4) = ngul.anzpunkt(6) + ngul.anzpunkt(5) + ngul.anzpunkt(4)
-        punktgrenzen(5) = ngul.anzpunkt(3) + ngul.anzpunkt(2) + ngul.anzpunkt(1)
-        punktgrenzen(6) = ngul.anzpunkt(0)
+        anzahlJeNote(1) = ngul.anzpunkt(15) + ngul.anzpunkt(14) + ngul.anzpunkt(13)
+        anzahlJeNote(2) = ngul.anzpunkt(12) + ngul.anzpunkt(11) + ngul.anzpunkt(10)
+        anzahlJeNote(3) = ngul.anzpunkt(9) + ngul.anzpunkt(8) + ngul.anzpunkt(7)
+        anzahlJeNote(4) = ngul.anzpunkt(6) + ngul.anzpunkt(5) + ngul.anzpunkt(4)
+        anzahlJeNote(5) = ngul.anzpunkt(3) + ngul.anzpunkt(2) + ngul.anzpunkt(1)
+        anzahlJeNote(6) = ngul.anzpunkt(0)
         ' Students without a mark in any point value count as missing. For example, 28 students
         ' with 25 marks give 3. A negative result is printed unchanged.
-        Dim fehlend As Integer = nggr.Schuelerzahl - (punktgrenzen(1) + punktgrenzen(2) + punktgrenzen(3) + punktgrenzen(4) + punktgrenzen(5) + punktgrenzen(6))
+        Dim fehlend As Integer = nggr.Schuelerzahl - (anzahlJeNote(1) + anzahlJeNote(2) + anzahlJeNote(3) + anzahlJeNote(4) + anzahlJeNote(5) + anzahlJeNote(6))
 
         s = "Note"
         w = e.Graphics.MeasureString(s, FONT_A11B).Width
@@ -290,7 +290,7 @@ Partial Public Class mw
             w = e.Graphics.MeasureString(s, FONT_A11B).Width
             e.Graphics.DrawString(s, FONT_A11B, Brushes.Black, x_start + 65 - (w / 2), y_start + 330 + (i * 60))
 
-            s = CStr(punktgrenzen(i))
+            s = CStr(anzahlJeNote(i))
             w = e.Graphics.MeasureString(s, FONT_A11B).Width
             ' Centred at 223, in the left half (200 to 245) of the count column.
             e.Graphics.DrawString(s, FONT_A11B, Brushes.Black, x_start + 223 - (w / 2), y_start + 330 + (i * 60))
@@ -317,7 +317,7 @@ Partial Public Class mw
         e.Graphics.DrawString("6", FONT_A11B, Brushes.Black, x_start + 65 - (w / 2), y_start + 680)
         w = e.Graphics.MeasureString("0", FONT_A11B).Width
         e.Graphics.DrawString("0", FONT_A11B, Brushes.Black, x_start + 155 - (w / 2), y_start + 680)
-        s = CStr(punktgrenzen(6))
+        s = CStr(anzahlJeNote(6))
         w = e.Graphics.MeasureString(s, FONT_A11B).Width
         e.Graphics.DrawString(s, FONT_A11B, Brushes.Black, x_start + 245 - (w / 2), y_start + 680)
 
