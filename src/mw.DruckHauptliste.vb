@@ -2,9 +2,8 @@ Partial Public Class mw
     Inherits Form
 
     Private Sub NG_HauptlisteDrucken(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
-        ' The names are swapped: x1 holds a vertical position and y1 a horizontal one throughout.
-        Dim x1 As Integer                                                   ' Y-Koordinate linker oberer Eckpunkt
-        Dim y1 As Integer                                                   ' X-Koordinate
+        Dim y1 As Integer                                                   ' Y-Koordinate linker oberer Eckpunkt
+        Dim x1 As Integer                                                   ' X-Koordinate
         Dim x2 As Integer                                                   ' X-Koordinate rechter Rand
         Dim Inhalt_B As Integer                                             ' druckbare Breite
         Dim Inhalt_H As Integer                                             ' druckbare Höhe
@@ -28,15 +27,15 @@ Partial Public Class mw
         ' offsets here are hundredths of an inch.
         e.Graphics.PageUnit = GraphicsUnit.Display                          ' Pageunit auf Pixel setzen
 
-        ' x1/y1 entspricht Top/Left von Margin-Bounds ! (links-oben)
-        x1 = e.MarginBounds.Top
-        y1 = e.MarginBounds.Left
+        ' y1/x1 entspricht Top/Left von Margin-Bounds ! (links-oben)
+        y1 = e.MarginBounds.Top
+        x1 = e.MarginBounds.Left
 
         Inhalt_B = e.MarginBounds.Right - e.MarginBounds.Left               ' Inhalt_B entspricht Width Marginbounds
         Inhalt_H = e.MarginBounds.Bottom - e.MarginBounds.Top               ' Inhalt_H entspricht Heigth von Marginbounds
 
-        x2 = y1 + Inhalt_B                                                  ' y1 ist X-Koordinate links, x2 ist x+w = rechts
-        x3 = CInt(y1 + (Inhalt_B / 2))                                      ' X-Mittelpunkt
+        x2 = x1 + Inhalt_B                                                  ' x1 ist X-Koordinate links, x2 ist x+w = rechts
+        x3 = CInt(x1 + (Inhalt_B / 2))                                      ' X-Mittelpunkt
 
         Dim print = e.PageSettings.Landscape                                ' Ausrichtung merken
         e.PageSettings.Landscape = False                                    ' und auf Hochformat setzen
@@ -66,26 +65,26 @@ Partial Public Class mw
         Loop
 
         ' Kopfbereich hinterlegen
-        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), y1, x1, Inhalt_B, 60)
+        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), x1, y1, Inhalt_B, 60)
         ' Name Schule
         WortBreite = e.Graphics.MeasureString(config.Schule, Fonts_global.FONT_A14B).Width
-        e.Graphics.DrawString(config.Schule, Fonts_global.FONT_A14B, NG_Farben.FuellFarben(farbTheme, 5), CSng(x3 - (WortBreite / 2)), x1 + 2)
+        e.Graphics.DrawString(config.Schule, Fonts_global.FONT_A14B, NG_Farben.FuellFarben(farbTheme, 5), CSng(x3 - (WortBreite / 2)), y1 + 2)
         ' Name Gruppe
-        e.Graphics.DrawString("Gruppe : " & nggr.Klasse, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), y1 + 1, x1 + 25)
+        e.Graphics.DrawString("Gruppe : " & nggr.Klasse, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x1 + 1, y1 + 25)
         ' Name Fach
         WortBreite = e.Graphics.MeasureString("Fach : " & ngfa.Fach, Fonts_global.FONT_A09B).Width
-        e.Graphics.DrawString("Fach : " & ngfa.Fach, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x3 - (WortBreite / 2), x1 + 25)
+        e.Graphics.DrawString("Fach : " & ngfa.Fach, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x3 - (WortBreite / 2), y1 + 25)
         ' Datum
         WortBreite = e.Graphics.MeasureString("Stand : " & nghl.datum, Fonts_global.FONT_A09B).Width
-        e.Graphics.DrawString("Stand : " & nghl.datum, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), y1 - 2 + Inhalt_B - WortBreite, x1 + 25)
+        e.Graphics.DrawString("Stand : " & nghl.datum, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x1 - 2 + Inhalt_B - WortBreite, y1 + 25)
         ' Titel
-        e.Graphics.DrawString(nghl.titel, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), y1 + 1, x1 + 43)
+        e.Graphics.DrawString(nghl.titel, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x1 + 1, y1 + 43)
         ' Schuljahr
-        e.Graphics.DrawString("Schuljahr " & hauptdaten.Schuljahr, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x3 - e.Graphics.MeasureString("Schuljahr " & hauptdaten.Schuljahr, Fonts_global.FONT_A09B).Width / 2, x1 + 43)
+        e.Graphics.DrawString("Schuljahr " & hauptdaten.Schuljahr, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x3 - e.Graphics.MeasureString("Schuljahr " & hauptdaten.Schuljahr, Fonts_global.FONT_A09B).Width / 2, y1 + 43)
         ' Lehrer
         WortBreite = e.Graphics.MeasureString("Lehrer : " & ngfa.Fachlehrer, Fonts_global.FONT_A09B).Width
-        e.Graphics.DrawString("Lehrer : " & ngfa.Fachlehrer, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x2 - WortBreite - 1, x1 + 43)
-        Print_HL_Top(e, x1 + 70)
+        e.Graphics.DrawString("Lehrer : " & ngfa.Fachlehrer, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x2 - WortBreite - 1, y1 + 43)
+        Print_HL_Top(e, y1 + 70)
 
         ' Z E I L E N E I N T R A G E N
         Dim uebergabe, X2Wert, M As Integer
@@ -125,7 +124,7 @@ Partial Public Class mw
                             Exit For
                         Else
                             If i >= LetzteZeile Then
-                                Print_HL_Schueler(e, x1 + 100 + ischueler * 50, liste(i), ischueler + 1 + spaltenposition)
+                                Print_HL_Schueler(e, y1 + 100 + ischueler * 50, liste(i), ischueler + 1 + spaltenposition)
                             End If
                             ischueler = ischueler + 1
                         End If
@@ -194,8 +193,8 @@ Partial Public Class mw
                         If spaltenposition >= LetzteZeile Then
                             ' The band is 49 high in a 50 row, leaving a one-unit gap before the
                             ' next row.
-                            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 6), y1, x1 + 101 + ((ischueler + Sondz) * 50), Inhalt_B, 49)
-                            e.Graphics.DrawString(Klasse(x), Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), y1 + 20, x1 + 115 + ((ischueler + Sondz) * 50))
+                            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 6), x1, y1 + 101 + ((ischueler + Sondz) * 50), Inhalt_B, 49)
+                            e.Graphics.DrawString(Klasse(x), Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), x1 + 20, y1 + 115 + ((ischueler + Sondz) * 50))
                             Sondz = Sondz + 1
                         End If
 
@@ -205,7 +204,7 @@ Partial Public Class mw
 
                                     If Inhalt_H - 100 - (50 * (ischueler + Sondz)) < 50 Then Exit For
                                     If spaltenposition >= LetzteZeile Then
-                                        Print_HL_Schueler(e, x1 + 100 + ((ischueler + Sondz) * 50), liste(i), ischueler + 1 + LetzteZeile)
+                                        Print_HL_Schueler(e, y1 + 100 + ((ischueler + Sondz) * 50), liste(i), ischueler + 1 + LetzteZeile)
                                         ischueler = ischueler + 1
                                     End If
 
@@ -221,63 +220,63 @@ Partial Public Class mw
 
         ' falls der ganze Seiteninhalt oberhalb von (y1+100) entfällt
         If ischueler + Sondz = 0 Then
-            e.Graphics.FillRectangle(Brushes.White, y1 - 1, x1 + 69, Inhalt_B + 2, 32)
-            x1 = x1 - 30
+            e.Graphics.FillRectangle(Brushes.White, x1 - 1, y1 + 69, Inhalt_B + 2, 32)
+            y1 = y1 - 30
         End If
 
         ' G R A F I K E N____________________________________________________________________________________________________________________
 
         If Inhalt_H - 100 - 50 * (ischueler + Sondz) >= (50 * 4 + 30) Then       ' Fläche groß genug?
 
-            X2Wert = y1
+            X2Wert = x1
             ' The table is 480 wide: 80 for the label, 16 × 20 for points 15 to 0, and 40 each for
             ' the two averages. Example: Inhalt_B 650 gives a left offset of 85.
-            y1 = CInt(y1 + (Inhalt_B - 480) / 2)                                 ' Tabelle NOTENDATEN mittig
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 1), y1, x1 + 110 + (50 * (ischueler + Sondz)), 480, 15)      ' große Balken
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1, x1 + 110 + (50 * (ischueler + Sondz)), 80, 15)
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 0), y1, x1 + 125 + (50 * (ischueler + Sondz)), 480, 15)
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1, x1 + 125 + (50 * (ischueler + Sondz)), 80, 15)
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 1), y1, x1 + 140 + (50 * (ischueler + Sondz)), 480, 15)
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1, x1 + 140 + (50 * (ischueler + Sondz)), 80, 15)
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 0), y1, x1 + 155 + (50 * (ischueler + Sondz)), 480, 15)
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1, x1 + 155 + (50 * (ischueler + Sondz)), 80, 15)
-            e.Graphics.DrawString("Punkte", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), y1 + 2, x1 + 111 + (50 * (ischueler + Sondz)))
-            e.Graphics.DrawString("1. Halbjahr", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), y1 + 2, x1 + 126 + (50 * (ischueler + Sondz)))
-            e.Graphics.DrawString("2. Halbjahr", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), y1 + 2, x1 + 141 + (50 * (ischueler + Sondz)))
-            e.Graphics.DrawString("Schuljahr", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), y1 + 2, x1 + 156 + (50 * (ischueler + Sondz)))
+            x1 = CInt(x1 + (Inhalt_B - 480) / 2)                                 ' Tabelle NOTENDATEN mittig
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 1), x1, y1 + 110 + (50 * (ischueler + Sondz)), 480, 15)      ' große Balken
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1, y1 + 110 + (50 * (ischueler + Sondz)), 80, 15)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 0), x1, y1 + 125 + (50 * (ischueler + Sondz)), 480, 15)
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1, y1 + 125 + (50 * (ischueler + Sondz)), 80, 15)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 1), x1, y1 + 140 + (50 * (ischueler + Sondz)), 480, 15)
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1, y1 + 140 + (50 * (ischueler + Sondz)), 80, 15)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 0), x1, y1 + 155 + (50 * (ischueler + Sondz)), 480, 15)
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1, y1 + 155 + (50 * (ischueler + Sondz)), 80, 15)
+            e.Graphics.DrawString("Punkte", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), x1 + 2, y1 + 111 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawString("1. Halbjahr", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), x1 + 2, y1 + 126 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawString("2. Halbjahr", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), x1 + 2, y1 + 141 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawString("Schuljahr", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), x1 + 2, y1 + 156 + (50 * (ischueler + Sondz)))
 
             ' i1 = 0 is the 15-point column, so the columns run from high to low points.
             For i1 = 0 To 15
-                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 80 + (i1 * 20), x1 + 110 + (50 * (ischueler + Sondz)), 20, 15)
-                e.Graphics.DrawString(CStr(15 - i1), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 90 + (i1 * 20)) - e.Graphics.MeasureString(CStr(15 - i1), Fonts_global.FONT_A08N).Width / 2, x1 + 111 + (50 * (ischueler + Sondz)))
-                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 80 + (i1 * 20), x1 + 125 + (50 * (ischueler + Sondz)), 20, 15)
-                e.Graphics.DrawString(nghl.AnzahlPunkteStr(15 - i1, 0), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 90 + (i1 * 20)) - e.Graphics.MeasureString(nghl.AnzahlPunkteStr(15 - i1, 0), Fonts_global.FONT_A08N).Width / 2, x1 + 126 + (50 * (ischueler + Sondz)))
-                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 80 + (i1 * 20), x1 + 140 + (50 * (ischueler + Sondz)), 20, 15)
-                e.Graphics.DrawString(nghl.AnzahlPunkteStr(15 - i1, 1), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 90 + (i1 * 20)) - e.Graphics.MeasureString(nghl.AnzahlPunkteStr(15 - i1, 1), Fonts_global.FONT_A08N).Width / 2, x1 + 141 + (50 * (ischueler + Sondz)))
-                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 80 + (i1 * 20), x1 + 155 + (50 * (ischueler + Sondz)), 20, 15)
-                e.Graphics.DrawString(nghl.AnzahlPunkteStr(15 - i1, 2), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 90 + (i1 * 20)) - e.Graphics.MeasureString(nghl.AnzahlPunkteStr(15 - i1, 2), Fonts_global.FONT_A08N).Width / 2, x1 + 156 + (50 * (ischueler + Sondz)))
+                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 80 + (i1 * 20), y1 + 110 + (50 * (ischueler + Sondz)), 20, 15)
+                e.Graphics.DrawString(CStr(15 - i1), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 90 + (i1 * 20)) - e.Graphics.MeasureString(CStr(15 - i1), Fonts_global.FONT_A08N).Width / 2, y1 + 111 + (50 * (ischueler + Sondz)))
+                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 80 + (i1 * 20), y1 + 125 + (50 * (ischueler + Sondz)), 20, 15)
+                e.Graphics.DrawString(nghl.AnzahlPunkteStr(15 - i1, 0), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 90 + (i1 * 20)) - e.Graphics.MeasureString(nghl.AnzahlPunkteStr(15 - i1, 0), Fonts_global.FONT_A08N).Width / 2, y1 + 126 + (50 * (ischueler + Sondz)))
+                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 80 + (i1 * 20), y1 + 140 + (50 * (ischueler + Sondz)), 20, 15)
+                e.Graphics.DrawString(nghl.AnzahlPunkteStr(15 - i1, 1), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 90 + (i1 * 20)) - e.Graphics.MeasureString(nghl.AnzahlPunkteStr(15 - i1, 1), Fonts_global.FONT_A08N).Width / 2, y1 + 141 + (50 * (ischueler + Sondz)))
+                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 80 + (i1 * 20), y1 + 155 + (50 * (ischueler + Sondz)), 20, 15)
+                e.Graphics.DrawString(nghl.AnzahlPunkteStr(15 - i1, 2), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 90 + (i1 * 20)) - e.Graphics.MeasureString(nghl.AnzahlPunkteStr(15 - i1, 2), Fonts_global.FONT_A08N).Width / 2, y1 + 156 + (50 * (ischueler + Sondz)))
 
             Next
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 400, x1 + 110 + (50 * (ischueler + Sondz)), 40, 15)
-            e.Graphics.DrawString("F", Fonts_global.FONT_Sy08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 420) - e.Graphics.MeasureString("F", Fonts_global.FONT_Sy08N).Width / 2, x1 + 110 + (50 * (ischueler + Sondz)))      ' F
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 400, x1 + 125 + (50 * (ischueler + Sondz)), 40, 15)
-            e.Graphics.DrawString(nghl.NotenSchnittStr(0), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 420) - e.Graphics.MeasureString(nghl.NotenSchnittStr(0), Fonts_global.FONT_A08N).Width / 2, x1 + 126 + (50 * (ischueler + Sondz)))
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 400, x1 + 140 + (50 * (ischueler + Sondz)), 40, 15)
-            e.Graphics.DrawString(nghl.NotenSchnittStr(1), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 420) - e.Graphics.MeasureString(nghl.NotenSchnittStr(1), Fonts_global.FONT_A08N).Width / 2, x1 + 141 + (50 * (ischueler + Sondz)))
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 400, x1 + 155 + (50 * (ischueler + Sondz)), 40, 15)
-            e.Graphics.DrawString(nghl.NotenSchnittStr(2), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 420) - e.Graphics.MeasureString(nghl.NotenSchnittStr(2), Fonts_global.FONT_A08N).Width / 2, x1 + 156 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 400, y1 + 110 + (50 * (ischueler + Sondz)), 40, 15)
+            e.Graphics.DrawString("F", Fonts_global.FONT_Sy08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 420) - e.Graphics.MeasureString("F", Fonts_global.FONT_Sy08N).Width / 2, y1 + 110 + (50 * (ischueler + Sondz)))      ' F
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 400, y1 + 125 + (50 * (ischueler + Sondz)), 40, 15)
+            e.Graphics.DrawString(nghl.NotenSchnittStr(0), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 420) - e.Graphics.MeasureString(nghl.NotenSchnittStr(0), Fonts_global.FONT_A08N).Width / 2, y1 + 126 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 400, y1 + 140 + (50 * (ischueler + Sondz)), 40, 15)
+            e.Graphics.DrawString(nghl.NotenSchnittStr(1), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 420) - e.Graphics.MeasureString(nghl.NotenSchnittStr(1), Fonts_global.FONT_A08N).Width / 2, y1 + 141 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 400, y1 + 155 + (50 * (ischueler + Sondz)), 40, 15)
+            e.Graphics.DrawString(nghl.NotenSchnittStr(2), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 420) - e.Graphics.MeasureString(nghl.NotenSchnittStr(2), Fonts_global.FONT_A08N).Width / 2, y1 + 156 + (50 * (ischueler + Sondz)))
 
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 440, x1 + 110 + (50 * (ischueler + Sondz)), 40, 15)
-            e.Graphics.DrawString("F", Fonts_global.FONT_Sy08N, NG_Farben.FuellFarben(farbTheme, 5), y1 + 450, x1 + 110 + (50 * (ischueler + Sondz)))      ' F
-            e.Graphics.DrawString("Pu", Fonts_global.FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), y1 + 458, x1 + 116 + (50 * (ischueler + Sondz)))
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 440, x1 + 125 + (50 * (ischueler + Sondz)), 40, 15)
-            e.Graphics.DrawString(nghl.PunkteSchnittStr(0), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 460) - e.Graphics.MeasureString(nghl.PunkteSchnittStr(0), Fonts_global.FONT_A08N).Width / 2, x1 + 126 + (50 * (ischueler + Sondz)))
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 440, x1 + 140 + (50 * (ischueler + Sondz)), 40, 15)
-            e.Graphics.DrawString(nghl.PunkteSchnittStr(1), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 460) - e.Graphics.MeasureString(nghl.PunkteSchnittStr(1), Fonts_global.FONT_A08N).Width / 2, x1 + 141 + (50 * (ischueler + Sondz)))
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), y1 + 440, x1 + 155 + (50 * (ischueler + Sondz)), 40, 15)
-            e.Graphics.DrawString(nghl.PunkteSchnittStr(2), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (y1 + 460) - e.Graphics.MeasureString(nghl.PunkteSchnittStr(2), Fonts_global.FONT_A08N).Width / 2, x1 + 156 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 440, y1 + 110 + (50 * (ischueler + Sondz)), 40, 15)
+            e.Graphics.DrawString("F", Fonts_global.FONT_Sy08N, NG_Farben.FuellFarben(farbTheme, 5), x1 + 450, y1 + 110 + (50 * (ischueler + Sondz)))      ' F
+            e.Graphics.DrawString("Pu", Fonts_global.FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), x1 + 458, y1 + 116 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 440, y1 + 125 + (50 * (ischueler + Sondz)), 40, 15)
+            e.Graphics.DrawString(nghl.PunkteSchnittStr(0), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 460) - e.Graphics.MeasureString(nghl.PunkteSchnittStr(0), Fonts_global.FONT_A08N).Width / 2, y1 + 126 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 440, y1 + 140 + (50 * (ischueler + Sondz)), 40, 15)
+            e.Graphics.DrawString(nghl.PunkteSchnittStr(1), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 460) - e.Graphics.MeasureString(nghl.PunkteSchnittStr(1), Fonts_global.FONT_A08N).Width / 2, y1 + 141 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 440, y1 + 155 + (50 * (ischueler + Sondz)), 40, 15)
+            e.Graphics.DrawString(nghl.PunkteSchnittStr(2), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 460) - e.Graphics.MeasureString(nghl.PunkteSchnittStr(2), Fonts_global.FONT_A08N).Width / 2, y1 + 156 + (50 * (ischueler + Sondz)))
 
-            y1 = X2Wert
+            x1 = X2Wert
 
             ' get Punkteverteilung für Notengraph
             For x = 2 To 0 Step -1
@@ -304,9 +303,9 @@ Partial Public Class mw
                 Next
             End If
 
-            e.Graphics.DrawString("1. Halbjahr", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), y1 + 10, x1 + 172 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawString("1. Halbjahr", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), x1 + 10, y1 + 172 + (50 * (ischueler + Sondz)))
 
-            Call Print_Graph(e, EinheitlichesMaximum, y1, x1 + 185 + (50 * (ischueler + Sondz)), PunkteProQuartal)
+            Call Print_Graph(e, EinheitlichesMaximum, x1, y1 + 185 + (50 * (ischueler + Sondz)), PunkteProQuartal)
 
 
             For i1 = 0 To 15
@@ -320,9 +319,9 @@ Partial Public Class mw
                 Next
             End If
 
-            e.Graphics.DrawString("2. Halbjahr", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), y1 + 240, x1 + 172 + (50 * (ischueler + Sondz)))
+            e.Graphics.DrawString("2. Halbjahr", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), x1 + 240, y1 + 172 + (50 * (ischueler + Sondz)))
 
-            Call Print_Graph(e, EinheitlichesMaximum, y1 + 230, x1 + 185 + (50 * (ischueler + Sondz)), PunkteProQuartal)
+            Call Print_Graph(e, EinheitlichesMaximum, x1 + 230, y1 + 185 + (50 * (ischueler + Sondz)), PunkteProQuartal)
 
 
             For i1 = 0 To 15
@@ -336,8 +335,8 @@ Partial Public Class mw
                 Next
             End If
 
-            e.Graphics.DrawString("Jahresergebnis", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), y1 + 470, x1 + 172 + (50 * (ischueler + Sondz)))
-            Call Print_Graph(e, EinheitlichesMaximum, y1 + 460, x1 + 185 + (50 * (ischueler + Sondz)), PunkteProQuartal)
+            e.Graphics.DrawString("Jahresergebnis", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), x1 + 470, y1 + 172 + (50 * (ischueler + Sondz)))
+            Call Print_Graph(e, EinheitlichesMaximum, x1 + 460, y1 + 185 + (50 * (ischueler + Sondz)), PunkteProQuartal)
 
             nochmalProblem = True
 
