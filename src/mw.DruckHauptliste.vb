@@ -9,7 +9,7 @@ Partial Public Class mw
         Dim Inhalt_H As Integer                                             ' druckbare Höhe
         Dim x3 As Integer                                                   ' X-Mittelpunkt
         Dim WortBreite As Integer                                           ' ACHTUNG !
-        Dim istschueler As Boolean                                          ' Klasse noch nicht in der Liste
+        Dim neueKlasse As Boolean                                           ' Klasse noch nicht in der Liste
         Dim i As Integer                                                    ' Z zur Zeilensteuerung
         Dim PunkteProQuartal(15) As Integer                                 ' Punkteverteilung im Quartal
         Dim MaxProQuartal(3) As Integer                                     ' max. Punkteverteilung im Halbjahr
@@ -21,7 +21,7 @@ Partial Public Class mw
         Dim Klasse(40) As String
         Dim Puffer As String
         Dim Bedingung As Boolean
-        Dim spaltenposition As Integer
+        Dim zeilenposition As Integer
 
         ' On a printer, Display means 1/100 inch, the same unit as MarginBounds, so all fixed
         ' offsets here are hundredths of an inch.
@@ -37,10 +37,10 @@ Partial Public Class mw
         x2 = x1 + Inhalt_B                                                  ' x1 ist X-Koordinate links, x2 ist x+w = rechts
         x3 = CInt(x1 + (Inhalt_B / 2))                                      ' X-Mittelpunkt
 
-        Dim print = e.PageSettings.Landscape                                ' Ausrichtung merken
+        Dim querformat = e.PageSettings.Landscape                           ' Ausrichtung merken
         e.PageSettings.Landscape = False                                    ' und auf Hochformat setzen
         Dim nochmal = True                                                  ' Flag, das für mehrmaliges Drüberlaufen sorgt
-        Dim nochmalProblem As Boolean = False                               ' Grafik gedruckt = letzte Seite
+        Dim letzteSeite As Boolean = False                                  ' Grafik gedruckt = letzte Seite
         Dim Seitenzahl As Integer = 1                                       ' Seitenzahl-Zähler
         ' Recomputed on every page. Seitenzahl is only the total shown in "Seite X von Y"; which
         ' page is printing comes from dieSeite.
@@ -118,18 +118,18 @@ Partial Public Class mw
                 For i = 0 To nghl.AnzSchueler - 1
                     ' i counts hidden students too, so LetzteZeile from the previous page is an
                     ' index into liste, not a count of printed rows. The row numbers go on from
-                    ' spaltenposition, the listed students before it.
+                    ' zeilenposition, the listed students before it.
                     If (nghl.top.top.istschueler(liste(i)) Or nghl.anzeigenAlle = True) AndAlso i >= LetzteZeile Then
                         If Inhalt_H - 100 - (50 * ischueler) < 50 Then
                             Exit For
                         Else
                             If i >= LetzteZeile Then
-                                Print_HL_Schueler(e, y1 + 100 + ischueler * 50, liste(i), ischueler + 1 + spaltenposition)
+                                Print_HL_Schueler(e, y1 + 100 + ischueler * 50, liste(i), ischueler + 1 + zeilenposition)
                             End If
                             ischueler = ischueler + 1
                         End If
                     ElseIf nghl.top.top.istschueler(liste(i)) Or nghl.anzeigenAlle = True Then
-                        spaltenposition = spaltenposition + 1
+                        zeilenposition = zeilenposition + 1
                     End If
 
                 Next
@@ -137,20 +137,20 @@ Partial Public Class mw
             Case 1
                 anzKlasse = 0
                 Sondz = 0
-                spaltenposition = 0
+                zeilenposition = 0
 
                 For i = 0 To nghl.AnzSchueler - 1
-                    istschueler = True
+                    neueKlasse = True
                     For x = 0 To anzKlasse - 1
                         ' Klasse has 41 slots, so at most 41 distinct classes are allowed.
                         If Klasse(x) = hauptdaten.SchuelerVonId(liste(i)).Klasse Then
-                            istschueler = False
+                            neueKlasse = False
                             Exit For
                         End If
                     Next
 
 
-                    If istschueler = True Then
+                    If neueKlasse = True Then
                         Klasse(anzKlasse) = hauptdaten.SchuelerVonId(liste(i)).Klasse
                         anzKlasse = anzKlasse + 1
                     End If
@@ -190,7 +190,7 @@ Partial Public Class mw
                         ' The class header is drawn only if the class's first visible student has
                         ' not been printed yet, so a class continued from the previous page gets
                         ' no second header.
-                        If spaltenposition >= LetzteZeile Then
+                        If zeilenposition >= LetzteZeile Then
                             ' The band is 49 high in a 50 row, leaving a one-unit gap before the
                             ' next row.
                             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 6), x1, y1 + 101 + ((ischueler + Sondz) * 50), Inhalt_B, 49)
@@ -203,12 +203,12 @@ Partial Public Class mw
                                 If nghl.top.top.istschueler(liste(i)) Or nghl.anzeigenAlle Then
 
                                     If Inhalt_H - 100 - (50 * (ischueler + Sondz)) < 50 Then Exit For
-                                    If spaltenposition >= LetzteZeile Then
+                                    If zeilenposition >= LetzteZeile Then
                                         Print_HL_Schueler(e, y1 + 100 + ((ischueler + Sondz) * 50), liste(i), ischueler + 1 + LetzteZeile)
                                         ischueler = ischueler + 1
                                     End If
 
-                                    spaltenposition = spaltenposition + 1
+                                    zeilenposition = zeilenposition + 1
                                 End If
                             End If
                         Next
@@ -338,7 +338,7 @@ Partial Public Class mw
             e.Graphics.DrawString("Jahresergebnis", Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), x1 + 470, y1 + 172 + (50 * (ischueler + Sondz)))
             Call Print_Graph(e, EinheitlichesMaximum, x1 + 460, y1 + 185 + (50 * (ischueler + Sondz)), PunkteProQuartal)
 
-            nochmalProblem = True
+            letzteSeite = True
 
         End If
         ' G R A F I K E N____________________________________________________________________________________________________________________
@@ -350,10 +350,10 @@ Partial Public Class mw
 
         e.Graphics.DrawString("Seite " & dieSeite & " von " & Seitenzahl, Fonts_global.FONT_A10B, Brushes.Black, x3 - e.Graphics.MeasureString("Seite " & dieSeite & " von " & Seitenzahl, Fonts_global.FONT_A10B).Width / 2, e.PageBounds.Height - 45)
 
-        e.PageSettings.Landscape = print                                    ' ausgeschaltete Ausrichtung zurück in Objekt kippen
+        e.PageSettings.Landscape = querformat                               ' ausgeschaltete Ausrichtung zurück in Objekt kippen
         ' After the last page the shared state is reset so the next print job starts at page 1 and
         ' row 0.
-        If nochmalProblem = True Then                                       ' Druck beenden, falls letzte Seite gedruckt
+        If letzteSeite = True Then                                          ' Druck beenden, falls letzte Seite gedruckt
             e.HasMorePages = False
             DurchgangEins = True
             LetzteZeile = 0
@@ -366,7 +366,7 @@ Partial Public Class mw
             If nghl.Sortierung = 0 Then
                 LetzteZeile = i
             Else
-                LetzteZeile = spaltenposition
+                LetzteZeile = zeilenposition
             End If
 
             dieSeite += 1
