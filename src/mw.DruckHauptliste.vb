@@ -35,7 +35,7 @@ Partial Public Class mw
         Inhalt_H = e.MarginBounds.Bottom - e.MarginBounds.Top               ' Inhalt_H entspricht Heigth von Marginbounds
 
         x2 = x1 + Inhalt_B                                                  ' x1 ist X-Koordinate links, x2 ist x+w = rechts
-        x3 = CInt(x1 + (Inhalt_B / 2))                                      ' X-Mittelpunkt
+        x3 = x1 + (Inhalt_B / 2)                                            ' X-Mittelpunkt
 
         Dim querformat = e.PageSettings.Landscape                           ' Ausrichtung merken
         e.PageSettings.Landscape = False                                    ' und auf Hochformat setzen
@@ -68,7 +68,7 @@ Partial Public Class mw
         e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), x1, y1, Inhalt_B, 60)
         ' Name Schule
         WortBreite = e.Graphics.MeasureString(config.Schule, Fonts_global.FONT_A14B).Width
-        e.Graphics.DrawString(config.Schule, Fonts_global.FONT_A14B, NG_Farben.FuellFarben(farbTheme, 5), CSng(x3 - (WortBreite / 2)), y1 + 2)
+        e.Graphics.DrawString(config.Schule, Fonts_global.FONT_A14B, NG_Farben.FuellFarben(farbTheme, 5), x3 - (WortBreite / 2), y1 + 2)
         ' Name Gruppe
         e.Graphics.DrawString("Gruppe : " & nggr.Klasse, Fonts_global.FONT_A09B, NG_Farben.FuellFarben(farbTheme, 5), x1 + 1, y1 + 25)
         ' Name Fach
@@ -231,7 +231,7 @@ Partial Public Class mw
             X2Wert = x1
             ' The table is 480 wide: 80 for the label, 16 × 20 for points 15 to 0, and 40 each for
             ' the two averages. Example: Inhalt_B 650 gives a left offset of 85.
-            x1 = CInt(x1 + (Inhalt_B - 480) / 2)                                 ' Tabelle NOTENDATEN mittig
+            x1 = x1 + (Inhalt_B - 480) / 2                                       ' Tabelle NOTENDATEN mittig
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 1), x1, y1 + 110 + (50 * (ischueler + Sondz)), 480, 15)      ' große Balken
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1, y1 + 110 + (50 * (ischueler + Sondz)), 80, 15)
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 0), x1, y1 + 125 + (50 * (ischueler + Sondz)), 480, 15)
