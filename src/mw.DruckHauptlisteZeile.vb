@@ -4,24 +4,24 @@ Partial Public Class mw
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Prints one class overview row, 50 units high, with its top at y for student SID. num is the
+    ''' Prints one class overview row, 50 units high, with its top at y for student SID. nr is the
     ''' running row number and drives the alternating shading.
     ''' </summary>
-    Private Sub Print_HL_Schueler(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal y As Integer, ByVal SID As Integer, ByVal num As Integer)
-        Dim recmarginx, recmarginy, recmarginwidth, recmarginheight, recmarginmidx As Integer
+    Private Sub Print_HL_Schueler(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal y As Integer, ByVal SID As Integer, ByVal nr As Integer)
+        Dim recmarginx, recmarginy, recmarginwidth, recmarginheight, recmarginright As Integer
         recmarginx = e.MarginBounds.Left
         recmarginwidth = e.MarginBounds.Right - e.MarginBounds.Left
         recmarginy = e.MarginBounds.Top
         recmarginheight = e.MarginBounds.Bottom - e.MarginBounds.Top
-        recmarginmidx = recmarginx + recmarginwidth
-        Dim recmarginmidy As Integer = recmarginx + recmarginwidth / 2
+        recmarginright = recmarginx + recmarginwidth
+        Dim recmarginmidx As Integer = recmarginx + recmarginwidth / 2
 
-        ' (num + 1) Mod 2 is 0 for odd and 1 for even rows. Headers therefore alternate between
+        ' (nr + 1) Mod 2 is 0 for odd and 1 for even rows. Headers therefore alternate between
         ' fill colors 2 and 3, and cell backgrounds between 0 and 1.
-        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx, y, 200, 50)
+        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx, y, 200, 50)
         e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx, y, 200, 50)
         ' The row number is centred on recmarginx + 10, in the 22 units before the name starts.
-        e.Graphics.DrawString(CStr(num), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 10) - e.Graphics.MeasureString(CStr(num), FONT_A10B).Width / 2, y + 8)
+        e.Graphics.DrawString(CStr(nr), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 10) - e.Graphics.MeasureString(CStr(nr), FONT_A10B).Width / 2, y + 8)
         If hauptdaten.SchuelerIdgueltig(SID) Then
             ' istschueler decides between bold and italic for the name. An invalid SID prints a
             ' placeholder, but the mark cells below are still filled using that SID.
@@ -49,10 +49,10 @@ Partial Public Class mw
             ' 1, or 3 and 4. Otherwise one centred box shows slot 0 or 3. Slots 2 and 5 are never
             ' printed here.
             If nghl.top.Schulaufgabenzahl > 2 Then
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (num + 1) Mod 2), recmarginx + 205, y + 3, 20, 20)
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (num + 1) Mod 2), recmarginx + 205, y + 27, 20, 20)
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (num + 1) Mod 2), recmarginx + 450, y + 3, 20, 20)
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (num + 1) Mod 2), recmarginx + 450, y + 27, 20, 20)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (nr + 1) Mod 2), recmarginx + 205, y + 3, 20, 20)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (nr + 1) Mod 2), recmarginx + 205, y + 27, 20, 20)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (nr + 1) Mod 2), recmarginx + 450, y + 3, 20, 20)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (nr + 1) Mod 2), recmarginx + 450, y + 27, 20, 20)
 
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 205, y + 3, 20, 20)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 205, y + 27, 20, 20)
@@ -68,8 +68,8 @@ Partial Public Class mw
 
             Else
 
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (num + 1) Mod 2), recmarginx + 205, y + 15, 20, 20)
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (num + 1) Mod 2), recmarginx + 450, y + 15, 20, 20)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (nr + 1) Mod 2), recmarginx + 205, y + 15, 20, 20)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (nr + 1) Mod 2), recmarginx + 450, y + 15, 20, 20)
 
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 205, y + 15, 20, 20)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 450, y + 15, 20, 20)
@@ -78,10 +78,10 @@ Partial Public Class mw
             End If
         End If
 
-        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 230, y, 140, 30) 'kastenüberschriften zur notenvergabe
-        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 475, y, 140, 30)
-        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (num + 1) Mod 2), recmarginx + 230, y + 30, 140, 20)  'kastenunterlegung hgliniothema zur notenvergabe
-        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (num + 1) Mod 2), recmarginx + 475, y + 30, 140, 20)
+        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx + 230, y, 140, 30) 'kastenüberschriften zur notenvergabe
+        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx + 475, y, 140, 30)
+        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (nr + 1) Mod 2), recmarginx + 230, y + 30, 140, 20)   'kastenunterlegung hgliniothema zur notenvergabe
+        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, (nr + 1) Mod 2), recmarginx + 475, y + 30, 140, 20)
 
         ' Seven 20-wide mark columns per half-year fill the 140-wide area from 230 to 370. The
         ' second half-year runs in the same loop with indices shifted by 7, giving 7 to 13.
@@ -111,17 +111,17 @@ Partial Public Class mw
         ' half-year average on top and the result below. Otherwise only one 30 by 30 result box is
         ' drawn, and the result string is fetched with True instead of False.
         If nghl.printkomma Then
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 370, y + 30, 30, 20)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx + 370, y + 30, 30, 20)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 370, y + 30, 30, 20)
             e.Graphics.DrawString(nghl.SchnittSonstStr(SID, 0), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 385) - e.Graphics.MeasureString(nghl.SchnittSonstStr(SID, 0), FONT_A06N).Width / 2, y + 34)
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 615, y + 30, 30, 20)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx + 615, y + 30, 30, 20)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 615, y + 30, 30, 20)
             e.Graphics.DrawString(nghl.SchnittSonstStr(SID, 1), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 630) - e.Graphics.MeasureString(nghl.SchnittSonstStr(SID, 1), FONT_A06N).Width / 2, y + 34)
 
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 400, y, 30, 50)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx + 400, y, 30, 50)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 400, y, 30, 50)
             e.Graphics.DrawString(nghl.SchnittHalbjahrStr(SID, 0), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.SchnittHalbjahrStr(SID, 0), FONT_A06N).Width / 2, y + 4)
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 645, y, 30, 50)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx + 645, y, 30, 50)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 645, y, 30, 50)
             e.Graphics.DrawString(nghl.SchnittHalbjahrStr(SID, 1), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.SchnittHalbjahrStr(SID, 1), FONT_A06N).Width / 2, y + 4)
 
@@ -139,8 +139,8 @@ Partial Public Class mw
             End If
 
         Else
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 400, y + 10, 30, 30)
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginx + 645, y + 10, 30, 30)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx + 400, y + 10, 30, 30)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginx + 645, y + 10, 30, 30)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 400, y + 10, 30, 30)
 
             If nghl.HalbjahresErgebnis(SID, 0) >= 0 And nghl.HalbjahresErgebnis(SID, 0) < 4 Then
@@ -158,16 +158,16 @@ Partial Public Class mw
 
         End If
 
-        ' recmarginmidx is the right margin edge, so this 20-wide year box sits flush right. The
+        ' recmarginright is the right margin edge, so this 20-wide year box sits flush right. The
         ' second half-year ends at recmarginx + 675, so the margin must be at least 695 wide or
         ' the boxes overlap.
-        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (num + 1) Mod 2), recmarginmidx - 20, y + 10, 20, 30)
-        e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginmidx - 20, y + 10, 20, 30)
+        e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 2 + (nr + 1) Mod 2), recmarginright - 20, y + 10, 20, 30)
+        e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginright - 20, y + 10, 20, 30)
         ' The final year grade uses the same 0 to 3 failing rule as the half-year results.
         If nghl.JahresErgebnis(SID) >= 0 And nghl.JahresErgebnis(SID) < 4 Then
-            e.Graphics.DrawString(nghl.JahresErgebnisStr(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginmidx - 10) - e.Graphics.MeasureString(nghl.JahresErgebnisStr(SID), FONT_A10B).Width / 2, y + 17)
+            e.Graphics.DrawString(nghl.JahresErgebnisStr(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginright - 10) - e.Graphics.MeasureString(nghl.JahresErgebnisStr(SID), FONT_A10B).Width / 2, y + 17)
         Else
-            e.Graphics.DrawString(nghl.JahresErgebnisStr(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginmidx - 10) - e.Graphics.MeasureString(nghl.JahresErgebnisStr(SID), FONT_A10B).Width / 2, y + 17)
+            e.Graphics.DrawString(nghl.JahresErgebnisStr(SID), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginright - 10) - e.Graphics.MeasureString(nghl.JahresErgebnisStr(SID), FONT_A10B).Width / 2, y + 17)
         End If
     End Sub
 
