@@ -91,8 +91,8 @@ Partial Public Class mw
 
             ' Text is centred by subtracting half its measured width from the column middle. For
             ' example, column 0 spans 230 to 250, so its centre is recmarginx + 240.
-            e.Graphics.DrawString(nghl.mnd(nghl.SchuelerIndex(SID), CInt(cnt)), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.mnd(nghl.SchuelerIndex(SID), CInt(cnt)), FONT_A06N).Width / 2, y + 2)
-            e.Graphics.DrawString(nghl.meg(nghl.SchuelerIndex(SID), CInt(cnt), False), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.meg(nghl.SchuelerIndex(SID), CInt(cnt), False), FONT_A06N).Width / 2, y + 17)
+            e.Graphics.DrawString(nghl.mnd(nghl.SchuelerIndex(SID), cnt), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.mnd(nghl.SchuelerIndex(SID), cnt), FONT_A06N).Width / 2, y + 2)
+            e.Graphics.DrawString(nghl.meg(nghl.SchuelerIndex(SID), cnt, False), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.meg(nghl.SchuelerIndex(SID), cnt, False), FONT_A06N).Width / 2, y + 17)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 230 + 20 * cnt, y + 30, 20, 20)
             e.Graphics.DrawString(nghl.MnStr(nghl.SchuelerIndex(SID), cnt, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 240 + cnt * 20) - e.Graphics.MeasureString(nghl.MnStr(nghl.SchuelerIndex(SID), cnt, False), FONT_A08N).Width / 2, y + 33)
 
@@ -100,8 +100,8 @@ Partial Public Class mw
             ' becomes 615 and 400 becomes 645.
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 475 + 20 * cnt, y, 20, 15) 'kasten zu den versch. notenquartalen in überschrift
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 475 + 20 * cnt, y + 15, 20, 15)
-            e.Graphics.DrawString(nghl.mnd(nghl.SchuelerIndex(SID), CInt(cnt + 7)), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.mnd(nghl.SchuelerIndex(SID), CInt(cnt + 7)), FONT_A06N).Width / 2, y + 2)
-            e.Graphics.DrawString(nghl.meg(nghl.SchuelerIndex(SID), CInt(cnt + 7), False), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.meg(nghl.SchuelerIndex(SID), CInt(cnt + 7), False), FONT_A06N).Width / 2, y + 17)
+            e.Graphics.DrawString(nghl.mnd(nghl.SchuelerIndex(SID), cnt + 7), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.mnd(nghl.SchuelerIndex(SID), cnt + 7), FONT_A06N).Width / 2, y + 2)
+            e.Graphics.DrawString(nghl.meg(nghl.SchuelerIndex(SID), cnt + 7, False), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.meg(nghl.SchuelerIndex(SID), cnt + 7, False), FONT_A06N).Width / 2, y + 17)
 
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 475 + 20 * cnt, y + 30, 20, 20)
             e.Graphics.DrawString(nghl.MnStr(nghl.SchuelerIndex(SID), cnt + 7, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 485 + cnt * 20) - e.Graphics.MeasureString(nghl.MnStr(nghl.SchuelerIndex(SID), cnt + 7, False), FONT_A08N).Width / 2, y + 33)
