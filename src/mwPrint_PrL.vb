@@ -2,7 +2,7 @@ Imports System.Drawing.Printing
 Partial Public Class mw
     Inherits Form
 
-    Private Sub Print_PrL_Schueler(e As PrintPageEventArgs, y As Integer, SID As Integer, num As Integer) 'Gibt die Zeile eines Schülers in der Druckvorschau aus
+    Private Sub Print_PrL_Schueler(e As PrintPageEventArgs, y As Integer, SID As Integer, nr As Integer) 'Gibt die Zeile eines Schülers in der Druckvorschau aus
         Dim m As Rectangle = e.MarginBounds 'Gibt die Druckbereichsgrenzen als Rechteck an
         Dim left As Integer = m.Left 'Übernimmt die linke Druckbereichsgrenze
         Dim Width As Integer = m.Right - m.Left 'Gibt die Breite des Bereichs an
@@ -11,11 +11,11 @@ Partial Public Class mw
         ' Width / 2 is a floating division, and the assignment to Integer rounds the result.
         Dim center As Integer = left + (Width / 2) 'Gibt die x-Koordinate des Zentrums des Druckbereichs an
 
-        ' (num + 1) Mod 2 alternates the row shade: num 1 uses fill 2 and num 2 uses fill 3.
-        e.Graphics.FillRectangle(FuellFarben(farbTheme, 2 + ((num + 1) Mod 2)), left, y, 200, 30)
+        ' (nr + 1) Mod 2 alternates the row shade: nr 1 uses fill 2 and nr 2 uses fill 3.
+        e.Graphics.FillRectangle(FuellFarben(farbTheme, 2 + ((nr + 1) Mod 2)), left, y, 200, 30)
         e.Graphics.DrawRectangle(LinienFarben(farbTheme, 5), left, y, 200, 30)
 
-        e.Graphics.DrawString(num, FONT_A10B, FuellFarben(farbTheme, 5), left + 10 - (e.Graphics.MeasureString(num, FONT_A10B).Width / 2), y + 8)
+        e.Graphics.DrawString(nr, FONT_A10B, FuellFarben(farbTheme, 5), left + 10 - (e.Graphics.MeasureString(nr, FONT_A10B).Width / 2), y + 8)
 
         If hauptdaten.SchuelerIdgueltig(SID) Then
             If nghl.top.top.istschueler(SID) Then
@@ -29,7 +29,7 @@ Partial Public Class mw
         End If
 
         ' Shades the mark columns from left+201 up to left+410, where the grid begins.
-        e.Graphics.FillRectangle(FuellFarben(farbTheme, 2 + ((num + 1) Mod 2)), left + 201, y, 209, 30)
+        e.Graphics.FillRectangle(FuellFarben(farbTheme, 2 + ((nr + 1) Mod 2)), left + 201, y, 209, 30)
         ' When Leistung11byid is negative, the cell gets no frame and no text, only the background
         ' from the fill above.
         If nghl.Leistung11byid(SID, False) >= 0 Then
