@@ -91,14 +91,14 @@ Partial Public Class mw
         e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), li + 380, CSng(y + 15), 30, CSng(15)) ' Gruppengroesse
         e.Graphics.DrawString("AZ", FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(li + 395) - e.Graphics.MeasureString("AZ", FONT_A08N).Width / 2, CSng(y + 17))
 
-        For i12 = 0 To 15
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), li + 410 + (20 * i12), CSng(y + 15), 20, CSng(15))
-            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), li + 410 + (20 * i12), CSng(y + 15), 20, CSng(15)) ' Code
+        For i = 0 To 15
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), li + 410 + (20 * i), CSng(y + 15), 20, CSng(15))
+            e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), li + 410 + (20 * i), CSng(y + 15), 20, CSng(15)) ' Code
 
-            ' The label is centred at the cell middle, li+420+20*i12. For i12 = 0, "15" is centred
+            ' The label is centred at the cell middle, li+420+20*i. For i = 0, "15" is centred
             ' on li+420.
-            e.Graphics.DrawString(CStr(15 - i12), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng((li + 420) + (20 * i12)) - e.Graphics.MeasureString(CStr(15 - i12), FONT_A08N).Width / 2, CSng(y + 17))
-        Next i12
+            e.Graphics.DrawString(CStr(15 - i), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng((li + 420) + (20 * i)) - e.Graphics.MeasureString(CStr(15 - i), FONT_A08N).Width / 2, CSng(y + 17))
+        Next i
 
     End Sub
 #End Region ' Methoden zu Drucken
