@@ -10,16 +10,16 @@ Partial Public Class mw
         Dim y, x, dx, dy As Integer
         Dim rand, letzteX As Integer
         Dim Mitte As Integer
-        Dim display As Boolean
+        Dim querformat As Boolean
         ' Klassenarbeiten holds the counts for points 0 to 15 of one series. NotenSumme holds the
         ' largest grade-band count of series 0 to 2. SchuelerID takes at most 91 ids.
         Dim NotenSumme(3), Klassenarbeiten(15), MaxInGruppe, SchuelerID(90) As Integer
-        Dim Zeiger, Klasse_zeiger, s, KLASSE_Zeile_Zeiger, Index_Klasse, PR_Zeiger As Integer 'Laufvariable
+        Dim Zeiger, IDtemp, s, KLASSE_Zeile_Zeiger, Index_Klasse, PR_Zeiger As Integer 'Laufvariable
         Dim Klasse_Nr As Integer 'Laufvariable
         Dim Klassen(40) As String
         Dim Klassentemp As String 'Variable zum sortieren
-        Dim SortFertig As Boolean 'Laufsteuerung der Sortierschleife
-        Dim NeueSeite As Boolean
+        Dim Getauscht As Boolean 'Laufsteuerung der Sortierschleife
+        Dim Bedingung As Boolean
         Dim MaxSeite As Integer 'Anzahl der Drucksetiten
 
         ' With Display units, printer coordinates are in hundredths of an inch, so every offset
@@ -34,26 +34,26 @@ Partial Public Class mw
         'Rahmen zeichnen..
         Mitte = x + (dx / 2)
         ' The orientation is saved here and restored once the page is drawn.
-        display = e.PageSettings.Landscape
+        querformat = e.PageSettings.Landscape
         e.PageSettings.Landscape = False
 
         'Berechnung wie viele Seiten sein werden
 
-        Dim Fertig As Boolean = True
+        Dim nochmal As Boolean = True
         Dim Komplett As Boolean = False
         MaxSeite = 1
 
         ' Adds pages until the last one has at least 250 units left for the distribution block,
         ' which needs 230. Nothing here depends on LetzteZeile, so every page computes the same
         ' total.
-        While Fertig
-            Fertig = False
+        While nochmal
+            nochmal = False
             If nghl.Sortierung = 1 Then
                 ' Grouped mode uses student rows of 30 and class header rows of 50. One full
                 ' usable height (dy - 100) is subtracted for each earlier page.
                 If dy - 100 - (nghl.Schuelerzeilen * 30 + nghl.Klassenzeilen * 50 - Math.Floor(dy - 100) * (MaxSeite - 1)) < 250 Then
                     MaxSeite = MaxSeite + 1
-                    Fertig = True
+                    nochmal = True
                 End If
             Else
                 ' Example with dy = 900 and 40 students: 800 - 40*30 < 250 gives 2 pages. Then 800
@@ -61,7 +61,7 @@ Partial Public Class mw
                 ' page.
                 If dy - 100 - (nghl.Schuelerzeilen - Math.Floor((dy - 100) / 30) * (MaxSeite - 1)) * 30 < 250 Then
                     MaxSeite = MaxSeite + 1
-                    Fertig = True
+                    nochmal = True
                 End If
             End If
         End While
@@ -98,17 +98,17 @@ Partial Public Class mw
             ' Bubble sort by name that repeats until a pass swaps nothing. Only a strictly smaller
             ' name swaps, so equal names keep their order.
             Do
-                SortFertig = False
+                Getauscht = False
                 For s = nghl.AnzSchueler - 1 To 1 Step -1
                     If String.Compare(hauptdaten.SchuelerName(SchuelerID(s)), hauptdaten.SchuelerName(SchuelerID(s - 1))) < 0 Then
-                        Klasse_zeiger = SchuelerID(s)
+                        IDtemp = SchuelerID(s)
                         SchuelerID(s) = SchuelerID(s - 1)
-                        SchuelerID(s - 1) = Klasse_zeiger
-                        Klasse_zeiger = -1
-                        SortFertig = True
+                        SchuelerID(s - 1) = IDtemp
+                        IDtemp = -1
+                        Getauscht = True
                     End If
                 Next s
-            Loop Until SortFertig = False
+            Loop Until Getauscht = False
         End If
 
         ' Zeiger counts the student rows drawn on this page.
@@ -139,22 +139,22 @@ Partial Public Class mw
                 KLASSE_Zeile_Zeiger = 0
                 PR_Zeiger = 0
                 For s = 0 To nghl.AnzSchueler - 1
-                    ' NeueSeite means "class not yet in the list" here.
-                    NeueSeite = True
+                    ' Bedingung means "class not yet in the list" here.
+                    Bedingung = True
                     For Klasse_Nr = 0 To Index_Klasse - 1
                         If Not hauptdaten.SchuelerVonId(SchuelerID(s)) Is Nothing Then
                             If Klassen(Klasse_Nr) = hauptdaten.SchuelerVonId(SchuelerID(s)).Klasse Then
-                                NeueSeite = False
+                                Bedingung = False
                                 Exit For
                             End If
                         Else
                             If Klassen(Klasse_Nr) = "Gelöscht" Then
-                                NeueSeite = False
+                                Bedingung = False
                                 Exit For
                             End If
                         End If
                     Next Klasse_Nr
-                    If NeueSeite Then
+                    If Bedingung Then
                         If Not hauptdaten.SchuelerVonId(SchuelerID(s)) Is Nothing Then
                             Klassen(Index_Klasse) = hauptdaten.SchuelerVonId(SchuelerID(s)).Klasse
                             Index_Klasse = Index_Klasse + 1
@@ -167,34 +167,34 @@ Partial Public Class mw
                 ' Sorts the class names the same way the students were sorted.
                 If Index_Klasse > 1 Then
                     Do
-                        SortFertig = False
+                        Getauscht = False
                         For s = Index_Klasse - 1 To 1 Step -1
                             If String.Compare(Klassen(s), Klassen(s - 1)) < 0 Then
                                 Klassentemp = Klassen(s)
                                 Klassen(s) = Klassen(s - 1)
                                 Klassen(s - 1) = Klassentemp
-                                SortFertig = True
+                                Getauscht = True
                             End If
                         Next s
-                    Loop Until SortFertig = False
+                    Loop Until Getauscht = False
                 End If
 
                 For Klasse_Nr = 0 To Index_Klasse - 1
-                    ' NeueSeite now means "class has at least one listed student". When
+                    ' Bedingung now means "class has at least one listed student". When
                     ' anzeigenAlle is set, every class counts.
-                    NeueSeite = False
+                    Bedingung = False
                     If nghl.anzeigenAlle = False Then
                         For s = 0 To nghl.AnzSchueler - 1
                             If Not hauptdaten.SchuelerVonId(SchuelerID(s)) Is Nothing Then
                                 If hauptdaten.SchuelerVonId(SchuelerID(s)).Klasse = Klassen(Klasse_Nr) Then
                                     If nghl.top.top.istschueler(SchuelerID(s)) Then
-                                        NeueSeite = True
+                                        Bedingung = True
                                     End If
                                 End If
                             Else
                                 If Klassen(Klasse_Nr) = "Gelöscht" Then
                                     If nghl.top.top.istschueler(SchuelerID(s)) Then
-                                        NeueSeite = True
+                                        Bedingung = True
                                     End If
                                 End If
                             End If
@@ -202,7 +202,7 @@ Partial Public Class mw
                         Next s
 
                     End If
-                    If nghl.anzeigenAlle Or NeueSeite = True Then
+                    If nghl.anzeigenAlle Or Bedingung = True Then
                         ' A class needs 100 free, for its header and a first student row. That is
                         ' more than the student check below needs, so after the inner Exit For the
                         ' next class also ends the page.
@@ -380,7 +380,7 @@ Partial Public Class mw
         e.Graphics.DrawString(My.Resources.Copystring, Fonts_global.FONT_A06I, Brushes.Black, e.PageBounds.Width - 50 - e.Graphics.MeasureString(My.Resources.Copystring, Fonts_global.FONT_A06I).Width, e.PageBounds.Height - 45)
         e.Graphics.DrawString(My.Resources.printtext1 & " Version " & My.Application.Info.Version.ToString(), Fonts_global.FONT_A06I, Brushes.Black, e.PageBounds.Left + 35, e.PageBounds.Height - 45)
         e.Graphics.DrawString("Seite " & CStr(dieSeite) & " von " & CStr(MaxSeite), Fonts_global.FONT_A10B, Brushes.Black, Mitte - (e.Graphics.MeasureString("Seite " & CStr(dieSeite) & " von " & CStr(MaxSeite), Fonts_global.FONT_A10B).Width / 2), e.PageBounds.Height - 45)
-        e.PageSettings.Landscape = display
+        e.PageSettings.Landscape = querformat
         ' Resets the shared fields so the next print job starts at row 0 on page 1.
         If Komplett Then
             e.HasMorePages = False
