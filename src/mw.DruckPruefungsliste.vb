@@ -379,7 +379,7 @@ Partial Public Class mw
         ' The footer is placed from the page edge rather than the margins, 45 above the bottom.
         e.Graphics.DrawString(My.Resources.Copystring, Fonts_global.FONT_A06I, Brushes.Black, e.PageBounds.Width - 50 - e.Graphics.MeasureString(My.Resources.Copystring, Fonts_global.FONT_A06I).Width, e.PageBounds.Height - 45)
         e.Graphics.DrawString(My.Resources.printtext1 & " Version " & My.Application.Info.Version.ToString(), Fonts_global.FONT_A06I, Brushes.Black, e.PageBounds.Left + 35, e.PageBounds.Height - 45)
-        e.Graphics.DrawString("Seite " & CStr(dieSeite) & " von " & CStr(MaxSeite), Fonts_global.FONT_A10B, Brushes.Black, Mitte - (e.Graphics.MeasureString("Seite " & CStr(dieSeite) & " von " & CStr(MaxSeite), Fonts_global.FONT_A10B).Width / 2), e.PageBounds.Height - 45)
+        e.Graphics.DrawString("Seite " & dieSeite & " von " & MaxSeite, Fonts_global.FONT_A10B, Brushes.Black, Mitte - (e.Graphics.MeasureString("Seite " & dieSeite & " von " & MaxSeite, Fonts_global.FONT_A10B).Width / 2), e.PageBounds.Height - 45)
         e.PageSettings.Landscape = querformat
         ' Resets the shared fields so the next print job starts at row 0 on page 1.
         If Komplett Then
