@@ -7,8 +7,8 @@ Partial Public Class mw
 
         Dim top As Integer ' Rand oben in 1/100 " , also pixel
         Dim left As Integer ' Rand links in 1/100 "
-        Dim h As Integer ' Breite der Seite
-        Dim w As Integer ' Höhe der Seite
+        Dim w As Integer ' Breite der Seite
+        Dim h As Integer ' Höhe der Seite
         Dim mx As Integer
         Dim ok As Boolean ' momentane Orientierung des Ausdruckes
         Dim zentrum As Integer ' zentrum der seite in horizontaler Richtung (mx) für die Zentrierungen Überschriften etc.
@@ -52,10 +52,10 @@ Partial Public Class mw
         Dim scale As Double
         top = e.MarginBounds.Top
         left = e.MarginBounds.Left
-        h = e.MarginBounds.Right - e.MarginBounds.Left
-        w = e.MarginBounds.Bottom - e.MarginBounds.Top
-        mx = left + h
-        zentrum = left + h / 2
+        w = e.MarginBounds.Right - e.MarginBounds.Left
+        h = e.MarginBounds.Bottom - e.MarginBounds.Top
+        mx = left + w
+        zentrum = left + w / 2
         ok = e.PageSettings.Landscape ' Abfrage ob die Seite im Hoch- oder Querformat gedruckt wird
         scale = 1
         Dim ganzelinie As Boolean
@@ -66,22 +66,22 @@ Partial Public Class mw
             ' 20 percent of the printable width. For example, a table 1080 wide on a page 1000
             ' wide gives scale 1.08. Wider or narrower tables are split across horizontal pages
             ' instead.
-            If (prn.h_size(180, 90) / h) < 1.2 AndAlso (prn.h_size(180, 90) / h > 0.8) Then
-                scale = prn.h_size(180, 90) / h
+            If (prn.h_size(180, 90) / w) < 1.2 AndAlso (prn.h_size(180, 90) / w > 0.8) Then
+                scale = prn.h_size(180, 90) / w
             End If
             all_end = False
             xr = 0
             al = 80
             x = 0
             xm = 0
-            p_sx = prn.h_seiten(h, 180, 90)
+            p_sx = prn.h_seiten(w, 180, 90)
             y = 90
             If ok Then
-                p_sy = prn.v_seiten(w - 80, 30, 180)
-                p_is = prn.infoseite(w - 80, 30, 180)
+                p_sy = prn.v_seiten(h - 80, 30, 180)
+                p_is = prn.infoseite(h - 80, 30, 180)
             Else
-                p_sy = prn.v_seiten(w - 80, 30, 240)
-                p_is = prn.infoseite(w - 80, 30, 240)
+                p_sy = prn.v_seiten(h - 80, 30, 240)
+                p_is = prn.infoseite(h - 80, 30, 240)
 
             End If
             ' With p_is, the last vertical row of pages counts as a single page. For example, p_sx
@@ -124,22 +124,22 @@ Partial Public Class mw
         ' The taller band leaves room for the page line at top+66, which is drawn only on
         ' multi-page prints.
         If p_sz > 1 Then
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left, top, h, 80)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left, top, w, 80)
         Else
-            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left, top, h, 60)
+            e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left, top, w, 60)
         End If
         xm = e.Graphics.MeasureString(config.Schule, FONT_A11B).Width
-        ' Centred text starts at left + (h - text width) / 2.
-        e.Graphics.DrawString(config.Schule, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left + (h - xm) / 2, top + 1)
+        ' Centred text starts at left + (w - text width) / 2.
+        e.Graphics.DrawString(config.Schule, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left + (w - xm) / 2, top + 1)
         e.Graphics.DrawString("Klasse : " & nggr.Klasse, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left + 1, top + 22)
         xm = e.Graphics.MeasureString("Fach : " & ngfa.Fach, FONT_A11B).Width
-        e.Graphics.DrawString("Fach : " & ngfa.Fach, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left + (h - xm) / 2, top + 22)
+        e.Graphics.DrawString("Fach : " & ngfa.Fach, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left + (w - xm) / 2, top + 22)
         xm = e.Graphics.MeasureString("Stand : " & prn.datum, FONT_A11B).Width
-        e.Graphics.DrawString("Stand : " & prn.datum, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left - 2 + h - xm, top + 22)
+        e.Graphics.DrawString("Stand : " & prn.datum, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left - 2 + w - xm, top + 22)
         e.Graphics.DrawString(prn.titel, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left + 1, top + 42)
-        e.Graphics.DrawString("Schuljahr " & hauptdaten.Schuljahr, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left + (h - e.Graphics.MeasureString("Schuljahr " & hauptdaten.Schuljahr, FONT_A11B).Width) / 2, top + 42)
+        e.Graphics.DrawString("Schuljahr " & hauptdaten.Schuljahr, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left + (w - e.Graphics.MeasureString("Schuljahr " & hauptdaten.Schuljahr, FONT_A11B).Width) / 2, top + 42)
         xm = e.Graphics.MeasureString("Lehrer : " & ngfa.Fachlehrer, FONT_A11B).Width
-        e.Graphics.DrawString("Lehrer : " & ngfa.Fachlehrer, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left - 1 + h - xm, top + 42)
+        e.Graphics.DrawString("Lehrer : " & ngfa.Fachlehrer, FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), left - 1 + w - xm, top + 42)
         If (p_sn <= p_sz) And (p_sz > 1) Then
             e.Graphics.DrawString("Seite " & p_sn & " von " & p_sz, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), zentrum - e.Graphics.MeasureString("Seite " & p_sn & " von " & p_sz, FONT_A08B).Width / 2, top + 66)
         ElseIf p_sz > 1 Then
@@ -150,11 +150,11 @@ Partial Public Class mw
         ' student row, so each row places its columns exactly like the header row.
         akteller = p_lz
         If (scale <> 1) Then
-            ' Scaling affects only x, so row heights and the height checks stay the same. h
+            ' Scaling affects only x, so row heights and the height checks stay the same. w
             ' becomes the full table width, so the column width checks below pass in the scaled
             ' coordinates.
             e.Graphics.ScaleTransform(1 / scale, 1)
-            h = prn.h_size(180, 90) + 1
+            w = prn.h_size(180, 90) + 1
         End If
         If Not all_end Then
             If Not tab_end Then
@@ -171,7 +171,7 @@ Partial Public Class mw
                     If (za > 0) And (p_lz = 0) Then
                         xa = prn.zs_spalten(za - 1, za - 1)
 
-                        If h < xr + xa * 40 * prn.printmult Then
+                        If w < xr + xa * 40 * prn.printmult Then
 
                             p_lz = 0
 
@@ -206,7 +206,7 @@ Partial Public Class mw
                             xr = xr + 40 * prn.printmult
                             p_lz = 0
                         Else
-                            If (h < xr + 40 * prn.printmult + prn.habstand(za)) Then Exit Do
+                            If (w < xr + 40 * prn.printmult + prn.habstand(za)) Then Exit Do
                             xr = xr + prn.habstand(za)
                             printblock(e, xr, al, 40 * prn.printmult, 15 * prn.printmult, prn.etitel(za), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                             printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.mpunktStr(za, False), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
@@ -229,7 +229,7 @@ Partial Public Class mw
                 Loop
                 ' The sum column (50) and the points column (40) need y*printmult = 90*printmult
                 ' more width. They appear only on the page where the task columns end.
-                If (za > prn.aufgaben) AndAlso (h > xr + y * prn.printmult) Then
+                If (za > prn.aufgaben) AndAlso (w > xr + y * prn.printmult) Then
                     printblock(e, xr, al, 50 * prn.printmult, 15 * prn.printmult, "Summe", NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                     printblock(e, xr, al + 15 * prn.printmult, 50 * prn.printmult, 15 * prn.printmult, prn.SummeStr(-1), NG_Farben.FuellFarben(farbTheme, 4), NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                     xr = xr + 50 * prn.printmult
@@ -251,7 +251,7 @@ Partial Public Class mw
                     ' skipped.
                     If prn.vabstand(p_lu) >= 0 Then
                         If p_lu > p_ls Then al = al + prn.vabstand(p_lu)
-                        If w < al + 15 * prn.printmult Then Exit Do
+                        If h < al + 15 * prn.printmult Then Exit Do
                         printzeile = True
                     End If
                     If prn.vabstand(p_lu) = -1 Then
@@ -280,7 +280,7 @@ Partial Public Class mw
                             If (za > 0) And (p_lz = 0) Then
                                 xa = prn.zs_spalten(za - 1, za - 1)
 
-                                If h < xr + xa * 40 * prn.printmult Then
+                                If w < xr + xa * 40 * prn.printmult Then
                                     p_lz = 0
                                     Exit Do
                                 End If
@@ -303,7 +303,7 @@ Partial Public Class mw
                                     xr = xr + 40 * prn.printmult
                                     p_lz = 0
                                 Else
-                                    If (h < xr + 40 * prn.printmult + prn.habstand(za)) Then Exit Do
+                                    If (w < xr + 40 * prn.printmult + prn.habstand(za)) Then Exit Do
                                     xr = xr + prn.habstand(za)
                                     printblock(e, xr, al + 15 * prn.printmult, 40 * prn.printmult, 15 * prn.printmult, prn.eintragstr(p_lu, za, False, False), fb1, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                                     xr = xr + 40 * prn.printmult
@@ -326,7 +326,7 @@ Partial Public Class mw
                         ' ganzelinie ends true only if the last printed row reached its sum and
                         ' result columns. It decides whether the next page continues with the next
                         ' students or with the next columns for the same students.
-                        If (za > prn.aufgaben) AndAlso (h > xr + y * prn.printmult) Then
+                        If (za > prn.aufgaben) AndAlso (w > xr + y * prn.printmult) Then
                             ganzelinie = True
                             printblock(e, xr, al + 15 * prn.printmult, 50 * prn.printmult, 15 * prn.printmult, prn.SummeStr(p_lu), fb2, NG_Farben.AFarben(farbTheme, 5), 2, prfont, NG_Farben.FuellFarben(farbTheme, 5))
                             xr = xr + 50 * prn.printmult
@@ -352,7 +352,7 @@ Partial Public Class mw
             ' And binds tighter than Or here. The summary needs 180 units of remaining height in
             ' landscape and 240 in portrait. These are the same reserves passed to v_seiten and
             ' infoseite.
-            If ((p_lu >= prn.AnzSchueler) Or tab_end) And ((w - al >= 180) And ok Or (w - al >= 240)) Then
+            If ((p_lu >= prn.AnzSchueler) Or tab_end) And ((h - al >= 180) And ok Or (h - al >= 240)) Then
                 x = al
                 e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left, top + al, 620, 45)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left, top + al, 60, 15)
