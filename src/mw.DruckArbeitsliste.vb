@@ -10,7 +10,7 @@ Partial Public Class mw
         Dim w As Integer ' Breite der Seite
         Dim h As Integer ' Höhe der Seite
         Dim mx As Integer
-        Dim ok As Boolean ' momentane Orientierung des Ausdruckes
+        Dim querformat As Boolean ' momentane Orientierung des Ausdruckes
         Dim zentrum As Integer ' zentrum der seite in horizontaler Richtung (mx) für die Zentrierungen Überschriften etc.
         Dim Punkte(15) As Integer
         Dim anzbe(6) As Integer
@@ -29,8 +29,8 @@ Partial Public Class mw
         Dim fb1 As Brush
         Dim fb2 As Brush
         Dim xmstr As String
-        Dim scale1 As Integer
-        Dim xda As Integer
+        Dim grafikX As Integer
+        Dim grafikY As Integer
         Dim kastenrect As Rectangle
         Dim r As Integer
         Dim m As Integer
@@ -56,7 +56,7 @@ Partial Public Class mw
         h = e.MarginBounds.Bottom - e.MarginBounds.Top
         mx = left + w
         zentrum = left + w / 2
-        ok = e.PageSettings.Landscape ' Abfrage ob die Seite im Hoch- oder Querformat gedruckt wird
+        querformat = e.PageSettings.Landscape ' Abfrage ob die Seite im Hoch- oder Querformat gedruckt wird
         scale = 1
         Dim ganzelinie As Boolean
         Dim verschoben As Boolean = False
@@ -76,7 +76,7 @@ Partial Public Class mw
             xm = 0
             p_sx = prn.h_seiten(w, 180, 90)
             y = 90
-            If ok Then
+            If querformat Then
                 p_sy = prn.v_seiten(h - 80, 30, 180)
                 p_is = prn.infoseite(h - 80, 30, 180)
             Else
@@ -352,7 +352,7 @@ Partial Public Class mw
             ' And binds tighter than Or here. The summary needs 180 units of remaining height in
             ' landscape and 240 in portrait. These are the same reserves passed to v_seiten and
             ' infoseite.
-            If ((p_lu >= prn.AnzSchueler) Or tab_end) And ((h - al >= 180) And ok Or (h - al >= 240)) Then
+            If ((p_lu >= prn.AnzSchueler) Or tab_end) And ((h - al >= 180) And querformat Or (h - al >= 240)) Then
                 x = al
                 e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left, top + al, 620, 45)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left, top + al, 60, 15)
@@ -412,16 +412,16 @@ Partial Public Class mw
 
                 ' Portrait puts the chart between the left info cells and the right-hand boxes.
                 ' Landscape puts it to the right of the 620-wide point table.
-                If Not ok Then
-                    scale1 = left + 100
-                    xda = top + x + 50
+                If Not querformat Then
+                    grafikX = left + 100
+                    grafikY = top + x + 50
                     kastenrect.Height = 150
                     kastenrect.X = left + 290
                     kastenrect.Y = top + x + 50
                     kastenrect.Width = 190
                 Else
-                    scale1 = left + 640
-                    xda = top + x + 5
+                    grafikX = left + 640
+                    grafikY = top + x + 5
                     kastenrect.Height = 150
                     kastenrect.X = left + 830
                     kastenrect.Y = top + x + 5
@@ -441,7 +441,7 @@ Partial Public Class mw
                 For i = 1 To 6
                     If anzbe(i) > akteller Then akteller = anzbe(i)
                 Next i
-                If akteller > 0 Then Print_Graph(e, akteller, scale1, xda, Punkte)
+                If akteller > 0 Then Print_Graph(e, akteller, grafikX, grafikY, Punkte)
                 ' all_end finishes the run after the summary. verschoben keeps the page map on
                 ' this final page, because the map is otherwise skipped once all_end is set.
                 If tab_end Then all_end = True : verschoben = True
@@ -465,7 +465,7 @@ Partial Public Class mw
             End If
             ' Page map boxes are 4 by 3 in landscape and 3 by 4 in portrait, matching the page
             ' shape. With p_is, the last row is drawn as one box for the summary page.
-            If ok Then
+            If querformat Then
                 If p_is Then
                     For xr = 0 To p_sx - 1
                         For x = 0 To p_sy - 2
