@@ -353,7 +353,6 @@ Partial Public Class mw
             ' landscape and 240 in portrait. These are the same reserves passed to v_seiten and
             ' infoseite.
             If ((p_lu >= prn.AnzSchueler) Or tab_end) And ((h - al >= 180) And querformat Or (h - al >= 240)) Then
-                x = al
                 e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left, top + al, 620, 45)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left, top + al, 60, 15)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left, top + al + 15, 60, 15)
@@ -396,35 +395,35 @@ Partial Public Class mw
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left, top + al + 105, 80, 15)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left, top + al + 120, 80, 15)
 
-                e.Graphics.DrawString("Teilnehmer", FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString("Teilnehmer", FONT_A08B).Width / 2, top + x + 46)
-                e.Graphics.DrawString(prn.teilnehmerstr, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString(prn.teilnehmerstr, FONT_A08B).Width / 2, top + x + 61)
-                e.Graphics.DrawString("Schnitt Note", FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString("Schnitt Note", FONT_A08B).Width / 2, top + x + 76)
-                e.Graphics.DrawString(prn.noschnittstr, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString(prn.noschnittstr, FONT_A08B).Width / 2, top + x + 91)
-                e.Graphics.DrawString("Schnitt", FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString("Schnitt", FONT_A08B).Width / 2, top + x + 106)
-                e.Graphics.DrawString(prn.puschnittstr, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString(prn.puschnittstr, FONT_A08B).Width / 2, top + x + 121)
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left + 480, top + x + 45, 140, 15)
+                e.Graphics.DrawString("Teilnehmer", FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString("Teilnehmer", FONT_A08B).Width / 2, top + al + 46)
+                e.Graphics.DrawString(prn.teilnehmerstr, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString(prn.teilnehmerstr, FONT_A08B).Width / 2, top + al + 61)
+                e.Graphics.DrawString("Schnitt Note", FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString("Schnitt Note", FONT_A08B).Width / 2, top + al + 76)
+                e.Graphics.DrawString(prn.noschnittstr, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString(prn.noschnittstr, FONT_A08B).Width / 2, top + al + 91)
+                e.Graphics.DrawString("Schnitt", FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString("Schnitt", FONT_A08B).Width / 2, top + al + 106)
+                e.Graphics.DrawString(prn.puschnittstr, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 40 - e.Graphics.MeasureString(prn.puschnittstr, FONT_A08B).Width / 2, top + al + 121)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), left + 480, top + al + 45, 140, 15)
 
-                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left + 480, top + x + 45, 140, 15)
-                e.Graphics.DrawString(prn.prozent56str, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 550 - e.Graphics.MeasureString(prn.prozent56str, FONT_A08B).Width / 2, top + x + 46)
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 6), left + 480, top + x + 60, 140, 15)
-                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left + 480, top + x + 60, 140, 15)
-                e.Graphics.DrawString("Skala: " & prn.keyname, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 550 - e.Graphics.MeasureString("Skala: " & prn.keyname, FONT_A08B).Width / 2, top + x + 61)
+                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left + 480, top + al + 45, 140, 15)
+                e.Graphics.DrawString(prn.prozent56str, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 550 - e.Graphics.MeasureString(prn.prozent56str, FONT_A08B).Width / 2, top + al + 46)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 6), left + 480, top + al + 60, 140, 15)
+                e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), left + 480, top + al + 60, 140, 15)
+                e.Graphics.DrawString("Skala: " & prn.keyname, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), left + 550 - e.Graphics.MeasureString("Skala: " & prn.keyname, FONT_A08B).Width / 2, top + al + 61)
 
                 ' Portrait puts the chart between the left info cells and the right-hand boxes.
                 ' Landscape puts it to the right of the 620-wide point table.
                 If Not querformat Then
                     grafikX = left + 100
-                    grafikY = top + x + 50
+                    grafikY = top + al + 50
                     kastenrect.Height = 150
                     kastenrect.X = left + 290
-                    kastenrect.Y = top + x + 50
+                    kastenrect.Y = top + al + 50
                     kastenrect.Width = 190
                 Else
                     grafikX = left + 640
-                    grafikY = top + x + 5
+                    grafikY = top + al + 5
                     kastenrect.Height = 150
                     kastenrect.X = left + 830
-                    kastenrect.Y = top + x + 5
+                    kastenrect.Y = top + al + 5
                     kastenrect.Width = 190
                 End If
                 ' Grade points are grouped into six grades: 15-13 as 1, 12-10 as 2, 9-7 as 3, 6-4
