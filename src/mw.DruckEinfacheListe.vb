@@ -13,7 +13,7 @@ Partial Public Class mw
         'Einstellungen der Seite
         Dim i As Integer
         ' Indexes 1 to 6 are used, one for each grade.
-        Dim name(6) As Integer
+        Dim AnzahlNote(6) As Integer
         'Ab hier kommen die Informationen für einen bestimmten Lauf.
         Dim einenErgebnis As String
 
@@ -74,11 +74,11 @@ Partial Public Class mw
 
 
             '5. Die Noten
-            Dim wert As Integer = 0
+            Dim zeilenfarbe As Integer = 0
 
             For i = 0 To .AnzSchueler - 1
 
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, wert), Links, oben + 65 + i * 20, 180, 20)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, zeilenfarbe), Links, oben + 65 + i * 20, 180, 20)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), Links, oben + 65 + i * 20, 20, 20)
                 ' Centres the row number in the 20-unit cell whose middle is at Links + 10.
                 e.Graphics.DrawString(i + 1, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), Links + 10 - e.Graphics.MeasureString(i + 1, FONT_A08B).Width / 2, oben + 68 + i * 20)
@@ -87,7 +87,7 @@ Partial Public Class mw
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), Links + 20, oben + 65 + i * 20, 160, 20)
                 e.Graphics.DrawString(.names(i), FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), Links + 21, oben + 68 + i * 20)
 
-                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, wert), Links + 180, oben + 65 + i * 20, 60, 20)
+                e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, zeilenfarbe), Links + 180, oben + 65 + i * 20, 60, 20)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), Links + 180, oben + 65 + i * 20, 60, 20)
                 einenErgebnis = .ergebnisStr(i)
                 ' IsNumeric guards CInt. Entries that are not numbers are printed in the normal
@@ -103,11 +103,11 @@ Partial Public Class mw
                 Else
                     e.Graphics.DrawString(einenErgebnis, FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), Links + 210 - e.Graphics.MeasureString(einenErgebnis, FONT_A08B).Width / 2, oben + 68 + i * 20)
                 End If
-                ' wert switches between 0 and 1, so the rows alternate between the first two fill
+                ' zeilenfarbe switches between 0 and 1, so the rows alternate between the first two fill
                 ' colours.
-                wert = wert + 1
-                If wert = 2 Then
-                    wert = 0
+                zeilenfarbe = zeilenfarbe + 1
+                If zeilenfarbe = 2 Then
+                    zeilenfarbe = 0
                 End If
 
 
@@ -135,19 +135,19 @@ Partial Public Class mw
             Next
 
             ' Groups the point counts into grades, three point values each: 15 to 13 make grade 1
-            ' and 3 to 1 make grade 5. Zero points alone make grade 6. The index of name is the
-            ' grade, and name(0) stays unused.
-            name(1) = Anzahl(15) + Anzahl(14) + Anzahl(13)
-            name(2) = Anzahl(12) + Anzahl(11) + Anzahl(10)
-            name(3) = Anzahl(9) + Anzahl(8) + Anzahl(7)
-            name(4) = Anzahl(6) + Anzahl(5) + Anzahl(4)
-            name(5) = Anzahl(3) + Anzahl(2) + Anzahl(1)
-            name(6) = Anzahl(0)
+            ' and 3 to 1 make grade 5. Zero points alone make grade 6. The index of AnzahlNote is the
+            ' grade, and AnzahlNote(0) stays unused.
+            AnzahlNote(1) = Anzahl(15) + Anzahl(14) + Anzahl(13)
+            AnzahlNote(2) = Anzahl(12) + Anzahl(11) + Anzahl(10)
+            AnzahlNote(3) = Anzahl(9) + Anzahl(8) + Anzahl(7)
+            AnzahlNote(4) = Anzahl(6) + Anzahl(5) + Anzahl(4)
+            AnzahlNote(5) = Anzahl(3) + Anzahl(2) + Anzahl(1)
+            AnzahlNote(6) = Anzahl(0)
 
             Dim maxAnz As Integer = 0
             For i = 1 To 6
-                If name(i) > maxAnz Then
-                    maxAnz = name(i)
+                If AnzahlNote(i) > maxAnz Then
+                    maxAnz = AnzahlNote(i)
                 End If
             Next
 
