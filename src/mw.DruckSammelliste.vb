@@ -34,26 +34,26 @@ Partial Class mw
             e.PageSettings.Landscape = False
 
             rechts = rand + Breite
-            mitte = CInt(rand + Breite / 2)
+            mitte = rand + Breite / 2
 
             ' Drucke Kopfdaten
             e.Graphics.FillRectangle(NG_Farben.FuellFarben(farbTheme, 4), rand, oben, Breite, 60)
 
             '  Drucke Schule
-            s = CInt(e.Graphics.MeasureString(config.Schule, Fonts_global.FONT_A11B).Width)
+            s = e.Graphics.MeasureString(config.Schule, Fonts_global.FONT_A11B).Width
             ' Centring: x = rand + (Breite - s) / 2, e.g. Breite = 650 and s = 200 give rand + 225.
             e.Graphics.DrawString(config.Schule, Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), rand + (Breite - s) / 2, oben + 1)
 
             ' Drucke Daten in Kopfdaten
             e.Graphics.DrawString("Klasse : " & nggr.Klasse, Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), rand + 1, oben + 21)
-            s = CInt(e.Graphics.MeasureString("Fach : " & ngfa.Fach, Fonts_global.FONT_A11B).Width)
+            s = e.Graphics.MeasureString("Fach : " & ngfa.Fach, Fonts_global.FONT_A11B).Width
             e.Graphics.DrawString("Fach : " & ngfa.Fach, Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), rand + (Breite - s) / 2, oben + 21)
-            s = CInt(e.Graphics.MeasureString("Stand : " & .datum, Fonts_global.FONT_A11B).Width)
+            s = e.Graphics.MeasureString("Stand : " & .datum, Fonts_global.FONT_A11B).Width
             ' Right-aligned text: its right edge ends 2 units inside the right margin.
             e.Graphics.DrawString("Stand : " & .datum, Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), rand - 2 + Breite - s, oben + 21)
             e.Graphics.DrawString(.Titel, Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), rand + 1, oben + 42)
             e.Graphics.DrawString("Schuljahr " & hauptdaten.Schuljahr, Fonts_global.FONT_A11B, NG_Farben.FuellFarben(farbTheme, 5), rand + (Breite - e.Graphics.MeasureString("Schuljahr " & hauptdaten.Schuljahr, Fonts_global.FONT_A11B).Width) / 2, oben + 42)
-            s = CInt(e.Graphics.MeasureString("Lehrer : " & ngfa.Fachlehrer, Fonts_global.FONT_A11B).Width)
+            s = e.Graphics.MeasureString("Lehrer : " & ngfa.Fachlehrer, Fonts_global.FONT_A11B).Width
             e.Graphics.DrawString("Lehrer : " & ngfa.Fachlehrer, Fonts_global.FONT_A11B, Brushes.Black, rand - 1 + Breite - s, oben + 42)
 
 
