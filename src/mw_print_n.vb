@@ -8,12 +8,12 @@ Partial Public Class mw
 	''' </summary>
 	Private Sub Print_HL_Top(ByVal e As System.Drawing.Printing.PrintPageEventArgs, y As Integer)
 
-		Dim xr, xl, breite, max, mitte As Integer
+		Dim xr, xl, breite, hoehe, mitte As Integer
 
 		xl = e.MarginBounds.Left
 		xr = e.MarginBounds.Right
 		breite = e.MarginBounds.Right - e.MarginBounds.Left
-		max = e.MarginBounds.Bottom - e.MarginBounds.Top
+		hoehe = e.MarginBounds.Bottom - e.MarginBounds.Top
 
 		xr = xl + breite
 		' breite / 2 is a floating division rounded back to Integer, e.g. breite 675 gives 338
