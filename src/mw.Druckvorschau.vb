@@ -19,7 +19,7 @@ Partial Public Class mw
                     If Node = 0 Or Node = li.Node Then
                         nggr = li.top.top
                         ngfa = li.top
-                        nghl = CType(li, NG_Hauptliste)
+                        nghl = li
                         ' The handler is attached only while the modal preview is open and is
                         ' removed right after. Without the removal, the next preview would run
                         ' this handler as well as its own.
@@ -30,7 +30,7 @@ Partial Public Class mw
                     Else
                         nggr = li.top.top
                         ngfa = li.top
-                        nghl = CType(li, NG_Hauptliste)
+                        nghl = li
                         AddHandler FastPrint.PrintPage, AddressOf NG_PHauptlisteDrucken
                         PrintPreviewDialog2.Document = FastPrint
                         PrintPreviewDialog2.ShowDialog()
@@ -39,7 +39,7 @@ Partial Public Class mw
                 Case 12
                     nggr = li.top.top
                     ngfa = li.top
-                    ngel = CType(li, NG_Data_EListe)
+                    ngel = li
                     AddHandler FastPrint.PrintPage, AddressOf NG_ELPrint
                     ' Lists 12 to 14 also set PrintDialog1 to this document, so the print dialog
                     ' works on the same list as the preview.
@@ -51,7 +51,7 @@ Partial Public Class mw
                 Case 13
                     nggr = li.top.top
                     ngfa = li.top
-                    ngsl = CType(li, NG_SListe)
+                    ngsl = li
                     AddHandler FastPrint.PrintPage, AddressOf NG_SLPrint
                     PrintDialog1.Document = FastPrint
                     PrintPreviewDialog2.Document = FastPrint
@@ -61,7 +61,7 @@ Partial Public Class mw
                 Case 14
                     nggr = li.top.top
                     ngfa = li.top
-                    ngal = CType(li, NG_Arbeitliste)
+                    ngal = li
                     AddHandler FastPrint.PrintPage, AddressOf NG_ArbeitlisteDrucken
                     PrintDialog1.Document = FastPrint
                     PrintPreviewDialog2.Document = FastPrint
