@@ -87,7 +87,7 @@ Partial Public Class mw
         Print_HL_Top(e, y1 + 70)
 
         ' Z E I L E N E I N T R A G E N
-        Dim uebergabe, X2Wert, M As Integer
+        Dim uebergabe, X1Wert, M As Integer
 
         ' liste has 91 slots (0 to 90), so AnzSchueler must not exceed 91.
         For uebergabe = 0 To nghl.AnzSchueler - 1
@@ -228,7 +228,7 @@ Partial Public Class mw
 
         If Inhalt_H - 100 - 50 * (ischueler + Sondz) >= (50 * 4 + 30) Then       ' Fläche groß genug?
 
-            X2Wert = x1
+            X1Wert = x1
             ' The table is 480 wide: 80 for the label, 16 × 20 for points 15 to 0, and 40 each for
             ' the two averages. Example: Inhalt_B 650 gives a left offset of 85.
             x1 = x1 + (Inhalt_B - 480) / 2                                       ' Tabelle NOTENDATEN mittig
@@ -276,7 +276,7 @@ Partial Public Class mw
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), x1 + 440, y1 + 155 + (50 * (ischueler + Sondz)), 40, 15)
             e.Graphics.DrawString(nghl.PunkteSchnittStr(2), Fonts_global.FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), (x1 + 460) - e.Graphics.MeasureString(nghl.PunkteSchnittStr(2), Fonts_global.FONT_A08N).Width / 2, y1 + 156 + (50 * (ischueler + Sondz)))
 
-            x1 = X2Wert
+            x1 = X1Wert
 
             ' get Punkteverteilung für Notengraph
             For x = 2 To 0 Step -1
