@@ -75,18 +75,18 @@ Public Class MData
                 End If
                 ' The stored count decides how many pupil blocks follow, and a count of 0 or less
                 ' reads none.
-                Dim ae As Integer = file.readline
-                If ae > 0 Then
-                    For i = 0 To ae - 1
+                Dim anzahl As Integer = file.readline
+                If anzahl > 0 Then
+                    For i = 0 To anzahl - 1
                         M_Schueler(M_S_Anz) = New SData(file, v)
                         If M_Schueler(M_S_Anz) IsNot Nothing Then
                             M_S_Anz += 1
                         End If
                     Next
                 End If
-                ae = file.readline
-                If ae > 0 Then
-                    For i = 0 To ae - 1
+                anzahl = file.readline
+                If anzahl > 0 Then
+                    For i = 0 To anzahl - 1
                         ' The header version v is passed on, so each group block is read with the
                         ' same version as the file.
                         M_Gruppen(M_G_Anz) = New KGData(file, v, Me)
@@ -200,11 +200,11 @@ Public Class MData
     ''' <summary>
     ''' Returns the first group whose Klasse equals the name, or Nothing if there is none.
     ''' </summary>
-    Default Public ReadOnly Property Gruppe(ByVal na As String) As KGData
+    Default Public ReadOnly Property Gruppe(ByVal name As String) As KGData
         Get
             Dim i As Integer = 0
             While i <= (M_G_Anz - 1)
-                If M_Gruppen(i).Klasse = na Then Exit While
+                If M_Gruppen(i).Klasse = name Then Exit While
                 i += 1
             End While
             If i > (M_G_Anz - 1) Then
@@ -251,13 +251,13 @@ Public Class MData
         Next
     End Sub
     Public Function untouched() As Integer
-        Dim cc As Integer = 0
+        Dim anzahl As Integer = 0
         For i = 0 To M_S_Anz - 1
             If Not M_Schueler(i).S_akt Then
-                cc += 1
+                anzahl += 1
             End If
         Next
-        Return cc
+        Return anzahl
     End Function
     ''' <summary>
     ''' Runs backwards because SchuelerEntfernen shifts later pupils down, so counting up would skip
