@@ -474,33 +474,34 @@ Public Class MData
     Public Sub KlassenUebersicht()
         M_S_Klassenzahl = 0
         If M_S_Anz > 0 Then
-            Dim flag As Boolean
+            Dim vorhanden As Boolean
             For i As Integer = 0 To M_S_Anz - 1
-                flag = False
+                vorhanden = False
                 For j As Integer = 0 To (M_S_Klassenzahl - 1)
                     If M_Schueler(i).Klasse = M_S_Klassen(j) Then
-                        flag = True
+                        vorhanden = True
                     End If
                 Next
-                If Not flag Then
+                If Not vorhanden Then
                     M_S_Klassen(M_S_Klassenzahl) = M_Schueler(i).Klasse
                     M_S_Klassenzahl += 1
                 End If
             Next
             Dim st As String
+            Dim changed As Boolean
             If M_S_Klassenzahl > 1 Then
                 Do
-                    flag = False
+                    changed = False
                     For i As Integer = M_S_Klassenzahl - 1 To 1 Step -1
                         If String.Compare(M_S_Klassen(i), M_S_Klassen(i - 1)) < 0 Then
                             st = M_S_Klassen(i)
                             M_S_Klassen(i) = M_S_Klassen(i - 1)
                             M_S_Klassen(i - 1) = st
                             st = ""
-                            flag = True
+                            changed = True
                         End If
                     Next
-                Loop While flag
+                Loop While changed
             End If
         End If
     End Sub
