@@ -76,26 +76,26 @@ Public Class KGData
 
     ' routine für das Öffnen von Daten
     Public Sub New(ByVal file As StringSave, ByVal level As Integer, ByVal md As MData)
-        ' Reads what speichern writes, in the same order. CInt or CBool throw on a line that does
-        ' not convert.
+        ' Reads what speichern writes, in the same order. A line that does not convert to the
+        ' field's type throws.
         If file.readline = "<KGData>" Then
             M_MData = md
             M_Name = file.readline
-            M_Schuelerzahl = CInt(file.readline)
+            M_Schuelerzahl = file.readline
             If M_Schuelerzahl > 0 Then
                 For i = 0 To M_Schuelerzahl - 1
-                    M_Schueler(i) = CInt(file.readline)
+                    M_Schueler(i) = file.readline
                 Next
             End If
-            M_Fachzahl = CInt(file.readline)
+            M_Fachzahl = file.readline
             If M_Fachzahl > 0 Then
                 For i = 0 To M_Fachzahl - 1
                     M_Fach(i) = New FData(file, level, Me)
                 Next
             End If
-            M_IstKlasse = CBool(file.readline)
-            M_Expand = CBool(file.readline)
-            M_Unsichtbar = CBool(file.readline)
+            M_IstKlasse = file.readline
+            M_Expand = file.readline
+            M_Unsichtbar = file.readline
             If file.readline <> "</KGData>" Then
                 MsgBox("Fehler beim Lesen von " & Klasse & ".", MsgBoxStyle.Exclamation, My.Resources.progname)
                 Me.Finalize()
@@ -110,15 +110,15 @@ Public Class KGData
         M_MData = md
         M_Name = name
         M_IstKlasse = isKlasse
-        M_Expand = CBool(file.readline)
-        M_Unsichtbar = CBool(file.readline)
-        M_Schuelerzahl = CInt(file.readline)
+        M_Expand = file.readline
+        M_Unsichtbar = file.readline
+        M_Schuelerzahl = file.readline
         If M_Schuelerzahl > 0 Then
             For i = 0 To M_Schuelerzahl - 1
-                M_Schueler(i) = CInt(file.readline)
+                M_Schueler(i) = file.readline
             Next
         End If
-        M_Fachzahl = CInt(file.readline)
+        M_Fachzahl = file.readline
         If M_Fachzahl > 0 Then
             For i = 0 To M_Fachzahl - 1
                 M_Fach(i) = New FData(file, level, Me)
