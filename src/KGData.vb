@@ -44,12 +44,12 @@ Public Class KGData
     End Sub
 
     ' Klasse exportieren
-    Public Overridable Sub Exportieren(ByVal file As StringSave, ByVal lv As Integer, Optional ByRef fach As FData = Nothing)
+    Public Overridable Sub Exportieren(ByVal file As StringSave, ByVal level As Integer, Optional ByRef fach As FData = Nothing)
         ' The export order differs from speichern: level, name and the three flags come before the
         ' students. The import constructor starts reading at the Expand line, so the lines before
         ' it must already be consumed.
         file.WriteLine("<KGData>")
-        file.WriteLine(lv)
+        file.WriteLine(level)
         file.WriteLine(M_Name)
         file.WriteLine(M_IstKlasse)
         file.WriteLine(M_Expand)
@@ -131,7 +131,7 @@ Public Class KGData
     End Sub
 
     ' method to import a new subject
-    Public Function FachImportieren(ByVal file As StringSave, ByVal lv As Integer) As Boolean
+    Public Function FachImportieren(ByVal file As StringSave, ByVal level As Integer) As Boolean
         ' The subject name is read here, so the FData constructor goes on with the line after it.
         ' It returns False when the tag is missing, the name already exists in this class or the
         ' class already has 40 subjects. A refused subject is still read to its end tag, so the next
@@ -141,16 +141,16 @@ Public Class KGData
             For i = 0 To Faecherzahl - 1
                 If Fach(i).Fach = fn Then
                     MsgBox("In der Klasse " & Klasse & " ist das Fach " & fn & vbNewLine & "bereits vorhanden.", MsgBoxStyle.Critical, My.Resources.progname)
-                    Dim uebergangen As New FData(fn, file, lv, Me)
+                    Dim uebergangen As New FData(fn, file, level, Me)
                     Return False
                 End If
             Next
             If M_Fachzahl >= 40 Then
                 MsgBox("Maximale Anzahl von 40 Fächern für diese Klasse/Gruppe ist erreicht!", MsgBoxStyle.Exclamation, My.Resources.progname)
-                Dim uebergangen As New FData(fn, file, lv, Me)
+                Dim uebergangen As New FData(fn, file, level, Me)
                 Return False
             End If
-            M_Fach(M_Fachzahl) = New FData(fn, file, lv, Me)
+            M_Fach(M_Fachzahl) = New FData(fn, file, level, Me)
             M_Fachzahl += 1
             Return True
         Else
@@ -197,23 +197,23 @@ Public Class KGData
     ' gemeinsame Jahrgangsstufe der Schüler (-1 bei verschiedenen Stufen)
     Public ReadOnly Property JahrgangsStufe() As Integer
         Get
-            Dim ret As Integer
-            Dim jg As Integer
+            Dim stufe As Integer
+            Dim erster As Integer
             For i = 0 To M_Schuelerzahl - 1
                 If mw.hauptdaten.SchuelerIdgueltig(M_Schueler(i)) Then
-                    ret = mw.hauptdaten.SchuelerVonId(M_Schueler(i)).JS
-                    jg = i
+                    stufe = mw.hauptdaten.SchuelerVonId(M_Schueler(i)).JS
+                    erster = i
                     Exit For
                 End If
             Next
-            For i = jg To M_Schuelerzahl - 1
+            For i = erster To M_Schuelerzahl - 1
                 If mw.hauptdaten.SchuelerIdgueltig(M_Schueler(i)) Then
-                    If ret <> mw.hauptdaten.SchuelerVonId(M_Schueler(i)).JS Then
+                    If stufe <> mw.hauptdaten.SchuelerVonId(M_Schueler(i)).JS Then
                         Return -1
                     End If
                 End If
             Next
-            Return ret
+            Return stufe
         End Get
     End Property
 
@@ -269,15 +269,15 @@ Public Class KGData
     End Sub
 
     ' neues Fach anlegen 2
-    Public Overridable Sub neuesFach(ByVal fn As FData)
+    Public Overridable Sub neuesFach(ByVal fach As FData)
         If M_Fachzahl < 40 Then
             For i = 0 To M_Fachzahl - 1
-                If fn.Fach = M_Fach(i).Fach Then
-                    MsgBox("Diese Klasse/Gruppe besitzt schon ein Fach mit dem Namen " & fn.Fach & ".", MsgBoxStyle.Exclamation, My.Resources.progname)
+                If fach.Fach = M_Fach(i).Fach Then
+                    MsgBox("Diese Klasse/Gruppe besitzt schon ein Fach mit dem Namen " & fach.Fach & ".", MsgBoxStyle.Exclamation, My.Resources.progname)
                     Exit Sub
                 End If
             Next
-            M_Fach(M_Fachzahl) = New FData(fn, Me)
+            M_Fach(M_Fachzahl) = New FData(fach, Me)
             M_Fachzahl += 1
             mw.ischanged = True
         Else
@@ -340,8 +340,8 @@ Public Class KGData
     End Sub
 
 
-    Public Overridable Sub neuerSchueler(ByVal sn As SData)
-        neuerSchueler(sn.ID)
+    Public Overridable Sub neuerSchueler(ByVal schueler As SData)
+        neuerSchueler(schueler.ID)
     End Sub
 
     ' schülername zu index
@@ -576,15 +576,15 @@ Public Class KGData
         ' Names come from mw.hauptdaten, not from M_MData.
         If M_Schuelerzahl > 1 Then
             Dim changed As Boolean
-            Dim dum As Integer
+            Dim id As Integer
             Do
                 changed = False
                 For i = M_Schuelerzahl - 1 To 1 Step -1
                     If String.Compare(mw.hauptdaten.SchuelerName(M_Schueler(i)), mw.hauptdaten.SchuelerName(M_Schueler(i - 1))) < 0 Then
-                        dum = M_Schueler(i)
+                        id = M_Schueler(i)
                         M_Schueler(i) = M_Schueler(i - 1)
-                        M_Schueler(i - 1) = dum
-                        dum = Nothing
+                        M_Schueler(i - 1) = id
+                        id = Nothing
                         changed = True
                     End If
                 Next
