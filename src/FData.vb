@@ -40,11 +40,11 @@ Public Class FData
     End Property
 
     ' New
-    Public Sub New(f As String, kd As KGData, fk As String, Optional ByRef s As Integer = 0, Optional ByRef pr As Boolean = False)
+    Public Sub New(name As String, kd As KGData, fk As String, Optional ByRef schulaufgaben As Integer = 0, Optional ByRef pr As Boolean = False)
         F_KG_Data = kd
-        F_Name = f
+        F_Name = name
         F_Kurz = fk
-        F_Schulaufgabenzahl = s
+        F_Schulaufgabenzahl = schulaufgaben
         F_pruef = pr
         ' The teacher is taken from the group when it has one, otherwise left empty.
         If kd.top IsNot Nothing Then
@@ -60,14 +60,14 @@ Public Class FData
         mw.ischanged = True
     End Sub
     ' Neu durch Kopieren
-    Public Sub New(f As FData, kd As KGData)
+    Public Sub New(vorlage As FData, kd As KGData)
         F_KG_Data = kd
-        F_Name = f.F_Name
-        F_Kurz = f.F_Kurz
-        F_Schulaufgabenzahl = f.F_Schulaufgabenzahl
-        F_pruef = f.F_pruef
-        F_Lehrer = f.F_Lehrer
-        F_Sortierung = f.F_Sortierung
+        F_Name = vorlage.F_Name
+        F_Kurz = vorlage.F_Kurz
+        F_Schulaufgabenzahl = vorlage.F_Schulaufgabenzahl
+        F_pruef = vorlage.F_pruef
+        F_Lehrer = vorlage.F_Lehrer
+        F_Sortierung = vorlage.F_Sortierung
         F_Unsichtbar = False
         F_Listenzahl = 0
         mw.ischanged = True
@@ -129,10 +129,10 @@ Public Class FData
             ' False.
             If level > 1 Then F_pruef = file.readline Else F_pruef = False
             F_Lehrer = file.readline
-            Dim anzahL As Integer = file.readline
+            Dim anzahl As Integer = file.readline
             F_Listenzahl = 0
-            If anzahL > 0 Then
-                For i As Integer = 0 To anzahL - 1
+            If anzahl > 0 Then
+                For i As Integer = 0 To anzahl - 1
                     ' Each list block starts with a tag line that picks the list type; the list
                     ' constructor then reads its own lines from the same file.
                     Select Case file.readline
@@ -170,10 +170,10 @@ Public Class FData
         F_Schulaufgabenzahl = file.readline
         If level > 1 Then F_pruef = file.readline Else F_pruef = False
         F_Lehrer = file.readline
-        Dim anzahL As Integer = file.readline
+        Dim anzahl As Integer = file.readline
         F_Listenzahl = 0
-        If anzahL > 0 Then
-            For i As Integer = 0 To anzahL - 1
+        If anzahl > 0 Then
+            For i As Integer = 0 To anzahl - 1
                 Select Case file.readline
                     Case "<Hauptliste>"
                         F_Listen(F_Listenzahl) = New NG_Hauptliste(file, level, Me)
@@ -396,13 +396,13 @@ Public Class FData
     '   numSammel
     Public ReadOnly Property numSammel() As Integer
         Get
-            Dim ret As Integer = 0
+            Dim anzahl As Integer = 0
             For i As Integer = 0 To F_Listenzahl - 1
                 ' Only collective lists (type 13) with more than zero parts are counted;
                 ' Sammelliste numbers the same lists.
-                If F_Listen(i).typenr = 13 AndAlso DirectCast(F_Listen(i), NG_SListe).steile > 0 Then ret += 1
+                If F_Listen(i).typenr = 13 AndAlso DirectCast(F_Listen(i), NG_SListe).steile > 0 Then anzahl += 1
             Next
-            Return ret
+            Return anzahl
         End Get
     End Property
 
@@ -455,20 +455,20 @@ Public Class FData
     '   Sammelliste(nr)
     Public ReadOnly Property Sammelliste(nr As Integer) As NG_SListe
         Get
-            Dim ret As NG_SListe = Nothing
+            Dim sliste As NG_SListe = Nothing
             ' nr counts only collective lists with parts; for lists [main, collective with 0
             ' parts, collective with 2, collective with 1], numSammel is 2 and nr = 1 returns the
             ' fourth list.
             If nr >= 0 And nr < numSammel Then
-                Dim zw As Integer = 0
+                Dim zaehler As Integer = 0
                 For i As Integer = 0 To F_Listenzahl - 1
                     If Me(i).typenr = 13 AndAlso DirectCast(Me(i), NG_SListe).steile > 0 Then
-                        If zw = nr Then ret = Me(i)
-                        zw += 1
+                        If zaehler = nr Then sliste = Me(i)
+                        zaehler += 1
                     End If
                 Next
             End If
-            Return ret
+            Return sliste
         End Get
     End Property
 
