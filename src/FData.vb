@@ -436,20 +436,17 @@ Public Class FData
     End Sub
     '   ArbeitlisteAnlegen(name)
     Public Sub ArbeitlisteAnlegen(name As String)
-        Dim aha As NG_Arbeitliste = New NG_Arbeitliste(name, Me)
-        F_Listen(F_Listenzahl) = aha
+        F_Listen(F_Listenzahl) = New NG_Arbeitliste(name, Me)
         F_Listenzahl += 1
     End Sub
     '   SammellisteAnlegen(name)
     Public Sub SammellisteAnlegen(name As String)
-        Dim aha As NG_SListe = New NG_SListe(name, Me)
-        F_Listen(F_Listenzahl) = aha
+        F_Listen(F_Listenzahl) = New NG_SListe(name, Me)
         F_Listenzahl += 1
     End Sub
     '   EinfachelisteAnlegen(name)
     Public Sub EinfachelisteAnlegen(name As String)
-        Dim aha As NG_Data_EListe = New NG_Data_EListe(name, Me)
-        F_Listen(F_Listenzahl) = aha
+        F_Listen(F_Listenzahl) = New NG_Data_EListe(name, Me)
         F_Listenzahl += 1
     End Sub
     '   Sammelliste(nr)
