@@ -171,63 +171,60 @@ Public Class TAB_Pruefen
     ''' haja is the half-year, 0 or 1. The messages show it as haja + 1.
     ''' </summary>
     Private Sub checkHj(ByRef haja As Integer)
-        Dim inra, separate As Double
+        Dim nachkomma, breite As Double
         ' The indices map onto the items added in the constructor, so both lists must keep the
         ' same order. No selection (-1) falls back to 0.2.
-        Dim runner As Integer = comb.SelectedIndex
-        Select Case runner
+        Select Case comb.SelectedIndex
             Case 0
-                separate = 0.1
+                breite = 0.1
             Case 1
-                separate = 0.2
+                breite = 0.2
             Case 2
-                separate = 0.3
+                breite = 0.3
             Case 3
-                separate = 0.34
+                breite = 0.34
             Case Else
-                separate = 0.2
+                breite = 0.2
         End Select
-        ' This local hides the label array field of the same name inside this method. Here it
-        ' holds the number of school exams.
-        Dim tl As Integer
+        Dim schulaufgaben As Integer
         For count = 0 To lb.SelectedIndices.Count - 1
-            tl = fn(lb.SelectedIndices.Item(count)).Schulaufgabenzahl
+            schulaufgaben = fn(lb.SelectedIndices.Item(count)).Schulaufgabenzahl
             ' Only entries with a main list are checked. The others get one line saying so.
             If fn(lb.SelectedIndices.Item(count)).hatpunkte Then
                 tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & " Prüfung des " & haja + 1 & ". Halbjahres startet!" & vbLf)
-                Dim counter, counter2, counter3 As Integer
+                Dim counter, counter2, eintraege As Integer
                 For counter = 0 To kl(lb.SelectedIndices.Item(count)).Schuelerzahl - 1
-                    Dim buffer As NG_Hauptliste = fn(lb.SelectedIndices.Item(count)).HauptlisteSenden
+                    Dim hauptliste As NG_Hauptliste = fn(lb.SelectedIndices.Item(count)).HauptlisteSenden
                     Dim schulernr As Integer = kl(lb.SelectedIndices.Item(count)).SchuelerSID(counter)
                     ' A negative ID means the student has no entry in the main list.
                     If Not schulernr < 0 Then
                         'Check Sab
-                        counter3 = 0
+                        eintraege = 0
                         For counter2 = 0 To 1
                             ' School exams use three slots per half-year, and only the first two
                             ' of each block are checked. Half-year 0 reads slots 0 and 1,
                             ' half-year 1 reads slots 3 and 4. A value of 0 or more counts as
                             ' entered.
-                            If buffer.sabyid(schulernr, counter2 + haja * 3, False) >= 0 Then
-                                counter3 += 1
+                            If hauptliste.sabyid(schulernr, counter2 + haja * 3, False) >= 0 Then
+                                eintraege += 1
                             End If
                         Next
-                        ' tl / 2 is a floating division. With 3 exams the limit is 1.5, so one
-                        ' entry is reported and two are not.
-                        If counter3 < tl / 2 And cb(0).Checked Then
-                            tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " hat im " & haja + 1 & ". Halbjahr " & counter3 & " Schulaufgaben eingetragen!" & vbLf)
+                        ' schulaufgaben / 2 is a floating division. With 3 exams the limit is 1.5,
+                        ' so one entry is reported and two are not.
+                        If eintraege < schulaufgaben / 2 And cb(0).Checked Then
+                            tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " hat im " & haja + 1 & ". Halbjahr " & eintraege & " Schulaufgaben eingetragen!" & vbLf)
                         End If
                         'Check MNS
-                        counter3 = 0
+                        eintraege = 0
                         For counter2 = 0 To 6
                             ' Other grades use seven slots per half-year: 0 to 6 for the first, 7
                             ' to 13 for the second.
-                            If buffer.mnbyid(schulernr, counter2 + haja * 7, False) >= 0 Then
-                                counter3 += 1
+                            If hauptliste.mnbyid(schulernr, counter2 + haja * 7, False) >= 0 Then
+                                eintraege += 1
                             End If
                         Next
-                        If counter3 < nud.Value And cb(1).Checked Then
-                            tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " hat im " & haja + 1 & ". Halbjahr nur " & counter3 & " sonstige Leistungen!" & vbLf)
+                        If eintraege < nud.Value And cb(1).Checked Then
+                            tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " hat im " & haja + 1 & ". Halbjahr nur " & eintraege & " sonstige Leistungen!" & vbLf)
                         End If
                     Else
                         tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " existiert in der Hauptliste nicht!" & vbLf)
@@ -236,9 +233,9 @@ Public Class TAB_Pruefen
                     If cb(2).Checked Then
                         ' Fractional part of the half-year average. With width 0.2 the window is
                         ' 0.4 to 0.6, both ends excluded, so 2.48 is reported and 2.6 is not.
-                        inra = buffer.SchnittHalbjahr(schulernr, haja) - Math.Floor(buffer.SchnittHalbjahr(schulernr, haja))
-                        If inra > (0.5 - separate / 2) And inra < (0.5 + separate / 2) Then
-                            tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " steht im Ergebnis des " & haja + 1 & ". Halbjahres auf " & buffer.SchnittHalbjahr(schulernr, haja) & vbLf)
+                        nachkomma = hauptliste.SchnittHalbjahr(schulernr, haja) - Math.Floor(hauptliste.SchnittHalbjahr(schulernr, haja))
+                        If nachkomma > (0.5 - breite / 2) And nachkomma < (0.5 + breite / 2) Then
+                            tb.AppendText(kl(lb.SelectedIndices.Item(count)).Klasse & " - " & fn(lb.SelectedIndices.Item(count)).Fach & ": Der Schüler " & kl(lb.SelectedIndices.Item(count))(kl(lb.SelectedIndices.Item(count)).SchuelerIndex(schulernr)) & " steht im Ergebnis des " & haja + 1 & ". Halbjahres auf " & hauptliste.SchnittHalbjahr(schulernr, haja) & vbLf)
                         End If
                     End If
                 Next
