@@ -25,7 +25,7 @@ Public Class TAB_Pruefen
     ''' Remaining text of the current print job. Empty means the next printed page starts a new job.
     ''' </summary>
     Dim stringtoprint As String = ""
-    Dim snr As Integer
+    Dim seitennr As Integer
     ''' <summary>
     ''' Keeps fillKlassen from touching the list box before the constructor has created it.
     ''' </summary>
@@ -314,33 +314,33 @@ Public Class TAB_Pruefen
     ''' job.
     ''' </summary>
     Private Sub klPrint(ByVal sender As Object, ByVal e As PrintPageEventArgs)
-        Dim rec, rer, rel, rew, reb As Integer
-        Dim nochMehr As Boolean = False
-        Dim noD As Integer
+        Dim links, oben, rechts, breite, hoehe As Integer
+        Dim fertig As Boolean = False
+        Dim mitte As Integer
         Dim charsFitted As Integer = 0
         Dim linesFilled As Integer = 0
         ' For a printer this unit is a hundredth of an inch, the same unit as MarginBounds and
         ' PageBounds, so those values serve as drawing coordinates directly.
         e.Graphics.PageUnit = GraphicsUnit.Display
         'Drucberreichsbreite
-        rer = e.MarginBounds.Top
-        rec = e.MarginBounds.Left
-        rew = (e.MarginBounds.Right - e.MarginBounds.Left)
-        reb = (e.MarginBounds.Bottom - e.MarginBounds.Top)
-        rel = rec + rew
+        oben = e.MarginBounds.Top
+        links = e.MarginBounds.Left
+        breite = (e.MarginBounds.Right - e.MarginBounds.Left)
+        hoehe = (e.MarginBounds.Bottom - e.MarginBounds.Top)
+        rechts = links + breite
         ' Horizontal middle of the margin area, where the page number is drawn. For example, left
         ' 100 and width 650 give 425.
-        noD = rec + rew / 2
+        mitte = links + breite / 2
         'Kopfdaten
-        e.Graphics.FillRectangle(Brushes.WhiteSmoke, rec, rer, rew, 25)
-        e.Graphics.DrawString("Datei : " & mw.NG_Dateiname, Fonts_global.FONT_A11B, Brushes.Black, rec + 1, rer + 1)
+        e.Graphics.FillRectangle(Brushes.WhiteSmoke, links, oben, breite, 25)
+        e.Graphics.DrawString("Datei : " & mw.NG_Dateiname, Fonts_global.FONT_A11B, Brushes.Black, links + 1, oben + 1)
         ' Right-aligned by subtracting the measured text width from the margin width.
-        e.Graphics.DrawString("Schuljahr " & mw.hauptdaten.Schuljahr, Fonts_global.FONT_A11B, Brushes.Black, rec + (rew - e.Graphics.MeasureString("Schuljahr " & mw.hauptdaten.Schuljahr, Fonts_global.FONT_A11B).Width), rer + 1)
-        Me.Top = rer + 25
+        e.Graphics.DrawString("Schuljahr " & mw.hauptdaten.Schuljahr, Fonts_global.FONT_A11B, Brushes.Black, links + (breite - e.Graphics.MeasureString("Schuljahr " & mw.hauptdaten.Schuljahr, Fonts_global.FONT_A11B).Width), oben + 1)
+        Me.Top = oben + 25
         If stringtoprint.Length = 0 Then
             stringtoprint = tb.Text
-            nochMehr = False
-            snr = 1
+            fertig = False
+            seitennr = 1
         End If
         Dim defaultHeight As Integer = 30
         Dim tsize As Size = e.MarginBounds.Size
@@ -349,24 +349,24 @@ Public Class TAB_Pruefen
         ' charsFitted matches what is actually drawn. If the two ever differ, text is skipped or
         ' repeated between pages.
         e.Graphics.MeasureString(stringtoprint, Fonts_global.FONT_A08B, tsize, StringFormat.GenericTypographic, charsFitted, linesFilled)
-        Dim rec2 As Rectangle = e.MarginBounds
-        rec2.Y += defaultHeight
-        rec2.Height -= 30 + defaultHeight
-        e.Graphics.DrawString(stringtoprint, Fonts_global.FONT_A08B, Brushes.Black, rec2, StringFormat.GenericTypographic)
+        Dim textbereich As Rectangle = e.MarginBounds
+        textbereich.Y += defaultHeight
+        textbereich.Height -= 30 + defaultHeight
+        e.Graphics.DrawString(stringtoprint, Fonts_global.FONT_A08B, Brushes.Black, textbereich, StringFormat.GenericTypographic)
         ' Example: 5000 characters with 3200 fitting leaves 1800 for the next page.
         stringtoprint = stringtoprint.Substring(charsFitted)
         If stringtoprint.Length = 0 Then
-            nochMehr = True
+            fertig = True
         End If
         e.Graphics.DrawString(My.Resources.Copystring, Fonts_global.FONT_A06I, Brushes.Black, e.PageBounds.Width - 50 - e.Graphics.MeasureString(My.Resources.Copystring, Fonts_global.FONT_A06I).Width, e.PageBounds.Height - 61)
         e.Graphics.DrawString(My.Resources.printtext1 & " Version " & My.Application.Info.Version.ToString, Fonts_global.FONT_A06I, Brushes.Black, e.PageBounds.Left + 35, e.PageBounds.Height - 61)
-        e.Graphics.DrawString("- " & snr & " -", Fonts_global.FONT_A08B, Brushes.Black, noD - 10, e.PageBounds.Height - 81)
-        If nochMehr Then
+        e.Graphics.DrawString("- " & seitennr & " -", Fonts_global.FONT_A08B, Brushes.Black, mitte - 10, e.PageBounds.Height - 81)
+        If fertig Then
             e.HasMorePages = False
             Exit Sub
         End If
         e.HasMorePages = True
-        snr += 1
+        seitennr += 1
     End Sub
     Public Overrides ReadOnly Property Type() As Integer
         Get
