@@ -394,7 +394,7 @@ Public Class TAB_Info
     Dim combo As System.Windows.Forms.ComboBox
     Dim check As System.Windows.Forms.CheckBox
     Dim cryp As System.Windows.Forms.CheckBox
-    Dim mtools As System.Windows.Forms.CheckBox
+    Dim alleZeigen As System.Windows.Forms.CheckBox
     Dim datvo As System.Windows.Forms.CheckBox
     Dim farben As System.Windows.Forms.ComboBox
     Public ready As Boolean = False
@@ -491,13 +491,13 @@ Public Class TAB_Info
         ' index from 0 to 6 matching the order of these names.
         farben.SelectedIndex = mw.farbTheme
         AddHandler farben.SelectedIndexChanged, AddressOf set_ct
-        mtools = New CheckBox
-        mtools.Location = New Point(310, 250)
-        TAB_layer.Controls.Add(mtools)
-        mtools.Text = "Unsichtbare Einträge anzeigen"
-        mtools.Width = TAB_layer.Width - 310
-        mtools.Checked = mw.showAll
-        AddHandler mtools.CheckedChanged, AddressOf set_mtool
+        alleZeigen = New CheckBox
+        alleZeigen.Location = New Point(310, 250)
+        TAB_layer.Controls.Add(alleZeigen)
+        alleZeigen.Text = "Unsichtbare Einträge anzeigen"
+        alleZeigen.Width = TAB_layer.Width - 310
+        alleZeigen.Checked = mw.showAll
+        AddHandler alleZeigen.CheckedChanged, AddressOf set_alleZeigen
         cryp = New CheckBox
         cryp.Location = New Point(310, 270)
         TAB_layer.Controls.Add(cryp)
@@ -530,8 +530,8 @@ Public Class TAB_Info
     Private Sub set_es()
         mw.config.einheit = check.Checked
     End Sub
-    Private Sub set_mtool()
-        mw.showAll = mtools.Checked
+    Private Sub set_alleZeigen()
+        mw.showAll = alleZeigen.Checked
         mw.Listenanzeigen(False)
     End Sub
     Private Sub set_cryp()
