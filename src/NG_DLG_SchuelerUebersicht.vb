@@ -1,13 +1,13 @@
 Public Class NG_DLG_SchuelerUebersicht
     Public Gruppe As KGData
-    Dim asd As SData
+    Dim schueler As SData
     Private Sub NG_DLG_SchuelerUebersicht_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         DRefresh()
     End Sub
 
     Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
-        ' Clearing both selections hides the panel and drops asd, so the buttons cannot act on a
-        ' student picked in the other tab.
+        ' Clearing both selections hides the panel and drops schueler, so the buttons cannot act on
+        ' a student picked in the other tab.
         SList_All.SelectedIndex = -1
         SList_Gruppe.SelectedIndex = -1
     End Sub
@@ -17,7 +17,7 @@ Public Class NG_DLG_SchuelerUebersicht
             SchuelerInfo.Visible = True
             ' The list index is used as the group's index, which holds only because DRefresh fills
             ' the list in group order.
-            asd = Gruppe.schuelerdata(SList_Gruppe.SelectedIndex)
+            schueler = Gruppe.schuelerdata(SList_Gruppe.SelectedIndex)
             SchuelerDatenAnzeigen()
 
             If Gruppe.IstKlasse Then
@@ -29,7 +29,7 @@ Public Class NG_DLG_SchuelerUebersicht
             Button3.Visible = False
         Else
             SchuelerInfo.Visible = False
-            asd = Nothing
+            schueler = Nothing
         End If
     End Sub
 
@@ -38,7 +38,7 @@ Public Class NG_DLG_SchuelerUebersicht
             SchuelerInfo.Visible = True
             ' The list index is used as the index into all students, matching the order DRefresh
             ' adds them in.
-            asd = mw.hauptdaten.Schueler(SList_All.SelectedIndex)
+            schueler = mw.hauptdaten.Schueler(SList_All.SelectedIndex)
             SchuelerDatenAnzeigen()
 
             Button2.Visible = True
@@ -54,29 +54,29 @@ Public Class NG_DLG_SchuelerUebersicht
             End If
         Else
             SchuelerInfo.Visible = False
-            asd = Nothing
+            schueler = Nothing
         End If
     End Sub
 
     Private Sub SchuelerDatenAnzeigen()
-        SchuelerInfo.Text = asd.GetName
+        SchuelerInfo.Text = schueler.GetName
 
-        SID.Text = asd.ID
-        NName.Text = asd.Nachname
-        VName.Text = asd.Vorname
+        SID.Text = schueler.ID
+        NName.Text = schueler.Nachname
+        VName.Text = schueler.Vorname
 
         Klassen.Items.Clear()
-        Klassen.Items.Add(asd.Klasse)
+        Klassen.Items.Add(schueler.Klasse)
         For i = 0 To mw.hauptdaten.KlassenInSchuelerDaten - 1
             Klassen.Items.Add(mw.hauptdaten.DKlasse(i))
         Next
         ' Index 0 is the student's own class, so the box starts with it selected; Button1 reads
         ' SelectedItem, not the typed text.
         Klassen.SelectedIndex = 0
-        Klassen.Text = asd.Klasse
-        AR.Text = asd.AR
+        Klassen.Text = schueler.Klasse
+        AR.Text = schueler.AR
         ' NumericUpDown throws if the stored grade level lies outside 9 to 14.
-        JS.Value = asd.JS
+        JS.Value = schueler.JS
     End Sub
 
     ''' <summary>
@@ -84,15 +84,15 @@ Public Class NG_DLG_SchuelerUebersicht
     ''' </summary>
     Private Sub SID_TextChanged(sender As Object, e As EventArgs) Handles SID.Leave
         If Not IsNumeric(SID.Text) Then
-            SID.Text = asd.ID
+            SID.Text = schueler.ID
         Else
-            If SID.Text = 0 Then SID.Text = asd.ID
+            If SID.Text = 0 Then SID.Text = schueler.ID
         End If
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        If asd IsNot Nothing Then
-            mw.hauptdaten.SchuelerVonId(asd.ID).Update(SID.Text, NName.Text, VName.Text, Klassen.SelectedItem.ToString, AR.Text, JS.Value)
-            asd = mw.hauptdaten.SchuelerVonId(asd.ID)
+        If schueler IsNot Nothing Then
+            mw.hauptdaten.SchuelerVonId(schueler.ID).Update(SID.Text, NName.Text, VName.Text, Klassen.SelectedItem.ToString, AR.Text, JS.Value)
+            schueler = mw.hauptdaten.SchuelerVonId(schueler.ID)
             mw.hauptdaten.KlSchuelerAktualisieren()
             DRefresh()
         End If
@@ -125,9 +125,9 @@ Public Class NG_DLG_SchuelerUebersicht
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        If asd IsNot Nothing Then
-            If asd.ID > 0 Then
-                Gruppe.neuerSchueler(asd.ID, Nothing, Nothing)
+        If schueler IsNot Nothing Then
+            If schueler.ID > 0 Then
+                Gruppe.neuerSchueler(schueler.ID, Nothing, Nothing)
                 DRefresh()
             End If
         End If
@@ -138,13 +138,13 @@ Public Class NG_DLG_SchuelerUebersicht
         ' the data), the group list sets it to "Entfernen" (remove from the group), so both texts
         ' must match those handlers.
         If Button2.Text = "Löschen" Then
-            If MsgBox("Soll der Schüler " + asd.Schuelername + " vollständig aus dem Datenbestand entfernt werden?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
-                mw.hauptdaten.SchuelerEntfernen(asd.ID)
+            If MsgBox("Soll der Schüler " + schueler.Schuelername + " vollständig aus dem Datenbestand entfernt werden?", MsgBoxStyle.YesNo, My.Resources.progname) = MsgBoxResult.Yes Then
+                mw.hauptdaten.SchuelerEntfernen(schueler.ID)
                 mw.hauptdaten.KlSchuelerAktualisieren()
                 DRefresh()
             End If
         Else
-            Gruppe.schuelerentf(asd.ID)
+            Gruppe.schuelerentf(schueler.ID)
             DRefresh()
         End If
     End Sub
