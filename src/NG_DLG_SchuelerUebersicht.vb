@@ -82,7 +82,7 @@ Public Class NG_DLG_SchuelerUebersicht
     ''' <summary>
     ''' Runs on Leave; a non-numeric or zero entry falls back to the stored ID.
     ''' </summary>
-    Private Sub SID_TextChanged(sender As Object, e As EventArgs) Handles SID.Leave
+    Private Sub SID_Leave(sender As Object, e As EventArgs) Handles SID.Leave
         If Not IsNumeric(SID.Text) Then
             SID.Text = schueler.ID
         Else
