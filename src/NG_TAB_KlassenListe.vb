@@ -87,19 +87,19 @@ Partial Public Class NG_TAB_KlassenListe
         v_stand = New System.DateTime
         v_stand = Date.Today
         e.Graphics.PageScale = 1
-        m = CType(e.Graphics.MeasureString(mw.hauptdaten.Schule, FONT_A11B).Width, Integer)
+        m = e.Graphics.MeasureString(mw.hauptdaten.Schule, FONT_A11B).Width
         ' Centred text: x = lo + (pwidth - width)/2, e.g. pwidth 650 and text width 200 give
         ' lo+225.
         e.Graphics.DrawString(mw.hauptdaten.Schule, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo + (pwidth - m) / 2, top + 1)
         e.Graphics.DrawString("Klasse : " & TAB_Klasse.Klasse, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo + 1, top + 21)
-        m = CType(e.Graphics.MeasureString(List_Title, FONT_A11B).Width, Integer)
+        m = e.Graphics.MeasureString(List_Title, FONT_A11B).Width
         e.Graphics.DrawString(List_Title, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo + (pwidth - m) / 2, top + 41)
-        m = CType(e.Graphics.MeasureString("Stand : " & v_stand.Date, FONT_A11B).Width, Integer)
+        m = e.Graphics.MeasureString("Stand : " & v_stand.Date, FONT_A11B).Width
         ' Right-aligned 2 units inside the right margin. The header has three lines at top+1, +21
         ' and +41: school and date, then class, year and teacher, then the title.
         e.Graphics.DrawString("Stand : " & v_stand.Date, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo - 2 + pwidth - m, top + 1)
         e.Graphics.DrawString("Schuljahr " & mw.hauptdaten.Schuljahr, FONT_A11B, FuellFarben(mw.farbTheme, 5), (lo) + ((pwidth) - (e.Graphics.MeasureString("Schuljahr " & mw.hauptdaten.Schuljahr, FONT_A11B).Width)) / 2, top + 21)
-        m = CType(e.Graphics.MeasureString("Lehrer : " & mw.hauptdaten.Lehrer, FONT_A11B).Width, Integer)
+        m = e.Graphics.MeasureString("Lehrer : " & mw.hauptdaten.Lehrer, FONT_A11B).Width
         e.Graphics.DrawString("Lehrer : " & mw.hauptdaten.Lehrer, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo - 1 + pwidth - m, top + 21)
 
         i = 0
@@ -121,8 +121,8 @@ Partial Public Class NG_TAB_KlassenListe
                 e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), CSng(lo + 220 + m * ((pwidth - 220) / List_Spalten)), CSng(top + 70), CSng((pwidth - 220) / List_Spalten), 20)
                 ' Centre of column m, rounded to an Integer; in the 720/2 example column 0 is
                 ' centred at lo+345.
-                tr = CType(lo + 220 + (m + 0.5) * ((pwidth - 220) / List_Spalten), Double)
-                e.Graphics.DrawString(List_STitle(m), FONT_A08B, FuellFarben(mw.farbTheme, 5), CType((tr - e.Graphics.MeasureString(List_STitle(m), FONT_A08B).Width / 2), Single), top + 73)
+                tr = lo + 220 + (m + 0.5) * ((pwidth - 220) / List_Spalten)
+                e.Graphics.DrawString(List_STitle(m), FONT_A08B, FuellFarben(mw.farbTheme, 5), tr - e.Graphics.MeasureString(List_STitle(m), FONT_A08B).Width / 2, top + 73)
             Next
         Else
             ' Without user columns one blank cell fills the rest of the row, so the table still
@@ -227,15 +227,15 @@ Partial Public Class NG_TAB_KlassenListe
         v_stand = Date.Today
         e.Graphics.PageScale = 1
 
-        m = CType(e.Graphics.MeasureString(mw.hauptdaten.Schule, FONT_A11B).Width, Integer)
+        m = e.Graphics.MeasureString(mw.hauptdaten.Schule, FONT_A11B).Width
         e.Graphics.DrawString(mw.hauptdaten.Schule, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo + (pwidth - m) / 2, top + 1)
         e.Graphics.DrawString("Klasse : " & TAB_Klasse.Klasse, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo + 1, top + 21)
-        m = CType(e.Graphics.MeasureString(List_Title, FONT_A11B).Width, Integer)
+        m = e.Graphics.MeasureString(List_Title, FONT_A11B).Width
         e.Graphics.DrawString(List_Title, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo + (pwidth - m) / 2, top + 41)
-        m = CType(e.Graphics.MeasureString("Stand : " & v_stand.Date, FONT_A11B).Width, Integer)
+        m = e.Graphics.MeasureString("Stand : " & v_stand.Date, FONT_A11B).Width
         e.Graphics.DrawString("Stand : " & v_stand.Date, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo - 2 + pwidth - m, top + 1)
         e.Graphics.DrawString("Schuljahr " & mw.hauptdaten.Schuljahr, FONT_A11B, FuellFarben(mw.farbTheme, 5), (lo) + ((pwidth) - (e.Graphics.MeasureString("Schuljahr " & mw.hauptdaten.Schuljahr, FONT_A11B).Width)) / 2, top + 21)
-        m = CType(e.Graphics.MeasureString("Lehrer : " & mw.hauptdaten.Lehrer, FONT_A11B).Width, Integer)
+        m = e.Graphics.MeasureString("Lehrer : " & mw.hauptdaten.Lehrer, FONT_A11B).Width
 
         e.Graphics.DrawString("Lehrer : " & mw.hauptdaten.Lehrer, FONT_A11B, FuellFarben(mw.farbTheme, 5), lo - 1 + pwidth - m, top + 21)
 
@@ -252,8 +252,8 @@ Partial Public Class NG_TAB_KlassenListe
         If List_Spalten > 0 Then
             For m = 0 To List_Spalten - 1
                 e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), CSng(lo + 220 + m * ((pwidth - 220) / List_Spalten)), CSng(top + 70), CSng((pwidth - 220) / List_Spalten), 20)
-                tr = CType(lo + 220 + (m + 0.5) * ((pwidth - 220) / List_Spalten), Double)
-                e.Graphics.DrawString(List_STitle(m), FONT_A08B, FuellFarben(mw.farbTheme, 5), CType((tr - e.Graphics.MeasureString(List_STitle(m), FONT_A08B).Width / 2), Single), top + 73)
+                tr = lo + 220 + (m + 0.5) * ((pwidth - 220) / List_Spalten)
+                e.Graphics.DrawString(List_STitle(m), FONT_A08B, FuellFarben(mw.farbTheme, 5), tr - e.Graphics.MeasureString(List_STitle(m), FONT_A08B).Width / 2, top + 73)
             Next
         Else
             e.Graphics.DrawRectangle(LinienFarben(mw.farbTheme, 5), lo + 220, top + 70, pwidth - 220, 20)
