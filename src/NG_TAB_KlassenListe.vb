@@ -84,7 +84,6 @@ Partial Public Class NG_TAB_KlassenListe
         lo = e.MarginBounds.Left
         pwidth = e.MarginBounds.Right - e.MarginBounds.Left
         height = e.MarginBounds.Bottom - e.MarginBounds.Top
-        v_stand = New System.DateTime
         v_stand = Date.Today
         e.Graphics.PageScale = 1
         m = e.Graphics.MeasureString(mw.hauptdaten.Schule, FONT_A11B).Width
@@ -170,7 +169,6 @@ Partial Public Class NG_TAB_KlassenListe
         Next
 
         If DLG_klassenliste_spalten.ShowDialog = Windows.Forms.DialogResult.OK Then
-            i = 0
             For i = 0 To DLG_klassenliste_spalten.ListBox1.Items.Count - 1
                 List_STitle(i) = DLG_klassenliste_spalten.ListBox1.Items(i).ToString
             Next
@@ -223,7 +221,6 @@ Partial Public Class NG_TAB_KlassenListe
     Private Sub Ausgabe(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal top As Integer, ByVal lo As Integer, ByVal pwidth As Integer, ByVal height As Integer)
         Dim i, h, m, tr As Integer
         Dim v_stand As Date
-        v_stand = New System.DateTime
         v_stand = Date.Today
         e.Graphics.PageScale = 1
 
