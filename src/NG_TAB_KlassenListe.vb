@@ -48,8 +48,8 @@ Partial Public Class NG_TAB_KlassenListe
 
         TAB_Menu.Items.Add("Spalten bearbeiten", Nothing, AddressOf QuerrySpalten)
         TAB_Menu.Items.Add("Überschrift bearbeiten", Nothing, AddressOf QuerryTitle)
-        TAB_Menu.Items.Add("Namen in Zwischenablage", Nothing, AddressOf Me.InZwischenA)
-        TAB_Menu.Items.Add("ID und Namen in Zwischenablage", Nothing, AddressOf Me.InZwischenAb)
+        TAB_Menu.Items.Add("Namen in Zwischenablage", Nothing, AddressOf Me.NamenInZwischenablage)
+        TAB_Menu.Items.Add("ID und Namen in Zwischenablage", Nothing, AddressOf Me.IdUndNamenInZwischenablage)
 
     End Sub
     Private Sub vorschau()
@@ -194,7 +194,7 @@ Partial Public Class NG_TAB_KlassenListe
         Ausgabe(e, top, lo, width, height)
     End Sub
 
-    Private Sub InZwischenA()
+    Private Sub NamenInZwischenablage()
         Dim s As String = ""
         For i = 0 To TAB_Klasse.Schuelerzahl - 1
             ' Names are separated by a line feed only, with a trailing one after the last name.
@@ -204,7 +204,7 @@ Partial Public Class NG_TAB_KlassenListe
         Clipboard.Clear()
         If s <> "" Then Clipboard.SetText(s)
     End Sub
-    Private Sub InZwischenAb()
+    Private Sub IdUndNamenInZwischenablage()
         Dim s As String = ""
         For i = 0 To TAB_Klasse.Schuelerzahl - 1
             ' One "ID;Name" pair per line, in roster order.
