@@ -77,9 +77,9 @@ Public Class NG_DLG_HalbjahresExport
         Dim anzahl1(20, 40) As Integer
         Dim FZeugn(20, 40), FLZ(20, 40) As String
 
-        Dim UCS2Code As System.Text.Encoding
+        Dim Codierung As System.Text.Encoding
 
-        UCS2Code = System.Text.Encoding.GetEncoding(1252)
+        Codierung = System.Text.Encoding.GetEncoding(1252)
 
         If mw.hauptdaten(klasse).JahrgangsStufe < 0 And mw.hauptdaten(klasse).IstKlasse Then
             MsgBox("Die Klasse " & mw.hauptdaten(klasse).Klasse & " enthält Schüler aus verschiedenen Jahrgangsstufen!" & vbLf & vbCr & "Dies ist bei echten Klassen nicht zulässig. Abbruch!", MsgBoxStyle.Critical, My.Resources.progname)
@@ -121,7 +121,7 @@ Public Class NG_DLG_HalbjahresExport
             f = mw.hauptdaten(klasse).Fach(fach).Fach
             f = Replace(f, "/", "_")
             dName = fo & Klasse2(i) & "_" & Name(i) & "-" & f & ".txt"
-            ZeilenText = New IO.StreamWriter(dName, False, UCS2Code)
+            ZeilenText = New IO.StreamWriter(dName, False, Codierung)
             For j = 0 To anzahl(i) - 1
                 ZeilenText.Write(anzahl1(i, j) & ";" & FZeugn(i, j) & ";" & FLZ(i, j) & vbNewLine)
             Next j
@@ -133,15 +133,15 @@ Public Class NG_DLG_HalbjahresExport
         ' Erzeugt eine Sammeldatei für alle gewählten Datensätze
         Dim dName As String
         Dim Datei As System.IO.StreamWriter
-        Dim UCS2Code As System.Text.Encoding
+        Dim Codierung As System.Text.Encoding
 
         ' The file is written in Windows code page 1252, not Unicode.
-        UCS2Code = System.Text.Encoding.GetEncoding(1252)
+        Codierung = System.Text.Encoding.GetEncoding(1252)
 
         ' Datei initialisieren
         dName = fo & mw.hauptdaten.Lehrer & "_Export.txt"
         ' An existing export with the same teacher name is overwritten.
-        Datei = New System.IO.StreamWriter(dName, False, UCS2Code)
+        Datei = New System.IO.StreamWriter(dName, False, Codierung)
 
         ' Index i addresses d_Klasse/d_Fach directly, relying on the order set up in Load.
         For i As Integer = 0 To Me.AuswahlKlFa.Items.Count - 1
