@@ -69,12 +69,12 @@ Public Class NG_DLG_HalbjahresExport
     ' Erzeugt eine Datei für die angegebene Klasse und das angegebene Fach
     ' Verzeichnisse der Dateien und Dateiname
     Private Sub DateiErzeugen(ByVal fo As String, ByVal klasse As Integer, ByVal fach As Integer)
-        Dim i, j, fehler, k As Integer
+        Dim i, j, gruppenzahl, k As Integer
         Dim dName, f As String
-        Dim ZeilenText As System.IO.StreamWriter
-        Dim Name(20), Klasse2(20) As String
+        Dim Datei As System.IO.StreamWriter
+        Dim Richtung(20), Klassenname(20) As String
         Dim anzahl(20) As Integer
-        Dim anzahl1(20, 40) As Integer
+        Dim SchuelerID(20, 40) As Integer
         Dim FZeugn(20, 40), FLZ(20, 40) As String
 
         Dim Codierung As System.Text.Encoding
@@ -87,23 +87,23 @@ Public Class NG_DLG_HalbjahresExport
         End If
 
         ' Klassen und Alle Kurzbezeichnungen speichern
-        fehler = 0
+        gruppenzahl = 0
         For i = 0 To mw.hauptdaten(klasse).Schuelerzahl - 1
             j = -1
-            For k = 0 To fehler - 1
+            For k = 0 To gruppenzahl - 1
                 ' Kurzbezeichnungen vergleichen
-                If mw.hauptdaten(klasse).schuelerdata(i).AR = Name(k) And mw.hauptdaten(klasse).schuelerdata(i).Klasse = Klasse2(k) Then
+                If mw.hauptdaten(klasse).schuelerdata(i).AR = Richtung(k) And mw.hauptdaten(klasse).schuelerdata(i).Klasse = Klassenname(k) Then
                     j = k
                 End If
             Next k
             If j = -1 Then
-                Name(fehler) = mw.hauptdaten(klasse).schuelerdata(i).AR
-                Klasse2(fehler) = mw.hauptdaten(klasse).schuelerdata(i).Klasse
-                j = fehler
+                Richtung(gruppenzahl) = mw.hauptdaten(klasse).schuelerdata(i).AR
+                Klassenname(gruppenzahl) = mw.hauptdaten(klasse).schuelerdata(i).Klasse
+                j = gruppenzahl
                 anzahl(j) = 0
-                fehler = fehler + 1
+                gruppenzahl = gruppenzahl + 1
             End If
-            anzahl1(j, anzahl(j)) = mw.hauptdaten(klasse).schuelerdata(i).ID
+            SchuelerID(j, anzahl(j)) = mw.hauptdaten(klasse).schuelerdata(i).ID
             If mw.hauptdaten(klasse).Fach(fach).HauptlisteSenden.Hj_zaehlen(mw.hauptdaten(klasse).schuelerdata(i).ID, 0) Then
                 FZeugn(j, anzahl(j)) = mw.hauptdaten(klasse).Fach(fach).HauptlisteSenden.HalbjahresErgebnisStr(mw.hauptdaten(klasse).schuelerdata(i).ID, 0, False)
             Else
@@ -116,16 +116,16 @@ Public Class NG_DLG_HalbjahresExport
             End If
             anzahl(j) += 1
         Next i
-        For i = 0 To fehler - 1
+        For i = 0 To gruppenzahl - 1
             ' Dateiname zusammenstellen
             f = mw.hauptdaten(klasse).Fach(fach).Fach
             f = Replace(f, "/", "_")
-            dName = fo & Klasse2(i) & "_" & Name(i) & "-" & f & ".txt"
-            ZeilenText = New IO.StreamWriter(dName, False, Codierung)
+            dName = fo & Klassenname(i) & "_" & Richtung(i) & "-" & f & ".txt"
+            Datei = New IO.StreamWriter(dName, False, Codierung)
             For j = 0 To anzahl(i) - 1
-                ZeilenText.Write(anzahl1(i, j) & ";" & FZeugn(i, j) & ";" & FLZ(i, j) & vbNewLine)
+                Datei.Write(SchuelerID(i, j) & ";" & FZeugn(i, j) & ";" & FLZ(i, j) & vbNewLine)
             Next j
-            ZeilenText.Close()
+            Datei.Close()
         Next i
     End Sub
 
