@@ -10,31 +10,31 @@ Public Class NG_DLG_NeuerDatensatz_5_Gruppen
     ''' </summary>
     Dim iFach(100) As String
     Dim iFachkurz(100) As String
-    Dim dd As Boolean = False
+    Dim angelegt As Boolean = False
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         ' Cleared on every click so an earlier success cannot carry over.
-        dd = False
+        angelegt = False
         ' An empty name, or a subject typed instead of picked (SelectedIndex -1), does nothing.
         ' The dialog stays open without a message.
         If TextBox1.Text <> "" AndAlso ComboBox1.SelectedIndex >= 0 Then
             ' When this returns False, no subject is added and the dialog stays open.
             If mw.hauptdaten.GruppeAnlegen(TextBox1.Text, False) Then
-                Dim data As KGData = mw.hauptdaten.GruppebYName(TextBox1.Text)
+                Dim gruppe As KGData = mw.hauptdaten.GruppebYName(TextBox1.Text)
 
                 ' The short name is looked up by the combo position. This works only because the
                 ' combo items are added in iFach order, and iFach and iFachkurz are parallel lists
                 ' of equal length. Short names are not unique: "S" appears at two positions.
-                data.neuesFach(ComboBox1.SelectedItem.ToString() _
+                gruppe.neuesFach(ComboBox1.SelectedItem.ToString() _
                                            , iFachkurz(ComboBox1.SelectedIndex) _
                                           , NumericUpDown1.Value _
                                           , CB_PrFa.Checked)
 
-                dd = True
+                angelegt = True
                 End If
 
         End If
-        If dd Then
+        If angelegt Then
             ' Setting DialogResult does not end this handler. The member dialog below opens while
             ' this one is still shown.
             Me.DialogResult = DialogResult.OK
