@@ -18,16 +18,16 @@ Public Class NG_DLG_NeuerDatensatz_2
         '/* hier wird die Listbox mit Klassen gefüllt -> soltle befüllt werden -> */
         ListBox1.Items.Clear()
         For i = 0 To mw.hauptdaten.KlassenInSchuelerDaten - 1
-            Dim doAdd As Boolean = False
+            Dim vorhanden As Boolean = False
             For j = 0 To mw.hauptdaten.Gruppenzahl - 1
-                ' doAdd turns True when a group for this class already exists, which keeps the
+                ' vorhanden turns True when a group for this class already exists, which keeps the
                 ' class out of the list.
                 If mw.hauptdaten(j).Klasse = mw.hauptdaten.DKlasse(i) Then
                     '' nicht doppelt hinzufügen 
-                    doAdd = True
+                    vorhanden = True
                 End If
             Next
-            If Not doAdd Then ListBox1.Items.Add(mw.hauptdaten.DKlasse(i))
+            If Not vorhanden Then ListBox1.Items.Add(mw.hauptdaten.DKlasse(i))
         Next
     End Sub
 End Class
