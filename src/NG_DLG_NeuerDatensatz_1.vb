@@ -31,8 +31,8 @@ Public Class NG_DLG_NeuerDatensatz_1
     Function GetUserName() As String
         Dim _login = New System.Security.Principal.WindowsPrincipal(System.Security.Principal.WindowsIdentity.GetCurrent())
         ' Without a backslash IndexOf gives -1, so the whole name is kept.
-        Dim _length = _login.Identity.Name.IndexOf("\")
-        Return _login.Identity.Name.Substring(_length + 1)
+        Dim _backslash = _login.Identity.Name.IndexOf("\")
+        Return _login.Identity.Name.Substring(_backslash + 1)
     End Function
 
     Private Sub NG_DLG_NeuerDatensatz_1_Load(sender As Object, e As EventArgs) Handles Me.Load
