@@ -18,8 +18,8 @@ Public Class NG_DLG_NeuerDatensatz_1
             mw.SchuelerEinlesen(My.Computer.FileSystem.CombinePath(My.Computer.FileSystem.CurrentDirectory, "schueler.prn"), True)
         Else
             '/* nochmal auf eine andere Datei prüfen -> eventuell den schülereinlesen Dialog starten
-            Dim dRes As MsgBoxResult = mw.SchuelerEinlesenDlg.ShowDialog()
-            If mw.SchuelerEinlesenDlg.FileName <> "" And dRes = MsgBoxResult.Ok Then
+            Dim dRes As DialogResult = mw.SchuelerEinlesenDlg.ShowDialog()
+            If mw.SchuelerEinlesenDlg.FileName <> "" And dRes = DialogResult.OK Then
                 mw.SchuelerEinlesen(mw.SchuelerEinlesenDlg.FileName, True)
             End If
         End If
