@@ -174,7 +174,7 @@ Public Partial Class NG_TAB_Hauptliste
                     If DLG_Aendern1.ShowDialog = DialogResult.OK Then
                         pl.mg(x, wbag, False) = neueGewichtung
                         ' Rows are updated only when the stored header weight differs from the old
-                        ' one after set_mg.
+                        ' one after the mg setter.
                         If pl.mg(x) <> CDbl(DLG_Aendern1.inhalt) Then
 
                             Select Case DLG_Aendern1.wahl
@@ -313,7 +313,7 @@ Public Partial Class NG_TAB_Hauptliste
 
             Dim sl As Integer = CInt(dyntext(x, 2).Text)
 
-            ' Takes the pupil id directly, as get_Hj_gueltigID does in fuellen.
+            ' Takes the pupil id directly, as Hj_gueltigID does in fuellen.
             pl.Hj_gueltigID(sl, f) = Gueltigkeitsfeld.Checked
             fuellen(x)
             dialog = False
@@ -328,7 +328,7 @@ Public Partial Class NG_TAB_Hauptliste
             splitstring = Split(sender.name, ";")
             Dim x As Integer = CInt(splitstring(0))
             Dim f As Integer = CInt(splitstring(1))
-            ' Box names carry the exam index 0, 1, 3 or 4 used by get_SaStr. Subtracting one above
+            ' Box names carry the exam index 0, 1, 3 or 4 used by SaStr. Subtracting one above
             ' 2 turns it into column 0 to 3, so name "5;4" means row 5, column 3.
             If f > 2 Then f -= 1
             ' With more than two exams, Return and Down step from the first to the second box of a
@@ -1114,7 +1114,7 @@ Public Partial Class NG_TAB_Hauptliste
 
         If pl.AnzSchueler > 1 Then
             ' Bubble sort with String.Compare. Swaps happen only on a strict less-than, so equal
-            ' names keep their get_SchuelerId order.
+            ' names keep their SchuelerId order.
             Do
                 weiter = False
                 For i = pl.AnzSchueler - 1 To 1 Step -1

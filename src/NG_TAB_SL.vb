@@ -220,8 +220,8 @@ Public Class NG_TAB_SL : Inherits TAB_Master
                     AddHandler Me.dyntextfeld(z, sp).PreviewKeyDown, AddressOf Me.Tastendruck
                     AddHandler Me.dyntextfeld(z, sp).Enter, AddressOf Me.Feldenter
                 Next
-                ' dyntext(z, 2) holds get_ergebnisStr and sits in the right column under "Erg."
-                ' (x = 243 + steile * 40). dyntext(z, 3) holds get_DergebnisStr in the column
+                ' dyntext(z, 2) holds ergebnisStr and sits in the right column under "Erg."
+                ' (x = 243 + steile * 40). dyntext(z, 3) holds DergebnisStr in the column
                 ' before it, under "Schnitt" (x = 203 + steile * 40).
                 ControlObject = New Label() With {
                     .Name = String.Concat({"dyntext", z, "-2#", z}),
@@ -325,7 +325,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
             e.Graphics.DrawString(Me.li.prozent56str, Fonts_global.FONT_A08N, NG_Farben.FuellFarben(mw.farbTheme, 5), 663.0! - e.Graphics.MeasureString(Me.li.prozent56str, Fonts_global.FONT_A08N).Width / 2.0!, 41.0!)
             e.Graphics.DrawLine(New Pen(Color.Black), 230, 45, 230, 140)
             e.Graphics.DrawLine(New Pen(Color.Black), 230, 140, 420, 140)
-            ' ma is the largest per-grade count from get_anznote (grades 1 to 6). All bar heights
+            ' ma is the largest per-grade count from anznote (grades 1 to 6). All bar heights
             ' are scaled so that a count of ma is 90 pixels above the baseline at y 140.
             Dim ma As Integer = 0
             For sp = 1 To 6
@@ -657,7 +657,7 @@ Public Class NG_TAB_SL : Inherits TAB_Master
 
     End Sub
     Private Sub WarnenUb(sender As Object, e As EventArgs)
-        ' warnUb is passed to set_eintragstr for every later entry in this tab.
+        ' warnUb is passed to the eintragstr setter for every later entry in this tab.
         warnUb = Not warnUb
         DirectCast(TAB_Menu.Items(12), ToolStripMenuItem).Checked = warnUb
     End Sub

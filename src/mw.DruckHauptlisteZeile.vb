@@ -59,7 +59,7 @@ Partial Public Class mw
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 450, y + 3, 20, 20)
                 e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), recmarginx + 450, y + 27, 20, 20)
 
-                ' The test and mark getters take the index from get_SchuelerIndex, while the
+                ' The test and mark getters take the index from SchuelerIndex, while the
                 ' average and result getters further down take SID itself.
                 e.Graphics.DrawString(nghl.SaStr(nghl.SchuelerIndex(SID), 0, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 215) - e.Graphics.MeasureString(nghl.SaStr(nghl.SchuelerIndex(SID), 0, False), FONT_A08N).Width / 2, y + 6)
                 e.Graphics.DrawString(nghl.SaStr(nghl.SchuelerIndex(SID), 1, False), FONT_A08N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 215) - e.Graphics.MeasureString(nghl.SaStr(nghl.SchuelerIndex(SID), 1, False), FONT_A08N).Width / 2, y + 30)
@@ -126,7 +126,7 @@ Partial Public Class mw
             e.Graphics.DrawString(nghl.SchnittHalbjahrStr(SID, 1), FONT_A06N, NG_Farben.FuellFarben(farbTheme, 5), CSng(recmarginx + 660) - e.Graphics.MeasureString(nghl.SchnittHalbjahrStr(SID, 1), FONT_A06N).Width / 2, y + 4)
 
             ' Results from 0 to 3 are drawn in color 7 as failing, and negative results get the
-            ' normal color. And evaluates both sides, so get_HalbjahresErgebnis is called twice.
+            ' normal color. And evaluates both sides, so HalbjahresErgebnis is called twice.
             If nghl.HalbjahresErgebnis(SID, 0) >= 0 And nghl.HalbjahresErgebnis(SID, 0) < 4 Then
                 e.Graphics.DrawString(nghl.HalbjahresErgebnisStr(SID, 0, False), FONT_A10B, NG_Farben.FuellFarben(farbTheme, 7), CSng(recmarginx + 415) - e.Graphics.MeasureString(nghl.HalbjahresErgebnisStr(SID, 0, False), FONT_A10B).Width / 2, y + 27)
             Else

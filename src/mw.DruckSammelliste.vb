@@ -89,7 +89,7 @@ Partial Class mw
             Next
             'Drucke Ergebnisse
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 200 + ngsl.steile * 40, oben + 65, 40, 20)
-            ' The Zw. column shows get_DergebnisStr and the Erg. column shows get_ergebnisStr,
+            ' The Zw. column shows DergebnisStr and the Erg. column shows ergebnisStr,
             ' whatever the row comments below call them.
             e.Graphics.DrawString("Zw.", Fonts_global.FONT_A08B, NG_Farben.FuellFarben(farbTheme, 5), rand + 220 + ngsl.steile * 40 - e.Graphics.MeasureString("Zw.", Fonts_global.FONT_A08B).Width / 2, oben + 67)
             e.Graphics.DrawRectangle(NG_Farben.LinienFarben(farbTheme, 5), rand + 240 + ngsl.steile * 40, oben + 65, 40, 20)
