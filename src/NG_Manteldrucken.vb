@@ -47,7 +47,7 @@ Public Class NG_Manteldrucken
         Dim g As Graphics = e.Graphics
         Dim kl As KGData = li.top.top
         Dim fa As FData = li.top
-        Dim kadarstrich As New Pen(Color.Black) : kadarstrich.DashPattern = New Single() {1, 1, 1}
+        Dim punktlinie As New Pen(Color.Black) : punktlinie.DashPattern = New Single() {1, 1, 1}
         Dim s As String
         Dim i As Integer
         ' Display units are hundredths of an inch on a printer, the unit of MarginBounds.
@@ -84,7 +84,7 @@ Public Class NG_Manteldrucken
         For i = 0 To 4
             g.DrawString(zeilen(i, 0) & ":", FONT_A11B, Brushes.Black, x + 20, yz)
             g.DrawString(zeilen(i, 1), FONT_A11B, Brushes.Black, x + 230, yz)
-            g.DrawLine(kadarstrich, x + 225, yz + 18, x + b - 20, yz + 18)
+            g.DrawLine(punktlinie, x + 225, yz + 18, x + b - 20, yz + 18)
             yz = yz + 30
         Next
         ' The subject matter may run over several lines, wrapped within a box of four lines.
@@ -131,7 +131,7 @@ Public Class NG_Manteldrucken
         For i = 0 To 2
             g.DrawString(vorgelegt(i, 0) & ":", FONT_A11B, Brushes.Black, x + 20, yz)
             g.DrawString(vorgelegt(i, 1), FONT_A11B, Brushes.Black, x + 330, yz)
-            g.DrawLine(kadarstrich, x + 325, yz + 18, x + b - 20, yz + 18)
+            g.DrawLine(punktlinie, x + 325, yz + 18, x + b - 20, yz + 18)
             yz = yz + 30
         Next
 
@@ -140,7 +140,7 @@ Public Class NG_Manteldrucken
         Dim unterschrift() As String = {"Lehrkraft", "Fachbetreuer", "Schulleiter"}
         For i = 0 To 2
             Dim xs As Integer = x + 20 + i * ((b - 40) \ 3)
-            g.DrawLine(kadarstrich, xs, yz, xs + (b - 40) \ 3 - 30, yz)
+            g.DrawLine(punktlinie, xs, yz, xs + (b - 40) \ 3 - 30, yz)
             g.DrawString(unterschrift(i), FONT_A08N, Brushes.Black, xs, yz + 3)
         Next
 
@@ -149,6 +149,6 @@ Public Class NG_Manteldrucken
                      e.PageBounds.Width - 50 - g.MeasureString(My.Resources.Copystring, FONT_A06I).Width, e.PageBounds.Height - 61)
         g.DrawString(My.Resources.printtext1 & " Version " & My.Application.Info.Version.ToString(), FONT_A06I, Brushes.Black,
                      e.PageBounds.Left + 35, e.PageBounds.Height - 61)
-        kadarstrich.Dispose()
+        punktlinie.Dispose()
     End Sub
 End Class

@@ -51,7 +51,7 @@ Public Class NG_NotenblattplusDruckDlg
 
     Private Sub streifenPrint(ByVal sender As Object, ByVal e As PrintPageEventArgs)
         Dim g As Graphics = e.Graphics
-        Dim kadarstrich As New Pen(Color.Black) : kadarstrich.DashPattern = New Single() {1, 1, 1}
+        Dim punktlinie As New Pen(Color.Black) : punktlinie.DashPattern = New Single() {1, 1, 1}
         ' Display units are hundredths of an inch on a printer, the unit of MarginBounds.
         g.PageUnit = GraphicsUnit.Display
         Dim x As Integer = e.MarginBounds.Left
@@ -96,13 +96,13 @@ Public Class NG_NotenblattplusDruckDlg
                 yb = yb + 50
             Next
             y = y + streifenHoehe(bloecke)
-            g.DrawLine(kadarstrich, x, y - 8, x + b, y - 8)
+            g.DrawLine(punktlinie, x, y - 8, x + b, y - 8)
             naechster = naechster + 1
         Loop
 
         ' Resetting naechster lets the next print run start again with the first student.
         e.HasMorePages = naechster < gewaehlt.Count
         If Not e.HasMorePages Then naechster = 0
-        kadarstrich.Dispose()
+        punktlinie.Dispose()
     End Sub
 End Class

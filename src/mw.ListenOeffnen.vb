@@ -162,7 +162,7 @@ Partial Public Class mw
         Dim anzahlJeNote As Integer()
 
         ' The dash pattern gives a fine dotted line, used for fill-in and signature lines.
-        Dim kadarstrich As New System.Drawing.Pen(Drawing.Color.Black) : kadarstrich.DashPattern = New Single() {1, 1, 1}
+        Dim punktlinie As New System.Drawing.Pen(Drawing.Color.Black) : punktlinie.DashPattern = New Single() {1, 1, 1}
 
         Dim i As Integer
 
@@ -227,21 +227,21 @@ Partial Public Class mw
         e.Graphics.DrawString(s, FONT_A11B, Brushes.Black, x_start + 140, y_start + 220)
         ' The dotted line is a blank for a handwritten date. A stored date is printed over it,
         ' starting at x_mitte - 20.
-        e.Graphics.DrawLine(kadarstrich, x_start + 145 + w, y_start + 240, x_mitte + 100, y_start + 240)
+        e.Graphics.DrawLine(punktlinie, x_start + 145 + w, y_start + 240, x_mitte + 100, y_start + 240)
         e.Graphics.DrawString(ngul.geschrieben, FONT_A11B, Brushes.Black, x_mitte - 20, y_start + 220)
 
         s = "herausgegeben am "
         w = e.Graphics.MeasureString(s, FONT_A11B).Width
 
         e.Graphics.DrawString(s, FONT_A11B, Brushes.Black, x_start + 140, y_start + 250)
-        e.Graphics.DrawLine(kadarstrich, x_start + 145 + w, y_start + 270, x_mitte + 100, y_start + 270)
+        e.Graphics.DrawLine(punktlinie, x_start + 145 + w, y_start + 270, x_mitte + 100, y_start + 270)
         e.Graphics.DrawString(ngul.zurueck, FONT_A11B, Brushes.Black, x_mitte - 20, y_start + 250)
 
         s = "vorgelegt am "
         w = e.Graphics.MeasureString(s, FONT_A11B).Width
 
         e.Graphics.DrawString(s, FONT_A11B, Brushes.Black, x_start + 140, y_start + 280)
-        e.Graphics.DrawLine(kadarstrich, x_start + 145 + w, y_start + 300, x_mitte + 100, y_start + 300)
+        e.Graphics.DrawLine(punktlinie, x_start + 145 + w, y_start + 300, x_mitte + 100, y_start + 300)
         e.Graphics.DrawString(ngul.vorgelegt1, FONT_A11B, Brushes.Black, x_mitte - 20, y_start + 280)
 
         'ENDE Datumszeile'
@@ -345,13 +345,13 @@ Partial Public Class mw
                               y_start + 970)
         ' The signature line sits at 968, just above the label at 970, so the label reads beneath
         ' it.
-        e.Graphics.DrawLine(kadarstrich, x_rechts - 100 - e.Graphics.MeasureString(s, FONT_A11B).Width, y_start + 968,
+        e.Graphics.DrawLine(punktlinie, x_rechts - 100 - e.Graphics.MeasureString(s, FONT_A11B).Width, y_start + 968,
                             x_rechts, y_start + 968)
         s = "Datum"
         e.Graphics.DrawString(s, FONT_A11B, Brushes.Black, x_rechts - 250 - (e.Graphics.MeasureString(s, FONT_A11B).Width / 2),
                               y_start + 970)
 
-        e.Graphics.DrawLine(kadarstrich, x_rechts - 300, y_start + 968, x_rechts - 200, y_start + 968)
+        e.Graphics.DrawLine(punktlinie, x_rechts - 300, y_start + 968, x_rechts - 200, y_start + 968)
 
 
         ' The footer is placed from the page bounds, not the margins, 61 units above the page
@@ -361,7 +361,7 @@ Partial Public Class mw
                         e.PageBounds.Height - 61)
         e.Graphics.DrawString(My.Resources.printtext1 & " Version " & My.Application.Info.Version.ToString(), FONT_A06I, Brushes.Black,
                         e.PageBounds.Left + 35, e.PageBounds.Height - 61)
-        kadarstrich.Dispose()
+        punktlinie.Dispose()
 
     End Sub
 
