@@ -30,7 +30,7 @@ Public Class FData
         End Set
     End Property
 
-    Public Overridable Property exp As Boolean
+    Public Overridable Property Ausgeklappt As Boolean
         Get
             Return F_Expand
         End Get

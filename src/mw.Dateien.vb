@@ -158,7 +158,7 @@ Nicht_geladen:
 
 
                 ' Saves the expand state into the data before Clear, because the rebuild reads
-                ' Ausgeklappt and exp again.
+                ' Ausgeklappt again.
                 If TreeView1.Nodes.Count > 0 Then oldtreevwstate()
 
                 TreeView1.Nodes.Clear()
@@ -201,7 +201,7 @@ Nicht_geladen:
                                             End If
                                         End If
                                     Next
-                                    If hauptdaten(i).Fach(f).exp Then
+                                    If hauptdaten(i).Fach(f).Ausgeklappt Then
                                         TreeView1.Nodes(nklasse).Nodes(nfach).Expand()
                                     End If
                                     nfach += 1
@@ -239,7 +239,7 @@ Nicht_geladen:
                 If klassenknoten.IsExpanded Then
                     Dim fachknoten As TreeNode = klassenknoten.FirstNode
                     Do While fachknoten IsNot Nothing
-                        If hauptdaten.GfromNode(klassenknoten.Index).FfromNode(fachknoten.Index) IsNot Nothing Then hauptdaten.GfromNode(klassenknoten.Index).FfromNode(fachknoten.Index).exp = fachknoten.IsExpanded
+                        If hauptdaten.GfromNode(klassenknoten.Index).FfromNode(fachknoten.Index) IsNot Nothing Then hauptdaten.GfromNode(klassenknoten.Index).FfromNode(fachknoten.Index).Ausgeklappt = fachknoten.IsExpanded
                         fachknoten = fachknoten.NextNode
                     Loop
                 End If
