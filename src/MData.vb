@@ -404,7 +404,7 @@ Public Class MData
                 'nicht vorhanden
         End Select
     End Sub
-    Public Function GruppebYName(ByRef name As String) As KGData
+    Public Function GruppebyName(ByRef name As String) As KGData
         Dim i As Integer = 0
         While i <> Gruppenzahl
             If M_Gruppen(i).Klasse = name Then Exit While

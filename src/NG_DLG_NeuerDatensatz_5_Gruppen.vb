@@ -20,7 +20,7 @@ Public Class NG_DLG_NeuerDatensatz_5_Gruppen
         If TextBox1.Text <> "" AndAlso ComboBox1.SelectedIndex >= 0 Then
             ' When this returns False, no subject is added and the dialog stays open.
             If mw.hauptdaten.GruppeAnlegen(TextBox1.Text, False) Then
-                Dim gruppe As KGData = mw.hauptdaten.GruppebYName(TextBox1.Text)
+                Dim gruppe As KGData = mw.hauptdaten.GruppebyName(TextBox1.Text)
 
                 ' The short name is looked up by the combo position. This works only because the
                 ' combo items are added in iFach order, and iFach and iFachkurz are parallel lists
@@ -41,12 +41,12 @@ Public Class NG_DLG_NeuerDatensatz_5_Gruppen
 
             ' Gruppe is set before ShowDialog so the member dialog opens on the newly created
             ' group.
-            NG_DLG_GruppenMitgliederBearbeiten.Gruppe = mw.hauptdaten.GruppebYName(TextBox1.Text)
+            NG_DLG_GruppenMitgliederBearbeiten.Gruppe = mw.hauptdaten.GruppebyName(TextBox1.Text)
             NG_DLG_GruppenMitgliederBearbeiten.ShowDialog()
 
             ' Runs only after the member dialog has closed, whatever it returned. Group and
             ' subject are found again by the name and combo text used above.
-            mw.hauptdaten.GruppebYName(TextBox1.Text).FachbyName(ComboBox1.SelectedItem.ToString()).HauptlisteAnlegen("Hauptliste")
+            mw.hauptdaten.GruppebyName(TextBox1.Text).FachbyName(ComboBox1.SelectedItem.ToString()).HauptlisteAnlegen("Hauptliste")
             Me.Close()
         End If
     End Sub
