@@ -9,9 +9,8 @@ Partial Public Class mw
         Dim left As Integer ' Rand links in 1/100 "
         Dim w As Integer ' Breite der Seite
         Dim h As Integer ' Höhe der Seite
-        Dim mx As Integer
         Dim querformat As Boolean ' momentane Orientierung des Ausdruckes
-        Dim zentrum As Integer ' zentrum der seite in horizontaler Richtung (mx) für die Zentrierungen Überschriften etc.
+        Dim zentrum As Integer ' zentrum der seite in horizontaler Richtung für die Zentrierungen Überschriften etc.
         Dim Punkte(15) As Integer
         Dim anzbe(6) As Integer
         Dim akteller As Integer
@@ -31,7 +30,6 @@ Partial Public Class mw
         Dim xmstr As String
         Dim grafikX As Integer
         Dim grafikY As Integer
-        Dim kastenrect As Rectangle
         Dim r As Integer
         Dim m As Integer
         Dim rest As Integer
@@ -54,7 +52,6 @@ Partial Public Class mw
         left = e.MarginBounds.Left
         w = e.MarginBounds.Right - e.MarginBounds.Left
         h = e.MarginBounds.Bottom - e.MarginBounds.Top
-        mx = left + w
         zentrum = left + w / 2
         querformat = e.PageSettings.Landscape ' Abfrage ob die Seite im Hoch- oder Querformat gedruckt wird
         scale = 1
@@ -414,17 +411,9 @@ Partial Public Class mw
                 If Not querformat Then
                     grafikX = left + 100
                     grafikY = top + al + 50
-                    kastenrect.Height = 150
-                    kastenrect.X = left + 290
-                    kastenrect.Y = top + al + 50
-                    kastenrect.Width = 190
                 Else
                     grafikX = left + 640
                     grafikY = top + al + 5
-                    kastenrect.Height = 150
-                    kastenrect.X = left + 830
-                    kastenrect.Y = top + al + 5
-                    kastenrect.Width = 190
                 End If
                 ' Grade points are grouped into six grades: 15-13 as 1, 12-10 as 2, 9-7 as 3, 6-4
                 ' as 4, 3-1 as 5 and 0 as 6.

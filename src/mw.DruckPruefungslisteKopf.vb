@@ -7,14 +7,8 @@ Partial Public Class mw
 #Region "Drucken"
 
     Private Sub Print_PrL_Top(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal y As Integer)
-        Dim li, pbr As Integer
+        Dim li As Integer
         With e.MarginBounds : li = .Left : End With
-        With e.MarginBounds : Dim re = .Right : End With
-        With e.MarginBounds : pbr = .Right - .Left : End With
-        With e.MarginBounds : Dim pho As Integer = .Bottom : End With
-        With e.MarginBounds : Dim pv As Integer = .Bottom - .Top : End With
-        Dim pli As Integer = li + pbr
-        Dim pre = li + pbr / 2
 
         ' Each box is filled before it is outlined, so the fill does not paint over the border.
         ' This 90-wide box spans li+200 to li+290 and covers both semester layouts.
