@@ -39,7 +39,7 @@ Partial Public Class mw
     Public force_crypt As Boolean = True
     Public showAll As Boolean = False
 
-    Public hauptdaten As MData 'Cache-Datenstruktur für die wichtigsten Einstellungen, nicht in Benutzung - nur in Überprüfung!
+    Public hauptdaten As MData 'Der geladene Datenbestand
     Public iodata As MData
 
     Private ng_Filename As String 'Name der im vorigen Lauf benutzten Datendatei 
@@ -49,7 +49,7 @@ Partial Public Class mw
     Private ng_Aenderungen As Boolean 'Zeigt on Änderungen vorliegen
 
     Public checker As Boolean = False
-    Public drucken As Boolean 'Momentan nicht in Benutzung
+    Public drucken As Boolean 'Ist ein Drucker eingerichtet
 
     Dim aktivNode As TreeNode
     Public block1hj As Boolean = False
